@@ -1,0 +1,22 @@
+Imports System.Reflection
+Imports System.Runtime.InteropServices
+Public Module AppInfo
+  Public ReadOnly Property GUID() As String
+    Get
+      Dim attributes As Object() = Assembly.GetExecutingAssembly() _
+         .GetCustomAttributes(GetType(GuidAttribute), False)
+      Dim a As String = CType(attributes(0), GuidAttribute).Value
+      Return a
+    End Get
+  End Property
+  Public ReadOnly Property Name() As String
+    Get
+      Return My.Application.Info.ProductName
+    End Get
+  End Property
+  Public ReadOnly Property version() As Version
+    Get
+      Return My.Application.Info.Version
+    End Get
+  End Property
+End Module

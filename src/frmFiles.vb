@@ -1,0 +1,6 @@
+''' <summary>
+''' Controls and layout live in the designer partial; no handlers here.
+''' </summary>
+Public Class frmFiles
+
+End Class
