@@ -133,6 +133,27 @@ Class BackGroundMaker
         background.Dispose()
 
     End Sub
+    ''' <summary>
+    ''' Sizes the bitmap for the screen type (720x480 NTSC, 720x576 PAL, reduced by scaleDn) and
+    ''' sets the TV-safe rectangles, full size and scaled. The editor also gets the safe frame and
+    ''' the captions.
+    ''' </summary>
+    Sub Draw(ByVal Screen As ScreenType, ByVal Editor As Boolean)
+        Dim corners() As Point
+        Select Case Screen
+            Case ScreenType.NTSC43 : corners = fNTSC43
+            Case ScreenType.NTSC169 : corners = fNTSC169
+            Case ScreenType.PAL43 : corners = fPAL43
+            Case Else : corners = fPAL169
+        End Select
+        bgSize = If(Screen <= ScreenType.NTSC169, New Size(720, 480), New Size(720, 576))
+        drawnRectF = Rectangle.FromLTRB(corners(0).X, corners(0).Y, corners(1).X, corners(1).Y)
+        Dim sPt() As Point = ScaledPt(corners)
+        drawnRectS = Rectangle.FromLTRB(sPt(0).X, sPt(0).Y, sPt(1).X, sPt(1).Y)
+        Dispose()
+        DrawBackGround()
+        If Editor Then DrawTextOnBackGround()
+    End Sub
     Function getTextRectangle(ByVal Name As String) As TextRectangle
         If IsNothing(Name) Then Return Nothing
         ' Collection.Item with a missing string key throws ArgumentException.

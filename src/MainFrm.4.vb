@@ -322,7 +322,7 @@ Partial Friend Class MainFrm
     ''' <summary>
     ''' For 640 by 480 this gives "640x480" with TrimSpaces, otherwise "640 x 480".
     ''' </summary>
-    Private ReadOnly Property ResolutionToString(Optional ByVal TrimSpaces As Boolean = False) As String
+    Default Friend ReadOnly Property ResolutionToString(ByVal TrimSpaces As Boolean) As String
         Get
             If TrimSpaces = True Then
                 Return Resolution.Width & "x" & Resolution.Height

@@ -64,7 +64,6 @@ Partial Friend Class MainFrm
     ''' </summary>
     Dim DG1 As DataGridView
     Dim PassVideoInfo As DvdAuthorFw
-    Dim ScriptEditor As String
     ''' <summary>
     ''' Holds a reference to a grid row, not a copy of its values. If that row is removed from its
     ''' grid, the reference stays valid but its Index becomes -1.
@@ -75,13 +74,7 @@ Partial Friend Class MainFrm
     Dim AudioDataRate As String
     Dim DemuxedVideoPath As String
     Dim DemuxedAudioPath As String
-    ''' <summary>
-    ''' Like DG1, these combo boxes are not WithEvents. Any event wiring must use AddHandler.
-    ''' </summary>
-    Dim cmbItem1 As ComboBox
-    Dim cmbItem2 As ComboBox
     Dim dgCellClicked As DataGridViewCell
-    Dim processStoppedByUser As Boolean
     Dim testInfo As ListViewHitTestInfo
     Dim dgTestInfo As DataGridView.HitTestInfo
     ''' <summary>
@@ -90,12 +83,6 @@ Partial Friend Class MainFrm
     ''' </summary>
     Dim listFiles() As String
     Dim MovieOutputDir As String
-    ''' <summary>
-    ''' JobQueDone starts False and JobsCompleted starts at 0. Neither is reset by anything in this
-    ''' part of the class.
-    ''' </summary>
-    Dim JobQueDone As Boolean
-    Dim JobsCompleted As Integer
     Dim lstFileNames As MyListView
     Dim tsmiDG1 As ToolStripMenuItem
     Dim frmConsole As ProcessConsole
@@ -108,5 +95,17 @@ Partial Friend Class MainFrm
 #End Region
 
 #End Region
+
+    ''' <summary>
+    ''' The first project comes first, so DG1 exists for the grid menus that InitControls builds;
+    ''' the source list must exist before the source folder fills it.
+    ''' </summary>
+    Private Sub MainFrm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        AddNewProject(ProjectType.FirstInstance)
+        lstFileNames_Setup()
+        SetupMainFrmCtrls()
+        SetupSourceAndOutputDir()
+        getDelFileTypesAndDesc()
+    End Sub
 
 End Class

@@ -67,7 +67,7 @@ Public Module Mods
     ''' The setting's value must not be Nothing; the comparison ignores case.
     ''' </summary>
     Public Function uTubeDownloadEnabled() As Boolean
-        If KissData.GetSetting(KissData.eSetting.ServerDue8).Value.ToLower = My.Resources.OldEmail.ToLower Then
+        If KissData.GetSetting(KissData.eSetting.YouTubeKey).Value.ToLower = My.Resources.OldEmail.ToLower Then
             Return True
         End If
         Return False

@@ -189,6 +189,14 @@ Public Class SavedSettings
             End If
         End Get
     End Property
+    ''' <summary>
+    ''' The extra-info text of screen ScreenNo; 255 is the current screen.
+    ''' </summary>
+    Default Public ReadOnly Property Item(ByVal ScreenNo As Integer) As String
+        Get
+            Return ExtraInfoText(ScreenNo)
+        End Get
+    End Property
     Private ReadOnly Property PlayFont() As Font
         Get
             Dim vFName As String = sGet(Label_Font(lblFonts.txtPlayFnt))

@@ -18,6 +18,16 @@ Public Class TextRectangle
   Private vRectangle As Rectangle
   Private vMouseDown As Boolean
   Private vOffsetLocation As Point
+
+  Public Sub New(ByVal iName As String, ByVal iText As String, ByVal iForeColor As Color, ByVal iLocation As Point, ByVal iFont As Font, ByVal iFlags As TextFormatFlags)
+    vName = iName
+    vText = iText
+    vForeColor = iForeColor
+    vLocation = iLocation
+    vFont = iFont
+    vFlags = iFlags
+    SetRectSize()
+  End Sub
   ''' <summary>
   ''' Drag state kept for the caller. Setting it raises no event and does not move the label.
   ''' </summary>

@@ -85,7 +85,7 @@ Public Class UpdateGui
         Dim SaveToDialog As New SaveFileDialog()
         Dim httpFileName As String
 
-        Dim dataITem As KissDejaVu.Data.DataItem = Reader.GetDataItem(Data.DataItem.ItemIDs.Item4)
+        Dim dataITem As KissDejaVu.Data.DataItem = Reader.GetDataItem(Data.DataItem.ItemIDs.ProductDownloadUri)
         httpFileName = GetHttpFileName(dataITem.Value)
 
         With SaveToDialog
@@ -122,7 +122,7 @@ Public Class UpdateGui
 
     Private Sub btnDownload_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDownload.Click
 
-        Dim dataITem As KissDejaVu.Data.DataItem = Reader.GetDataItem(Data.DataItem.ItemIDs.Item4)
+        Dim dataITem As KissDejaVu.Data.DataItem = Reader.GetDataItem(Data.DataItem.ItemIDs.ProductDownloadUri)
 
         FileInfoTemp = New System.IO.FileInfo(My.Computer.FileSystem.GetTempFileName())
 
@@ -162,7 +162,7 @@ Public Class UpdateGui
     Public Function GetOnlineVersion() As Version
 
         Reader = New KissDejaVu.Data.DataReader(New KissDejaVu.Data.ftpServer(ftpAddress, "Update.xml", "USERNAME", "PASSWORD"))
-        Dim Version As New Version(Reader.GetDataItem(DataItem.ItemIDs.Item1).Value)
+        Dim Version As New Version(Reader.GetDataItem(DataItem.ItemIDs.ProductVersion).Value)
 
         Return Version
 
@@ -192,7 +192,7 @@ Public Class UpdateGui
         If Versioning.Info.CompareAtoB(online, current) = Versioning.Info.VersionCompare.A_NewerThan_B Then
             lblCurrentVersion.Text = "Current Version: " & Versioning.Info.GetVersionStr(current)
             lblOnlineVersion.Text = "Online Version: " & Versioning.Info.GetVersionStr(online)
-            txtChangeLog.Text = Reader.GetDataItem(Data.DataItem.ItemIDs.Item5).Value
+            txtChangeLog.Text = Reader.GetDataItem(Data.DataItem.ItemIDs.ProductChangeLog).Value
             EnableButtons(True, True, False, False)
         Else
             Dim OnlineMsg As String = "You are already running the latest version of " & AppInfo.Name

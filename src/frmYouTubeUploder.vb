@@ -99,7 +99,7 @@ Public NotInheritable Class frmYouTubeUploder
     Private Sub btnCheck_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCheck.Click
         ep.Clear()
         If UserEntered() Then
-            Dim vUser As Data.KissData.AppUsers.User = Users.Item(Me.cmbUsers.SelectedItem.ToString)
+            Dim vUser As Data.KissData.AppUsers.User = Users(Me.cmbUsers.SelectedItem.ToString)
             lblStatus.Text = YouTube.Uploader.GetAuthToken(vUser.Username)(0)
         End If
     End Sub
@@ -203,7 +203,7 @@ Public NotInheritable Class frmYouTubeUploder
         ' AndAlso stops at the first failing check, so field errors show only once a user is
         ' chosen.
         If UserEntered() AndAlso MediaInfoFieldsOK() AndAlso filenameOK() Then
-            Dim vUser As Data.KissData.AppUsers.User = Users.Item(Me.cmbUsers.SelectedItem.ToString)
+            Dim vUser As Data.KissData.AppUsers.User = Users(Me.cmbUsers.SelectedItem.ToString)
             RaiseEvent YouTubeClipAdded(Me, New YouTubeClipAddedEventArgs(txtTitle.Text, txtDescription.Text, cmbCategory.SelectedIndex, txtTags.Text, txtSource.Text, vUser.Username))
             ' Only text boxes placed directly on the form are cleared; user, quality and category
             ' keep their selection.

@@ -139,6 +139,7 @@ Public Class KissData
     ''' </summary>
     Public Enum eSetting As Byte
         YouTubeKey
+        uTubeDownloadTargetDirectory
     End Enum
     ''' <summary>
     ''' Member names become child element names under each Setting.
