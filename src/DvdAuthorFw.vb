@@ -89,7 +89,7 @@ Public Class DvdAuthorFw
         ' Also sets strPath, which the next line needs.
         Me.DvdAuthorConfigFileName = getFileWithNewExt(AVid.getFileName(), _
                                    "gfd")
-        Me.DvdAuthorFname = strPath & "\" & "default.jpg"
+        Me.DvdAuthorFname = Path.Combine(strPath, "default.jpg")
 
         ' Draws the background and sets MyScreen.ActiveTvSafeRectF. This must happen before the
         ' titled SavedSettings further down.
@@ -206,7 +206,7 @@ Public Class DvdAuthorFw
         Try
             Dim vFile As String = Path.GetFileNameWithoutExtension(FileName)
             strPath = Path.GetDirectoryName(FileName)
-            Dim retStr As String = Path.GetFullPath(strPath & "\" & vFile & "." & NewExtension)
+            Dim retStr As String = Path.GetFullPath(Path.Combine(strPath, vFile & "." & NewExtension))
             Return retStr
         Catch ex1 As PathTooLongException
             Return "Path Too Long Exception"

@@ -30,7 +30,7 @@ Partial Friend Class MainFrm
                         ' The name is checked by creating and then deleting a file of that name in
                         ' the temp folder. Any name the file system rejects throws and ends up in
                         ' the Catch below.
-                        Dim checkFilename As New FileInfo(Path.GetTempPath & "\" & newName)
+                        Dim checkFilename As New FileInfo(Path.Combine(Path.GetTempPath, newName))
 
                         ' If the name is unchanged, the window closes and the remaining selected
                         ' rows are not visited.

@@ -703,7 +703,7 @@ Partial Friend Class MainFrm
             Case SetFileAssocationTsmi.Name
                 ' Expects the executable to be named after the assembly and to sit in the
                 ' application directory.
-                Dim exePath As String = My.Application.Info.DirectoryPath + "\" + My.Application.Info.AssemblyName + ".exe"
+                Dim exePath As String = Path.Combine(My.Application.Info.DirectoryPath, My.Application.Info.AssemblyName + ".exe")
                 myAssoc = New FileAssocation(".kdp", "Kiss Project File", exePath, WrtProjIcon2Disk(), False)
                 myAssoc = Nothing
             Case DeleteFileAssocationTsmi.Name

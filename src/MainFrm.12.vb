@@ -13,7 +13,7 @@ Partial Friend Class MainFrm
     Private Sub addToScript_DropDownOpening(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuAddToScript.MouseHover
         ' The relative folder resolves against the current directory. The list is rebuilt on every
         ' hover so newly added scripts show up.
-        Dim avs_Files As String() = Directory.GetFiles("Scripts\", "*.avs", SearchOption.TopDirectoryOnly)
+        Dim avs_Files As String() = Directory.GetFiles("Scripts", "*.avs", SearchOption.TopDirectoryOnly)
 
         ' Clearing first keeps repeated hovers from duplicating entries.
         mnuAddToScript.DropDownItems.Clear()
@@ -39,7 +39,7 @@ Partial Friend Class MainFrm
             ' Entries that are already scripts are skipped. The match is case-sensitive.
             If Not itm.SubItems(1).Text.EndsWith(".avs") Then
                 Dim vidfullpath As String = Path.GetFullPath(itm.SubItems(1).Text)
-                Dim script As String = Path.GetFullPath("Scripts\" & itmSelected.Text)
+                Dim script As String = Path.GetFullPath(Path.Combine("Scripts", itmSelected.Text))
                 Dim strScript As String = ReadFile(script)
 
                 ' Every %SourceFile% marker in the template is replaced by the quoted full path.
@@ -47,7 +47,7 @@ Partial Friend Class MainFrm
                 ' The script takes the video's name with .avs, so clip.mp4 gives clip.avs in the
                 ' storage folder.
                 Dim avsScriptName As String = Path.GetFileName(changeFileExt(vidfullpath, ".avs"))
-                Dim avsScriptPathName As String = Path.GetFullPath(storageDir & "\" & avsScriptName)
+                Dim avsScriptPathName As String = Path.GetFullPath(Path.Combine(storageDir, avsScriptName))
 
                 WriteFile(avsScriptPathName, avsScript)
 
@@ -516,7 +516,7 @@ Partial Friend Class MainFrm
                 .WindowStyle = ProcessWindowStyle.Hidden
                 .UseShellExecute = False
                 .CreateNoWindow = True
-                .FileName = "Engines\WMDMCMD.exe"
+                .FileName = IO.Path.Combine("Engines", "WMDMCMD.exe")
                 .RedirectStandardOutput = True
             End With
 

@@ -22,7 +22,7 @@ Partial Friend Class MainFrm
     ''' CurDir() gives the working directory when the form is built, which need not be the
     ''' executable's folder. The trailing backslash lets engine file names be appended directly.
     ''' </summary>
-    Friend EngFolder As String = CurDir() & "\Engines\"
+    Friend EngFolder As String = IO.Path.Combine(CurDir(), "Engines") & IO.Path.DirectorySeparatorChar
 
     Private postDeleteFiles As New List(Of String)
     Private postDeleteFilesDesc As New List(Of String)

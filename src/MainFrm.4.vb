@@ -357,7 +357,7 @@ Partial Friend Class MainFrm
     Private ReadOnly Property GetOutputDir() As String
         Get
             ' Only builds the path; the folder is not created here.
-            Return Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Kiss Videos"
+            Return Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "Kiss Videos")
         End Get
     End Property
 
@@ -492,6 +492,8 @@ Partial Friend Class MainFrm
                             Dim defaultProject As New KissProject(Item)
                         End If
                     Next
+                    ' Switches such as /ShowAll open no project file, so the first project is made.
+                    If tsmiProjects.DropDownItems.Count = 0 Then Dim newProject As New KissProject
                 End If
             Case ProjectType.AddNewMultiInstance_DragDrop
                 Dim newProject As New KissProject(CommanLineArgs)

@@ -27,7 +27,7 @@ Partial Friend Class MainFrm
 
             ' The output folder is <arguments>\<project>\<Filename>. For example, "D:\Out", "Proj"
             ' and "clip1" give D:\Out\Proj\clip1.
-            MovieOutputDir = Path.GetFullPath(arg & "\" & ActiveProjectName & "\" & Filename)
+            MovieOutputDir = Path.GetFullPath(Path.Combine(arg, ActiveProjectName, Filename))
 
             Try
 

@@ -218,7 +218,7 @@ Partial Class MainFrm
                 .WindowStyle = ProcessWindowStyle.Hidden
                 .UseShellExecute = False
                 .CreateNoWindow = True
-                .FileName = "Engines\ffmpeg.exe"
+                .FileName = Path.Combine("Engines", "ffmpeg.exe")
                 .RedirectStandardError = True
             End With
 
@@ -341,7 +341,7 @@ Partial Class MainFrm
             If SourceDir = Path.GetPathRoot(SrcFullPath) Then
                 pathFile = SourceDir & fileName
             Else
-                pathFile = SourceDir & "\" & fileName
+                pathFile = Path.Combine(SourceDir, fileName)
             End If
 
             ' An old log is removed before comskip runs. File.Delete does not throw when the file
@@ -411,7 +411,7 @@ Partial Class MainFrm
                 .WindowStyle = ProcessWindowStyle.Hidden
                 .UseShellExecute = False
                 .CreateNoWindow = True
-                .FileName = "Engines\ffmpeg.exe"
+                .FileName = Path.Combine("Engines", "ffmpeg.exe")
                 .RedirectStandardError = True
             End With
 

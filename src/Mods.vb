@@ -319,7 +319,7 @@ Public Module Mods
         ' Keeps the directory and adds no suffix: "C:\v\clip.avi" with ".mp4" gives
         ' "C:\v\clip.mp4". A bare file name has an empty directory, so it resolves against the
         ' root of the current drive.
-        jobName = Path.GetFullPath(dirName & "\" & jobName & NewExt)
+        jobName = Path.GetFullPath(Path.Combine(dirName, jobName & NewExt))
         Return jobName
     End Function
 
@@ -618,7 +618,7 @@ Public Module Mods
         ' without it, building the line fails on every attempt.
         Do
             Try
-                My.Computer.FileSystem.WriteAllText(My.Application.Info.DirectoryPath & "\ErrorLog.log", instr & Now.ToShortDateString & " " & _
+                My.Computer.FileSystem.WriteAllText(Path.Combine(My.Application.Info.DirectoryPath, "ErrorLog.log"), instr & Now.ToShortDateString & " " & _
                                                     Now.ToLongTimeString & " - " & "@" & _
                                                     ex.TargetSite.Name & " - " & ex.GetType.FullName & " - " & _
                                                     ex.Message & " - " & ExtraInfo & _
@@ -638,7 +638,7 @@ Public Module Mods
         Try
             ' Writes into the current directory, not the application folder, and overwrites an
             ' existing file. On any failure it logs and returns "".
-            Dim fileOut As String = FileSystem.CurDir & "\ProjectIcon.ico"
+            Dim fileOut As String = Path.Combine(FileSystem.CurDir, "ProjectIcon.ico")
             Dim iconProj As Drawing.Icon
             iconProj = My.Resources.ProjectIcon
             Dim outStream As System.IO.Stream = New System.IO.StreamWriter(fileOut).BaseStream
@@ -798,7 +798,7 @@ Public Module Mods
         ' Appends "ktmp1" unless it is already the last folder, so a result passed back in does
         ' not nest: "D:\work" gives "D:\work\ktmp1", which is returned unchanged the next time.
         If fname = "ktmp1" Then Return dir
-        Return Path.GetFullPath(dir & "\ktmp1")
+        Return Path.GetFullPath(Path.Combine(dir, "ktmp1"))
     End Function
 
     Friend Function getColToolTips(ByVal ColumnName As String) As String

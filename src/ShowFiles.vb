@@ -13,7 +13,7 @@ Public Module ShowFiles
     Public Function RequiredFilesStatus() As String
         ' Relative path, so it resolves against the current working directory, not the
         ' executable's folder.
-        Dim di As New IO.DirectoryInfo("Engines\")
+        Dim di As New IO.DirectoryInfo("Engines")
         Dim aryFi As IO.FileInfo()
         Dim types() As String = {"*.exe", "*.dll", "*.ini"}
         Dim fi As IO.FileInfo

@@ -38,7 +38,7 @@ Class ffmpegInfo
         ' ffmpeg writes the file report to standard error, so only that stream is read.
         ' ReadToEnd waits until the process closes it.
         Dim info As String = System.Diagnostics.Process.Start _
-            (New System.Diagnostics.ProcessStartInfo("Engines\ffmpeg.exe", "-i " & addQuotes(fileName)) _
+            (New System.Diagnostics.ProcessStartInfo(IO.Path.Combine("Engines", "ffmpeg.exe"), "-i " & addQuotes(fileName)) _
                 With {.WindowStyle = ProcessWindowStyle.Hidden, .UseShellExecute = False, .RedirectStandardError = True, _
                         .RedirectStandardOutput = True, .CreateNoWindow = True}).StandardError.ReadToEnd
 

@@ -38,7 +38,7 @@ Public Module wpdDevices
                 .CreateNoWindow = True
                 ' The relative path is resolved against the current working directory, not the
                 ' executable's folder.
-                .FileName = "Engines\WMDMCMD.exe"
+                .FileName = IO.Path.Combine("Engines", "WMDMCMD.exe")
                 .RedirectStandardOutput = True
                 .RedirectStandardError = True
             End With
