@@ -24,6 +24,7 @@ Partial Friend Class MainFrm
             ActiveClipNum = CInt(Job.Cells("Clip").Value)
             ActiveClipName = Filename
             ActiveJobType = CType(Job.Cells("JobType").Value.ToString, frameJobType)
+            PassVideoInfo = Nothing
 
             ' The output folder is <arguments>\<project>\<Filename>. For example, "D:\Out", "Proj"
             ' and "clip1" give D:\Out\Proj\clip1.
@@ -266,13 +267,13 @@ ItIsDone:
 
                     'Selects case for desired video output
                     Select Case strSDtype
-                        Case frameJobType.A_NTSC_Wide, frameJobType.B_NTSC_Full 'NTSC-(Wide)(Full)
+                        Case frameJobType.A_NTSC_Wide, frameJobType.B_NTSC_Full, frameJobType.C_PAL_Wide, frameJobType.D_PAL_Full 'NTSC-/PAL-(Wide)(Full)
                             strVideo = VideoString(strTargetStandard, strFPS_part, strAspect, strGOP, strDIL, strHiQ, strDoublePass, strBitRate, strCropPad, strDur, "")
                             strAudio = strAcodec & strABitrate & strHz & strCh & strOption & " -y "
                             ' Created only on a single pass or the final pass. On two-pass jobs
                             ' the jump back reaches this line again with strPass set to "P2".
                             If strPass = "" OrElse strPass = "P2" Then
-                                PassVideoInfo = New DvdAuthorFw(Filename, strResolution, str_AR, strFPS)
+                                PassVideoInfo = New DvdAuthorFw(Filename, strResolution, str_AR, If(strSDtype < frameJobType.C_PAL_Wide, "NTSC", "PAL"))
                             End If
                         Case frameJobType.E_MPEG2
 case4:

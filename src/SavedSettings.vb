@@ -145,16 +145,16 @@ Public Class SavedSettings
     End Enum
     ''' <summary>
     ''' ScreenNo 255 means the current MyScreen.Type. Any other value reads the settings entry
-    ''' "tabSettings" followed by that number. The key is looked up with ":=" after it and "±" as
+    ''' "TabSettings" followed by that number. The key is looked up with ":=" after it and "±" as
     ''' the end delimiter.
     ''' </summary>
     Private Function sGet(ByVal Setting As String, Optional ByVal ScreenNo As Byte = 255) As String
         Dim aaStr As String = Nothing
         If ScreenNo = 255 Then
-            Dim tmpStr As String = My.Settings("tabSettings" & MyScreen.Type).ToString
+            Dim tmpStr As String = My.Settings("TabSettings" & MyScreen.Type).ToString
             aaStr = getInfo(tmpStr, Setting & ":=", "±")
         ElseIf ScreenNo < 255 Then
-            Dim tmpStr As String = My.Settings("tabSettings" & ScreenNo).ToString
+            Dim tmpStr As String = My.Settings("TabSettings" & ScreenNo).ToString
             aaStr = getInfo(tmpStr, Setting & ":=", "±")
         End If
         Return aaStr
@@ -314,7 +314,7 @@ Public Class SavedSettings
     End Property
     Private ReadOnly Property MovieRectangle(Optional ByVal iMovietext As String = Nothing) As Rectangle
         Get
-            If IsNothing(iMovietext) Then iMovietext = Me.MovieText
+            If IsNothing(iMovietext) Then iMovietext = Me.MovieTitle
             Return New Rectangle(New Point(0, 0), _
                        TextRenderer.MeasureText(iMovietext, Me.MovieFont, New Size(0, 0)))
         End Get

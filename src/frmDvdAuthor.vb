@@ -1,27 +1,27 @@
 Imports System.Reflection
 Partial Public Class frmDvdAuthor
 
-    Private sGet As SavedSettings
+    Private sGet As New SavedSettings
     ''' <summary>
     ''' Indexed by tab Tag: 0 is NTSC 4:3, 1 is NTSC 16:9, 2 is PAL 4:3 and 3 is PAL 16:9.
     ''' </summary>
-    Dim CustomTextHolder() As String
+    Dim CustomTextHolder(3) As String
     ''' <summary>
     ''' Each string holds "Key:=value±" pairs, one per setting.
     ''' </summary>
-    Dim RectSettings() As String
-    Dim BackGroundColorHolder() As Color
+    Dim RectSettings(3) As String
+    Dim BackGroundColorHolder(3) As Color
     Private Const txtMovie As String = "txtMovie"
     Private Const txtPlay As String = "txtPlay"
     Private Const txtExtraInfo As String = "txtExtraInfo"
     Private bgm As BackGroundMaker
-    Private GUI_DVD_bgColor As Color
-    Private GUI_DVD_fgColor As Color
+    Private GUI_DVD_bgColor As Color = My.Settings.sDVD_bgColor
+    Private GUI_DVD_fgColor As Color = My.Settings.sDVD_txtColor
     Private Mouse_Down As Boolean
     Private Event TextRectSelected(ByVal tRect As TextRectangle)
     Private Event TextRectangleNotClicked()
     Private selRectName As String
-    Dim FullSizeBackGround As Size
+    Dim FullSizeBackGround As New Size(720, 576)
     Private bgmFont As Font
     Private GetInfoFromMemory As Boolean
 
@@ -38,7 +38,7 @@ Partial Public Class frmDvdAuthor
     ''' Loads each screen type's custom text, settings string and background colour into slots 0 to
     ''' 3. It then builds the three caption rectangles.
     ''' </summary>
-    Public Sub StartDVDAuthor(sender As Object, e As EventArgs)
+    Public Sub StartDVDAuthor(sender As Object, e As EventArgs) Handles MyBase.Load
         
         Dim ext_Sett As New Theme
         Dim ScreenTypeHolder As Integer
@@ -64,6 +64,7 @@ Partial Public Class frmDvdAuthor
         
         For Each t As TextRectangle In bgm.tRectCollection
             AddHandler t.TextChanged, AddressOf UpdateImage
+            t.SetHighLightedColors(SystemColors.Highlight, SystemColors.HighlightText, Color.Red)
         Next
 
         ' UpdateAll runs before SetTextAndCancel, so the text box shows the custom text for the
@@ -165,6 +166,8 @@ Partial Public Class frmDvdAuthor
             t.SetFontNoReDraw() = New Font(gInfo(t.Name & "Fnt").ToString, CSng(gInfo(t.Name & "FntSz")), FntStyleHolder)
             t.SetLocationNoReDraw() = New Point(strToPoint(t.Name & "LocX", t.Rectangle), strToPoint(t.Name & "LocY", t.Rectangle))
             t.SetTextColorNoRedraw() = Color.FromArgb(CInt(gInfo(t.Name & "Color")))
+            t.xLocationString = Nothing
+            t.yLocationString = Nothing
         Next
         
     End Sub
@@ -232,13 +235,23 @@ Partial Public Class frmDvdAuthor
             UpdateImage()
         End If
     End Sub
-    Private Sub GUI_DVDAuthor_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub GUI_DVDAuthor_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         bgm.Dispose()
         bgm = Nothing
     End Sub
 
     Private Sub pbImagePreview_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pbImagePreview.MouseMove
-
+        ' Drags the selected text; the dropped pixel position is stored unless MouseUp matches it
+        ' to an alignment.
+        If IsNothing(SelectedTextRectangle) OrElse e.Button <> Windows.Forms.MouseButtons.Left Then Exit Sub
+        With bgm.getTextRectangle(SelectedTextRectangle)
+            If Not .MouseDown Then Exit Sub
+            .SetLocationNoReDraw() = New Point(e.X - .OffsetLocation.X, e.Y + .OffsetLocation.Y)
+            FixedImageBounds()
+            .xLocationString = .Location.X
+            .yLocationString = .Location.Y
+            .Location = .Location
+        End With
     End Sub
 
     Private Sub pbImagePreview_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pbImagePreview.MouseDown
@@ -559,8 +572,9 @@ Partial Public Class frmDvdAuthor
         Dim ScreenTag As Byte = tcBgSetup.SelectedTab.Tag
         Dim CustomText As TextBox = DirectCast(sender, TextBox)
         Dim SelectText As TextRectangle = bgm.getTextRectangle(txtExtraInfo)
-        ' The text is kept per tab. The rectangle text is updated so the preview follows.
-        CustomTextHolder(ScreenTag) = CustomText.Text
+        ' The text is kept per tab, trimmed as getInfo reads it back for SaveIt to match. The
+        ' rectangle text is updated so the preview follows.
+        CustomTextHolder(ScreenTag) = CustomText.Text.Trim
         SelectText.Text = CustomText.Text
     End Sub
 
@@ -577,8 +591,7 @@ Partial Public Class frmDvdAuthor
             ' selected tab's tag.
             If chkApplyAll.Checked = True Then ScreenHolder = tcBgSetup.TabPages.Count - 1 Else : ScreenHolder = tcBgSetup.SelectedTab.Tag
             For i As Integer = 0 To ScreenHolder
-                Dim mss As New My.MySettings
-                RectSettings(i) = mss("TabSettings" & i).ToString
+                RectSettings(i) = My.Settings.Properties("TabSettings" & i).DefaultValue.ToString
                 CustomTextHolder(i) = Mods.getInfo(RectSettings(i), "ExtraInfoText:=", "±")
                 ' Empty custom text falls back to the product name.
                 If CustomTextHolder(i) = "" Then CustomTextHolder(i) = My.Application.Info.ProductName

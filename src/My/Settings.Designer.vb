@@ -127,7 +127,7 @@ Namespace My
 
         <Global.System.Configuration.UserScopedSettingAttribute(), _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
-         Global.System.Configuration.DefaultSettingValueAttribute("ExtraInfoText:=Kiss DejaVu±txtMovieFnt:=Arial±txtMovieFntSz:=24±txtMovieFntStyle:=1±txtMovieColor:=-1±txtMovieLocX:=Center±txtMovieLocY:=Top±txtMovieText:=My Movie±txtPlayFnt:=Arial±txtPlayFntSz:=18±txtPlayFntStyle:=0±txtPlayColor:=-256±txtPlayLocX:=Center±txtPlayLocY:=Middle±txtPlayText:=Play±txtExtraInfoFnt:=Arial±txtExtraInfoFntSz:=12±txtExtraInfoFntStyle:=2±txtExtraInfoColor:=-1±txtExtraInfoLocX:=Center±txtExtraInfoLocY:=Bottom±txtExtraInfoText:=Kiss DejaVu±BackGroundColor:=-16777088±")> _
+         Global.System.Configuration.DefaultSettingValueAttribute("ExtraInfoText:=Kiss DejaVu±txtMovieFnt:=Arial±txtMovieFntSz:=16±txtMovieFntStyle:=1±txtMovieColor:=-1±txtMovieLocX:=Center±txtMovieLocY:=Top±txtMovieText:=My Movie±txtPlayFnt:=Arial±txtPlayFntSz:=12±txtPlayFntStyle:=0±txtPlayColor:=-256±txtPlayLocX:=Center±txtPlayLocY:=Middle±txtPlayText:=Play±txtExtraInfoFnt:=Arial±txtExtraInfoFntSz:=9±txtExtraInfoFntStyle:=2±txtExtraInfoColor:=-1±txtExtraInfoLocX:=Center±txtExtraInfoLocY:=Bottom±txtExtraInfoText:=Kiss DejaVu±BackGroundColor:=-16777088±")> _
         Public Property TabSettings0() As String
             Get
                 Return CType(Me("TabSettings0"), String)
@@ -139,7 +139,7 @@ Namespace My
 
         <Global.System.Configuration.UserScopedSettingAttribute(), _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
-         Global.System.Configuration.DefaultSettingValueAttribute("ExtraInfoText:=Kiss DejaVu±txtMovieFnt:=Arial±txtMovieFntSz:=24±txtMovieFntStyle:=1±txtMovieColor:=-1±txtMovieLocX:=Center±txtMovieLocY:=Top±txtMovieText:=My Movie±txtPlayFnt:=Arial±txtPlayFntSz:=18±txtPlayFntStyle:=0±txtPlayColor:=-256±txtPlayLocX:=Center±txtPlayLocY:=Middle±txtPlayText:=Play±txtExtraInfoFnt:=Arial±txtExtraInfoFntSz:=12±txtExtraInfoFntStyle:=2±txtExtraInfoColor:=-1±txtExtraInfoLocX:=Center±txtExtraInfoLocY:=Bottom±txtExtraInfoText:=Kiss DejaVu±BackGroundColor:=-16777088±")> _
+         Global.System.Configuration.DefaultSettingValueAttribute("ExtraInfoText:=Kiss DejaVu±txtMovieFnt:=Arial±txtMovieFntSz:=16±txtMovieFntStyle:=1±txtMovieColor:=-1±txtMovieLocX:=Center±txtMovieLocY:=Top±txtMovieText:=My Movie±txtPlayFnt:=Arial±txtPlayFntSz:=12±txtPlayFntStyle:=0±txtPlayColor:=-256±txtPlayLocX:=Center±txtPlayLocY:=Middle±txtPlayText:=Play±txtExtraInfoFnt:=Arial±txtExtraInfoFntSz:=9±txtExtraInfoFntStyle:=2±txtExtraInfoColor:=-1±txtExtraInfoLocX:=Center±txtExtraInfoLocY:=Bottom±txtExtraInfoText:=Kiss DejaVu±BackGroundColor:=-16777088±")> _
         Public Property TabSettings1() As String
             Get
                 Return CType(Me("TabSettings1"), String)
@@ -151,7 +151,7 @@ Namespace My
 
         <Global.System.Configuration.UserScopedSettingAttribute(), _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
-         Global.System.Configuration.DefaultSettingValueAttribute("ExtraInfoText:=Kiss DejaVu±txtMovieFnt:=Arial±txtMovieFntSz:=24±txtMovieFntStyle:=1±txtMovieColor:=-1±txtMovieLocX:=Center±txtMovieLocY:=Top±txtMovieText:=My Movie±txtPlayFnt:=Arial±txtPlayFntSz:=18±txtPlayFntStyle:=0±txtPlayColor:=-256±txtPlayLocX:=Center±txtPlayLocY:=Middle±txtPlayText:=Play±txtExtraInfoFnt:=Arial±txtExtraInfoFntSz:=12±txtExtraInfoFntStyle:=2±txtExtraInfoColor:=-1±txtExtraInfoLocX:=Center±txtExtraInfoLocY:=Bottom±txtExtraInfoText:=Kiss DejaVu±BackGroundColor:=-16777088±")> _
+         Global.System.Configuration.DefaultSettingValueAttribute("ExtraInfoText:=Kiss DejaVu±txtMovieFnt:=Arial±txtMovieFntSz:=16±txtMovieFntStyle:=1±txtMovieColor:=-1±txtMovieLocX:=Center±txtMovieLocY:=Top±txtMovieText:=My Movie±txtPlayFnt:=Arial±txtPlayFntSz:=12±txtPlayFntStyle:=0±txtPlayColor:=-256±txtPlayLocX:=Center±txtPlayLocY:=Middle±txtPlayText:=Play±txtExtraInfoFnt:=Arial±txtExtraInfoFntSz:=9±txtExtraInfoFntStyle:=2±txtExtraInfoColor:=-1±txtExtraInfoLocX:=Center±txtExtraInfoLocY:=Bottom±txtExtraInfoText:=Kiss DejaVu±BackGroundColor:=-16777088±")> _
         Public Property TabSettings2() As String
             Get
                 Return CType(Me("TabSettings2"), String)
@@ -163,7 +163,7 @@ Namespace My
 
         <Global.System.Configuration.UserScopedSettingAttribute(), _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
-         Global.System.Configuration.DefaultSettingValueAttribute("ExtraInfoText:=Kiss DejaVu±txtMovieFnt:=Arial±txtMovieFntSz:=24±txtMovieFntStyle:=1±txtMovieColor:=-1±txtMovieLocX:=Center±txtMovieLocY:=Top±txtMovieText:=My Movie±txtPlayFnt:=Arial±txtPlayFntSz:=18±txtPlayFntStyle:=0±txtPlayColor:=-256±txtPlayLocX:=Center±txtPlayLocY:=Middle±txtPlayText:=Play±txtExtraInfoFnt:=Arial±txtExtraInfoFntSz:=12±txtExtraInfoFntStyle:=2±txtExtraInfoColor:=-1±txtExtraInfoLocX:=Center±txtExtraInfoLocY:=Bottom±txtExtraInfoText:=Kiss DejaVu±BackGroundColor:=-16777088±")> _
+         Global.System.Configuration.DefaultSettingValueAttribute("ExtraInfoText:=Kiss DejaVu±txtMovieFnt:=Arial±txtMovieFntSz:=16±txtMovieFntStyle:=1±txtMovieColor:=-1±txtMovieLocX:=Center±txtMovieLocY:=Top±txtMovieText:=My Movie±txtPlayFnt:=Arial±txtPlayFntSz:=12±txtPlayFntStyle:=0±txtPlayColor:=-256±txtPlayLocX:=Center±txtPlayLocY:=Middle±txtPlayText:=Play±txtExtraInfoFnt:=Arial±txtExtraInfoFntSz:=9±txtExtraInfoFntStyle:=2±txtExtraInfoColor:=-1±txtExtraInfoLocX:=Center±txtExtraInfoLocY:=Bottom±txtExtraInfoText:=Kiss DejaVu±BackGroundColor:=-16777088±")> _
         Public Property TabSettings3() As String
             Get
                 Return CType(Me("TabSettings3"), String)
