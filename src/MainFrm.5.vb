@@ -213,7 +213,7 @@ Partial Class MainFrm
         Dim strMsg As String = ""
 
         ' Input of two characters or less, such as "C:", is rejected outright. Longer input has
-        ' its first three characters, for example "D:\", checked against GetLogicalDrives. If the
+        ' its root, for example "D:\" or "/", checked against GetLogicalDrives. If the
         ' drive exists, creating the folder is offered; otherwise the input is reported as bad.
         If strUserOutputPath.Length <= 2 Then
             MessageBox.Show(strBadDirInput, "Error", MessageBoxButtons.OK, _
@@ -221,7 +221,7 @@ Partial Class MainFrm
             cmbOutputPath.Focus()
             Return True
         ElseIf strUserOutputPath.Length >= 3 Then
-            Dim ThreeChars As String = strUserOutputPath.Substring(0, 3)
+            Dim ThreeChars As String = Path.GetPathRoot(strUserOutputPath)
             Dim getDrives As ArrayList = New ArrayList(Directory.GetLogicalDrives())
             Dim DriveExists As Boolean = IsInArrayLst(ThreeChars, getDrives)
 

@@ -12,4 +12,22 @@ Public Class StartTests
                  Assert.Equal("Ad scan", frm.cmbPresets.Items(17))
              End Sub)
     End Sub
+
+    <Fact>
+    Public Sub SettingsAreStoredWholeAndReadBackAfterARestart()
+        OnUi(Sub()
+                 Dim settings = KissDejaVu.My.MySettings.Default
+                 For Each stored In Directory.GetFiles(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "user.config", SearchOption.AllDirectories)
+                     If stored.Contains("KissDejaVu.Tests") Then File.Delete(stored)
+                 Next
+                 settings.Reload()
+                 settings.OutputMru = "Item0:=/tmp/kept±"
+                 settings.Save()
+                 settings.Reload()
+                 Assert.Equal("Item0:=/tmp/kept±", settings.OutputMru)
+                 Assert.Equal("", settings.sDefaultTempPath)
+                 Assert.EndsWith("EndMark±", settings.DeleteFileTypes)
+                 Assert.True(settings.schkSystemTmp)
+             End Sub)
+    End Sub
 End Class
