@@ -236,7 +236,8 @@ Public Class FileDownloader
         Public ReadOnly Property SecsRemaining() As Double
             Get
                 ' Total time at the current rate minus time elapsed. For example, 1,000,000 bytes
-                ' at 250 per ms takes 4 s, so after 2 s, 2 remain. A rate of 0 gives infinity.
+                ' at 250 per ms takes 4 s, so after 2 s, 2 remain. A rate of 0 gives 0.
+                If TransRate() = 0 Then Return 0
                 Return Math.Round((iTotalBytesToReceive / (TransRate() * 1000)) - (iTotalmilliSeconds / 1000), 0)
             End Get
         End Property
