@@ -16,7 +16,7 @@ Public Class UpdateGui
 
     End Sub
     Private Function ftpAddress() As String
-        Return "ftp://download.example/public_html"
+        Return My.Settings.sUpdateFtpFolder
     End Function
     Private Sub DownloadDone(ByVal sender As Object, ByVal e As FileDownloader.DownloadDoneEventArgs)
         Dim fd As FileDownloader = DirectCast(sender, FileDownloader)

@@ -407,6 +407,15 @@ Namespace My
                 Me("DeleteFileTypes") = value
             End Set
         End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("ftp://download.example/public_html")> _
+        Public ReadOnly Property sUpdateFtpFolder() As String
+            Get
+                Return CType(Me("sUpdateFtpFolder"), String)
+            End Get
+        End Property
     End Class
 
     <Global.Microsoft.VisualBasic.HideModuleNameAttribute(), _
