@@ -104,9 +104,9 @@ Public Module ConsoleData
         Sub ProcessScanner()
             Try
                 ' Names match exactly and case-sensitively, without ".exe", and any other process
-                ' gets no handlers. The process must already be running, or ProcessName throws and
-                ' the error is logged.
-                If iProcess.ProcessName = "ffmpeg" Then
+                ' gets no handlers. The name is that of the started file, as Mono names a managed
+                ' engine after its runtime.
+                If Path.GetFileNameWithoutExtension(iProcess.StartInfo.FileName) = "ffmpeg" Then
                     AddHandler iProcess.ErrorDataReceived, AddressOf ffmpegOutputHandler
                     AddHandler iProcess.Exited, AddressOf stopffmpeg
                     iProcess.EnableRaisingEvents = True
