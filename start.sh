@@ -11,6 +11,8 @@ mkdir -p run/Engines run/bin
 cp -r src/bin/Debug/. run/
 sed -i '/<configuration>/r stubs/local.config' run/KissDejaVu.exe.config
 for tool in ffmpeg Comskip WMDMCMD; do cp stubs/bin/Debug/Stubs.exe "run/Engines/$tool.exe"; done
+# Mono starts a program named by a relative path only when it is marked executable.
+chmod +x run/Engines/*.exe
 trap 'kill $(jobs -p) 2> /dev/null' EXIT
 # The update server: Update.xml over FTP, the installer over HTTP.
 /usr/bin/python3 -m pyftpdlib -i 127.0.0.1 -p 8621 -d stubs/update -u USERNAME -P PASSWORD > /dev/null 2>&1 &
