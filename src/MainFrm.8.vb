@@ -615,7 +615,7 @@ Partial Friend Class MainFrm
             myaChannels = getText(cmbCHs)
 
             myFieldOrderNumb = ""
-            myDurationStr = ""
+            myDurationStr = "-"
             Dim checkDiff As Double = 0
             If chkDuration.Checked And txtClipDuration.Value > 0 Then
                 ' If the user declines a duration longer than the source, the source length is
@@ -652,7 +652,7 @@ Partial Friend Class MainFrm
                 fileName, _
                 myDurationStr, _
                 mySelFixes, _
-                myKar, _
+                ResolutionToString(False), _
                 myvar, _
                 myvFrameRate, _
                 myvBitRate, _
@@ -660,7 +660,7 @@ Partial Friend Class MainFrm
                 myhqMode, _
                 myFieldOrderNumb, _
                 myTwoPassMode, _
-                myTwoPassMode, _
+                myKar, _
                 myaCodec, _
                 myaSRateHz, _
                 myaBitRate, _

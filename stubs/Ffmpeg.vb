@@ -9,11 +9,13 @@ Imports System.Text.RegularExpressions
 Module Ffmpeg
     Private ReadOnly Flags As String() = {"-y", "-n", "-an", "-vn", "-sameq", "-deinterlace", "-copyts"}
     Private ReadOnly Inv As CultureInfo = CultureInfo.InvariantCulture
+    Private Source As String
 
     Function Main(ByVal args() As String) As Integer
         Dim out As New List(Of String), steps As New List(Of Integer())
         Dim size() As Integer = Nothing
         Dim k As Integer = 0
+        Source = args.SkipWhile(Function(a) a <> "-i").Skip(1).FirstOrDefault
         While k < args.Length
             Dim a As String = args(k), v As String = If(k + 1 < args.Length, args(k + 1), "")
             Dim hasValue As Boolean = a.StartsWith("-") AndAlso a.Length > 1 AndAlso Not Flags.Contains(a)
@@ -86,6 +88,13 @@ Module Ffmpeg
         Return Val(r(0)) / Math.Max(Val(r(1)), 1)
     End Function
 
+    ''' <summary>The number of frames of the first video stream of a source, counted by reading it.</summary>
+    Private Function Frames(ByVal file As String) As Double
+        Dim info As New ProcessStartInfo("ffprobe", "-v error -count_packets -select_streams v:0 -show_entries stream=nb_read_packets -of csv=p=0 " & Quote(file)) _
+            With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Return Val(Process.Start(info).StandardOutput.ReadToEnd)
+    End Function
+
     Private Function Quote(ByVal a As String) As String
         Return """" & a.Replace("\", "\\").Replace("""", "\""") & """"
     End Function
@@ -128,6 +137,10 @@ Module Ffmpeg
         line = Regex.Replace(line, "#(\d+):(\d+)", "#$1.$2")
         line = Regex.Replace(line, "time=(-?)(\d+):(\d+):(\d+(\.\d+)?)", Function(t) "time=" & t.Groups(1).Value & _
             (CInt(t.Groups(2).Value) * 3600 + CInt(t.Groups(3).Value) * 60 + Double.Parse(t.Groups(4).Value, Inv)).ToString("0.00", Inv))
+        ' The old build estimated the length of a raw stream, such as an .m2v, that Debian's leaves N/A.
+        If line.Contains("Duration: N/A") Then
+            line = line.Replace("Duration: N/A", "Duration: " & TimeSpan.FromSeconds(Frames(Source) / Math.Max(SourceRate(Source), 1)).ToString("hh\:mm\:ss\.ff"))
+        End If
         Dim m As Match = Regex.Match(line, "^(\s*Stream #\d+\.\d+\S*: (Video|Audio): )(.*)$")
         If Not m.Success Then Return line
         Dim rest As String = m.Groups(3).Value, before As String = ""

@@ -33,4 +33,52 @@ Public Class DvdAuthorTests
                  End Try
              End Sub)
     End Sub
+
+    ''' <summary>A Demux-only row of a DVD preset; the tab's layout is the shipped one with a red background and Play at x 20.</summary>
+    <Theory>
+    <InlineData("NTSC Full", "4:3", 480, "30000/1001", "29.97", 0)>
+    <InlineData("PAL Wide", "16:9", 576, "25", "25", 3)>
+    Public Sub DemuxOfADvdJobWritesGfdAndBackgroundFromTheLayout(ByVal preset As String, ByVal aspect As String, ByVal height As Integer, ByVal rate As String, ByVal fps As String, ByVal tab As Integer)
+        OnUi(Sub()
+                 Dim settings = KissDejaVu.My.MySettings.Default
+                 Dim saved = settings.Item("TabSettings" & tab)
+                 Dim engine = Path.Combine(Folder, "Engines", "ffmpeg.exe"), clip = Path.Combine(Folder, "Trip" & height & ".mpg")
+                 File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "stubs", "bin", "Debug", "Stubs.exe"), engine, True)
+                 Process.Start("chmod", "+x " & engine).WaitForExit()
+                 Process.Start("ffmpeg", String.Format("-v error -y -f lavfi -i testsrc=d=3:s=720x{0}:r={1} -f lavfi -i sine=d=3:r=48000 -c:v mpeg2video -c:a ac3 -f dvd {2}", height, rate, clip)).WaitForExit()
+                 settings.Item("TabSettings" & tab) = settings.Properties("TabSettings" & tab).DefaultValue.ToString.Replace("BackGroundColor:=-16777088", "BackGroundColor:=-65536").Replace("txtPlayLocX:=Center", "txtPlayLocX:=20")
+                 Dim frm = MainWindow()
+                 Dim closer As New Timer With {.Interval = 100}
+                 AddHandler closer.Tick, Sub() Application.OpenForms.OfType(Of KissDejaVu.frmAllDone).ToList.ForEach(Sub(f) f.Close())
+                 Try
+                     frm.cmbPresets.SelectedItem = preset
+                     frm.chkReCode.Checked = False
+                     frm.chkOverWriteOn.Checked = True
+                     frm.cmbOutputPath.Text = Folder
+                     frm.ItemsAdder("Trip" & height, clip)
+                     closer.Start()
+                     frm.cmdGo.PerformClick()
+                     Do
+                         Application.DoEvents()
+                     Loop Until frm.cmdGo.Enabled
+                 Finally
+                     closer.Dispose()
+                     frm.grpOutput.Controls.OfType(Of DataGridView)().Single().Rows.Clear()
+                     settings.Item("TabSettings" & tab) = saved
+                 End Try
+                 Dim gfd = Directory.GetFiles(Folder, "Trip" & height & ".gfd", SearchOption.AllDirectories).Single()
+                 Dim dir = Path.GetDirectoryName(gfd), text = File.ReadAllText(gfd)
+                 For Each expected In {"NORM=""" & tab \ 2 & """", "MRATIO=""" & tab Mod 2 & """", "Aspect=" & aspect & """", "ResH=720""", "ResV=" & height & """",
+                                       "FPS=" & fps & """", "Duration=00:00:03""", "Audio1=" & Path.Combine(dir, "Trip" & height & ".ac3") & """",
+                                       "Text=Trip" & height & """", "Color=255,255,0""", "Left=80""", "FontSize=48"""}
+                     Assert.Contains(expected, text)
+                 Next
+                 Assert.True(File.Exists(Path.Combine(dir, "Trip" & height & ".m2v")))
+                 Using jpg As New Bitmap(Path.Combine(dir, "default.jpg"))
+                     Assert.Equal(New Size(720, height), jpg.Size)
+                     Assert.InRange(jpg.GetPixel(360, 200).R, 240, 255)
+                     Assert.InRange(jpg.GetPixel(360, 200).B, 0, 15)
+                 End Using
+             End Sub)
+    End Sub
 End Class
