@@ -10,6 +10,7 @@ dotnet build stubs/Stubs.vbproj -nologo -v q
 mkdir -p run/Engines run/bin
 cp -r src/bin/Debug/. run/
 for tool in ffmpeg Comskip WMDMCMD; do cp stubs/bin/Debug/Stubs.exe "run/Engines/$tool.exe"; done
+cp stubs/Comskip.ini run/Engines/
 cd run
 if [ -z "$DISPLAY" ]; then exec xvfb-run -a -s "-screen 0 1280x1024x24" mono KissDejaVu.exe "$@"; fi
 exec mono KissDejaVu.exe "$@"

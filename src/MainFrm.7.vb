@@ -323,7 +323,7 @@ Partial Class MainFrm
         Try
             Dim ComSkip As New Process()
             With ComSkip.StartInfo
-                .FileName = addQuotes(EngFolder & "Comskip.exe")
+                .FileName = EngFolder & "Comskip.exe"
                 .Arguments = addQuotes(SrcFullPath)
                 .WindowStyle = ProcessWindowStyle.Hidden
                 .UseShellExecute = False
@@ -541,10 +541,11 @@ Partial Class MainFrm
         For i As Byte = 0 To postDeleteFiles.Count - 1
             If postDeleteFilesChecked(i) = True Then
                 ' Patterns match only the top level of dirName. Matching files are deleted
-                ' permanently, not sent to the recycle bin.
+                ' permanently, not sent to the recycle bin. FileIO.FileSystem is called itself, as
+                ' Mono's My.Computer.FileSystem.DeleteFile with these options seeks a folder.
                 Dim filesToDelete() As String = Directory.GetFiles(dirName, postDeleteFiles(i), SearchOption.TopDirectoryOnly)
                 For j As Integer = 0 To filesToDelete.GetUpperBound(0)
-                    My.Computer.FileSystem.DeleteFile(filesToDelete(j), Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
+                    FileIO.FileSystem.DeleteFile(filesToDelete(j), Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
                 Next
             End If
         Next

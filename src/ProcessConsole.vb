@@ -105,7 +105,8 @@ Public Module ConsoleData
             Try
                 ' Names match exactly and case-sensitively, without ".exe", and any other process
                 ' gets no handlers. The process must already be running, or ProcessName throws and
-                ' the error is logged.
+                ' the error is logged. Comskip is known by the file it was started from, in any case,
+                ' as Mono names a managed stand-in's process after mono itself.
                 If iProcess.ProcessName = "ffmpeg" Then
                     AddHandler iProcess.ErrorDataReceived, AddressOf ffmpegOutputHandler
                     AddHandler iProcess.Exited, AddressOf stopffmpeg
@@ -113,7 +114,7 @@ Public Module ConsoleData
                     ' ffmpeg writes its progress to stderr, and StandardError must be redirected
                     ' for this call.
                     iProcess.BeginErrorReadLine()
-                ElseIf iProcess.ProcessName = "comskip" Then
+                ElseIf Path.GetFileNameWithoutExtension(iProcess.StartInfo.FileName).ToLower = "comskip" Then
                     AddHandler iProcess.Exited, AddressOf stopComskip
                     AddHandler logFSW.Changed, AddressOf ComskipOutputHandler
                     iProcess.EnableRaisingEvents = True

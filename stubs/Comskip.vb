@@ -1,0 +1,13 @@
+' Stand-in for Engines/Comskip.exe, the commercial detector: hands the scan on to Debian's comskip
+' with the Comskip.ini that lies beside it (Engines/Comskip.ini). comskip then writes the .txt ad
+' list, the Cuttermaran .cpf and the .log beside the source clip, where the program picks them up.
+Module Comskip
+    Function Main(ByVal args() As String) As Integer
+        Dim ini As String = Path.Combine(Path.GetDirectoryName(Reflection.Assembly.GetEntryAssembly().Location), "Comskip.ini")
+        Dim quoted = args.Select(Function(a) """" & a & """")
+        Using scan As Process = Process.Start(New ProcessStartInfo("comskip", "--ini=""" & ini & """ " & String.Join(" ", quoted)) With {.UseShellExecute = False})
+            scan.WaitForExit()
+            Return scan.ExitCode
+        End Using
+    End Function
+End Module

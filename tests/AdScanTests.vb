@@ -1,0 +1,111 @@
+Imports System.Reflection
+Imports KissDejaVu.Mods
+
+Public Class AdScanTests
+    Private Const Hidden As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+    Private Shared ReadOnly Root As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", ".."))
+
+    Private Shared Function Run(ByVal frm As KissDejaVu.MainFrm, ByVal name As String, ParamArray args() As Object) As Object
+        Return GetType(KissDejaVu.MainFrm).GetMethod(name, Hidden).Invoke(frm, args)
+    End Function
+
+    Private Shared Function Field(ByVal frm As KissDejaVu.MainFrm, ByVal name As String) As FieldInfo
+        Return GetType(KissDejaVu.MainFrm).GetField(name, Hidden)
+    End Function
+
+    ''' <summary>While the "..." dialog is open, sets one type's tick and presses OK, as a user would.</summary>
+    Private Shared Sub TickInDialog(ByVal index As Integer, ByVal state As Boolean)
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               Dim f = Application.OpenForms.OfType(Of KissDejaVu.frmFiles)().FirstOrDefault()
+                               If f Is Nothing Then Return
+                               t.Stop()
+                               f.chkLstBx.SetItemChecked(index, state)
+                               f.cmdOk.PerformClick()
+                           End Sub
+        t.Start()
+    End Sub
+
+    <Fact>
+    Public Sub ExtraFileChoiceIsStoredInTheSettingAndApplied()
+        OnUi(Sub()
+                 Dim frm = MainWindow()
+                 Dim before As String = KissDejaVu.My.Settings.DeleteFileTypes
+                 Try
+                     TickInDialog(1, True)
+                     Run(frm, "ShowFiletypes", frm.btnShowFileTypes, EventArgs.Empty)
+                     Assert.Contains("Type1:=*.txt±Desc1:=Comskip ad list±Checked1:=True±", KissDejaVu.My.Settings.DeleteFileTypes)
+                     Dim dir As String = Directory.CreateDirectory(Path.Combine(Folder, "extra")).FullName
+                     For Each f In {"c.txt", "c.log", "c.cpf"}
+                         File.WriteAllText(Path.Combine(dir, f), "")
+                     Next
+                     Run(frm, "DeleteLogFiles", dir)
+                     Assert.Equal({"c.cpf"}, Directory.GetFiles(dir).Select(AddressOf Path.GetFileName))
+                 Finally
+                     TickInDialog(1, False)
+                     Run(frm, "ShowFiletypes", frm.btnShowFileTypes, EventArgs.Empty)
+                 End Try
+                 Assert.Equal(before, KissDejaVu.My.Settings.DeleteFileTypes)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ScanMovesComskipOutputsAndRewritesTheCutList()
+        Dim src As String = Directory.CreateDirectory(Path.Combine(Folder, "scan")).FullName
+        Dim out As String = Directory.CreateDirectory(Path.Combine(src, "out")).FullName
+        Dim clip As String = Path.Combine(src, "rec.mpg")
+        ' Twenty seconds of picture and tone, two of black and silence, twenty more.
+        Process.Start(New ProcessStartInfo("ffmpeg", "-v error -y -f lavfi -i testsrc=s=352x240:d=20 -f lavfi -i sine=d=20 " &
+            "-f lavfi -i color=black:s=352x240:d=2 -f lavfi -i anullsrc=r=44100:cl=mono:d=2 -f lavfi -i testsrc=s=352x240:d=20 " &
+            "-f lavfi -i sine=d=20 -filter_complex concat=n=3:v=1:a=1 -c:v mpeg2video -c:a mp2 -f dvd " & clip) With {.UseShellExecute = False}).WaitForExit()
+        File.Copy(Path.Combine(Root, "stubs", "bin", "Debug", "Stubs.exe"), Path.Combine(Folder, "Engines", "Comskip.exe"), True)
+        File.Copy(Path.Combine(Root, "stubs", "Comskip.ini"), Path.Combine(Folder, "Engines", "Comskip.ini"), True)
+        OnUi(Sub()
+                 Dim frm = MainWindow()
+                 If Field(frm, "frmConsole").GetValue(frm) Is Nothing Then Run(frm, "ConsoleSetup")
+                 Field(frm, "MovieOutputDir").SetValue(frm, out)
+                 Run(frm, "runComSkip", clip, "ac3")
+                 Run(frm, "preProcessClear", "")
+             End Sub)
+        Assert.True(File.Exists(Path.Combine(out, "rec.txt")))
+        Assert.False(File.Exists(Path.Combine(src, "rec.cpf")))
+        Dim cutList As String = File.ReadAllText(Path.Combine(out, "rec.cpf"))
+        Assert.Contains("FileName=""rec.ac3""", cutList)
+        Assert.Contains("<CurrentFiles refVideoFiles=""0"">" & vbCrLf & "<currentAudioFiles refAudioFiles=""1"" />", cutList)
+        ' The console moves the log when comskip's exit is signalled.
+        For i As Integer = 1 To 50
+            If File.Exists(Path.Combine(out, "rec.log")) Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Assert.True(File.Exists(Path.Combine(out, "rec.log")))
+    End Sub
+
+    <Fact>
+    Public Sub ScriptRowIsWrittenFromATemplate()
+        Dim src As String = Directory.CreateDirectory(Path.Combine(Folder, "avs")).FullName
+        File.WriteAllText(Path.Combine(src, "kdv-avs.mpg"), "")
+        Directory.CreateDirectory(Path.Combine(Folder, "Scripts"))
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Scripts", "Plain.avs"), Path.Combine(Folder, "Scripts", "Plain.avs"), True)
+        OnUi(Sub()
+                 Dim frm = MainWindow()
+                 Dim keepDar As Boolean = frm.chkKeepDAR.Checked
+                 Dim grid = CType(Field(frm, "DG1").GetValue(frm), DataGridView)
+                 Run(frm, "FillList", src)
+                 CType(Field(frm, "lstFileNames").GetValue(frm), ListView).Items(0).Selected = True
+                 Run(frm, "addToScript_DropDownOpening", frm.mnuAddToScript, EventArgs.Empty)
+                 Dim template = frm.mnuAddToScript.DropDownItems(0)
+                 Assert.Equal("Plain.avs", template.Text)
+                 frm.chkKeepDAR.Checked = False
+                 Try
+                     Run(frm, "addToScriptDropDownItems_Click", template, EventArgs.Empty)
+                 Finally
+                     frm.chkKeepDAR.Checked = keepDar
+                 End Try
+                 Dim script As String = Path.Combine(GetAppTempDir(tempDirType.SavedToMySettings), "kdv-avs.avs")
+                 Assert.Contains("DirectShowSource(""" & Path.Combine(src, "kdv-avs.mpg") & """)", File.ReadAllText(script))
+                 Dim row = grid.Rows(grid.Rows.Count - 1)
+                 Assert.Equal(script, row.Cells("FullPath").Value)
+                 grid.Rows.Remove(row)
+             End Sub)
+    End Sub
+End Class
