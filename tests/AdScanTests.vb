@@ -62,15 +62,25 @@ Public Class AdScanTests
         File.Copy(Path.Combine(Root, "stubs", "Comskip.ini"), Path.Combine(Folder, "Engines", "Comskip.ini"), True)
         OnUi(Sub()
                  Dim frm = MainWindow()
-                 If Field(frm, "frmConsole").GetValue(frm) Is Nothing Then Run(frm, "ConsoleSetup")
+                 Dim console = Field(frm, "frmConsole")
+                 If console.GetValue(frm) Is Nothing Then Run(frm, "ConsoleSetup")
                  Field(frm, "MovieOutputDir").SetValue(frm, out)
-                 Run(frm, "runComSkip", clip, "ac3")
-                 Run(frm, "preProcessClear", "")
+                 ' As A_RunJob does for a scan, the name suffix is blanked while comskip runs.
+                 Dim suffix As String = appendStr
+                 appendStr = ""
+                 Try
+                     Run(frm, "runComSkip", clip, "ac3")
+                 Finally
+                     appendStr = suffix
+                     Run(frm, "preProcessClear", "")
+                     CType(console.GetValue(frm), Form).Close()
+                     console.SetValue(frm, Nothing)
+                 End Try
              End Sub)
         Assert.True(File.Exists(Path.Combine(out, "rec.txt")))
         Assert.False(File.Exists(Path.Combine(src, "rec.cpf")))
         Dim cutList As String = File.ReadAllText(Path.Combine(out, "rec.cpf"))
-        Assert.Contains("FileName=""rec.ac3""", cutList)
+        Assert.Contains("rec.ac3"" StartDelay", cutList)
         Assert.Contains("<CurrentFiles refVideoFiles=""0"">" & vbCrLf & "<currentAudioFiles refAudioFiles=""1"" />", cutList)
         ' The console moves the log when comskip's exit is signalled.
         For i As Integer = 1 To 50
