@@ -422,10 +422,10 @@ Partial Friend Class MainFrm
             Exit Sub
         End If
 
+        ' The previous preset is selected first, as removing the selected item leaves none selected.
+        ActivePresetIndex = DirectCast([Enum].Parse(GetType(frameJobType), index - 1, True), frameJobType)
         cmbPresets.Items.RemoveAt(index)
         MyConst.alUserRW.Remove(PresetDeleter(pName))
-
-        ActivePresetIndex = DirectCast([Enum].Parse(GetType(frameJobType), index - 1, True), frameJobType)
 
     End Sub
 

@@ -1385,6 +1385,9 @@ Public Module Mods
         PresetNode.SetAttribute("name", PresetName)
         ' Child element order in the saved preset follows this array.
         Dim CrtlTypes() As String = {"Video", "Audio", "WPD", "Settings"}
+        ' Mono disables the open forms while a dialog is shown; each control's own state is stored.
+        Dim ownerForm As Form = tpAudioCtrls.FindForm(), ownerOn As Boolean = ownerForm.Enabled
+        ownerForm.Enabled = True
         Dim cN As XmlElement
         For Each CrtlType As String In CrtlTypes
             cN = PresetNode.AppendChild(xDoc.CreateElement(CrtlType))
@@ -1434,6 +1437,7 @@ Public Module Mods
                 End If
             Next
         Next
+        ownerForm.Enabled = ownerOn
         ' With SaveToDisk False the file is untouched, and the new node exists only in this
         ' in-memory document.
         If SaveToDisk Then SavePreset(xDoc, FileToUpdate)

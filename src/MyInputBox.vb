@@ -28,4 +28,12 @@ Public Class MyInputBox
         Me.FormBorderStyle = FormBorderStyle.FixedToolWindow
         Me.ClientSize = New Size(220, 77)
     End Sub
+
+    ''' <summary>
+    ''' Mono validates every child again when the box closes; as on Windows, only the name box while
+    ''' it has the focus (closed with Enter), since it was validated when the focus left it.
+    ''' </summary>
+    Public Overrides Function ValidateChildren() As Boolean
+        Return ActiveControl IsNot txtNewWpdFolder OrElse MyBase.ValidateChildren()
+    End Function
 End Class

@@ -98,7 +98,8 @@ Public Module wpdDevices
     Private ReadOnly Property DeviceFound(ByVal cmbDeviceList As ComboBox) As Boolean
         Get
             Dim cts As Integer = cmbDeviceList.Items.Count
-            If cts >= 1 Then Return True
+            ' Item 0 is the "<Select Device>" placeholder, so a device makes at least two.
+            If cts >= 2 Then Return True
             Return False
         End Get
     End Property

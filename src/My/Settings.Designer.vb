@@ -10,12 +10,27 @@ Namespace My
         Inherits Global.System.Configuration.ApplicationSettingsBase
 
         Private Shared defaultInstance As MySettings = CType(Global.System.Configuration.ApplicationSettingsBase.Synchronized(New MySettings), MySettings)
+        Private Shared addedHandler As Boolean
 
         Public Shared ReadOnly Property [Default]() As MySettings
             Get
+                ' SaveMySettingsOnExit: the settings are saved when the application shuts down.
+                If Not addedHandler Then
+                    addedHandler = True
+                    AddHandler My.Application.Shutdown, AddressOf AutoSaveSettings
+                End If
                 Return defaultInstance
             End Get
         End Property
+
+        Private Shared Sub AutoSaveSettings(ByVal sender As Object, ByVal e As EventArgs)
+            If Not My.Application.SaveMySettingsOnExit Then Return
+            ' Each value is set again, since Mono saves a value that was only read as empty.
+            For Each v As Global.System.Configuration.SettingsPropertyValue In defaultInstance.PropertyValues
+                v.PropertyValue = v.PropertyValue
+            Next
+            defaultInstance.Save()
+        End Sub
 
         <Global.System.Configuration.UserScopedSettingAttribute(), _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
