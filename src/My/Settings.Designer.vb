@@ -10,27 +10,31 @@ Namespace My
         Inherits Global.System.Configuration.ApplicationSettingsBase
 
         Private Shared defaultInstance As MySettings = CType(Global.System.Configuration.ApplicationSettingsBase.Synchronized(New MySettings), MySettings)
+
         Private Shared addedHandler As Boolean
+
+        Private Shared addedHandlerLockObject As New Object
+
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)> _
+        Private Shared Sub AutoSaveSettings(ByVal sender As Global.System.Object, ByVal e As Global.System.EventArgs)
+            If My.Application.SaveMySettingsOnExit Then
+                My.Settings.Save()
+            End If
+        End Sub
 
         Public Shared ReadOnly Property [Default]() As MySettings
             Get
-                ' SaveMySettingsOnExit: the settings are saved when the application shuts down.
                 If Not addedHandler Then
-                    addedHandler = True
-                    AddHandler My.Application.Shutdown, AddressOf AutoSaveSettings
+                    SyncLock addedHandlerLockObject
+                        If Not addedHandler Then
+                            AddHandler My.Application.Shutdown, AddressOf AutoSaveSettings
+                            addedHandler = True
+                        End If
+                    End SyncLock
                 End If
                 Return defaultInstance
             End Get
         End Property
-
-        Private Shared Sub AutoSaveSettings(ByVal sender As Object, ByVal e As EventArgs)
-            If Not My.Application.SaveMySettingsOnExit Then Return
-            ' Each value is set again, since Mono saves a value that was only read as empty.
-            For Each v As Global.System.Configuration.SettingsPropertyValue In defaultInstance.PropertyValues
-                v.PropertyValue = v.PropertyValue
-            Next
-            defaultInstance.Save()
-        End Sub
 
         <Global.System.Configuration.UserScopedSettingAttribute(), _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
