@@ -9,7 +9,9 @@ dotnet build src/KissDejaVu.vbproj -nologo -v q
 dotnet build stubs/Stubs.vbproj -nologo -v q
 mkdir -p run/Engines run/bin "${WMDMCMD_DEVICE:-run/Device}"
 cp -r src/bin/Debug/. run/
-for tool in ffmpeg Comskip WMDMCMD; do install -m 755 stubs/bin/Debug/Stubs.exe "run/Engines/$tool.exe"; done
+for tool in ffmpeg Comskip WMDMCMD; do cp stubs/bin/Debug/Stubs.exe "run/Engines/$tool.exe"; done
+# Mono starts a program named by a relative path only when it is marked executable.
+chmod +x run/Engines/*.exe
 cd run
 if [ -z "$DISPLAY" ]; then exec xvfb-run -a -s "-screen 0 1280x1024x24" mono KissDejaVu.exe "$@"; fi
 exec mono KissDejaVu.exe "$@"

@@ -1,0 +1,114 @@
+Imports System.Reflection
+
+Public Class PresetDeviceTests
+    Private Shared ReadOnly Root As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", ".."))
+
+    ''' <summary>Hands each modal dialog the program opens to act, until the returned timer is disposed.</summary>
+    Private Shared Function OnDialogs(ByVal act As Action(Of Form)) As Timer
+        Dim seen As New HashSet(Of Form)
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               For Each f In Application.OpenForms.OfType(Of Form)().Where(Function(x) x.Modal AndAlso seen.Add(x)).ToList()
+                                   act(f)
+                               Next
+                           End Sub
+        t.Start()
+        Return t
+    End Function
+
+    ''' <summary>Raises a control's event as the user's key or choice would.</summary>
+    Private Shared Sub Raise(ByVal ctl As Control, ByVal onEvent As String, ByVal e As EventArgs)
+        ctl.GetType().GetMethod(onEvent, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, {e})
+    End Sub
+
+    <Fact>
+    Public Sub NewPresetIsSavedAndSetsTheSameControlsWhenChosen()
+        OnUi(Sub()
+                 Dim frm = MainWindow()
+                 frm.tabCtrlSettings.SelectedTab = frm.tpVideoA
+                 frm.cmbPresets.SelectedItem = "MPEG-4"
+                 frm.txtCustWidth.Text = "320"
+                 frm.chkTwoPass.Checked = True
+                 Using OnDialogs(Sub(dlg)
+                                     Dim np = DirectCast(dlg, KissDejaVu.frmNewPreset)
+                                     np.txtPresetName.Text = "Test MP4"
+                                     np.cmbVideoFormat.SelectedItem = "avi"
+                                     np.btnSavePreset.PerformClick()
+                                 End Sub)
+                     frm.btnAddPreset.PerformClick()
+                 End Using
+                 Assert.Equal("Test MP4", frm.cmbPresets.SelectedItem)
+                 frm.cmbPresets.SelectedItem = "MPEG-4"
+                 Assert.Equal({"640", "mp4"}, {frm.txtCustWidth.Text, frm.txtVideoFmt.Text})
+                 frm.cmbPresets.SelectedItem = "Test MP4"
+                 Assert.Equal({"320", "avi"}, {frm.txtCustWidth.Text, frm.txtVideoFmt.Text})
+                 Assert.True(frm.chkTwoPass.Checked AndAlso frm.chkTwoPass.Enabled)
+                 frm.cmbPresets.SelectedItem = "NTSC Wide"
+                 frm.cmbPresets.Items.Remove(KissDejaVu.Mods.PresetDeleter("Test MP4"))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DeleteRefusesABuiltInPresetAndRemovesAUserOne()
+        OnUi(Sub()
+                 Dim frm = MainWindow()
+                 Dim asked As New List(Of String)
+                 Using OnDialogs(Sub(dlg)
+                                     asked.Add(dlg.Text)
+                                     dlg.DialogResult = DialogResult.Yes
+                                 End Sub)
+                     frm.cmbPresets.SelectedItem = "MPEG-2"
+                     Raise(frm.cmbPresets, "OnKeyDown", New KeyEventArgs(Keys.Delete))
+                     Assert.Empty(asked)
+                     KissDejaVu.Mods.UpdatePresetNode("Gone", frm.tpAudio, New TabPage, New Panel, {}, True)
+                     frm.cmbPresets.Items.Add("Gone")
+                     frm.cmbPresets.SelectedItem = "Gone"
+                     Raise(frm.cmbPresets, "OnKeyDown", New KeyEventArgs(Keys.Delete))
+                 End Using
+                 Assert.Equal({"Delete Preset"}, asked)
+                 Assert.Equal({18, 17}, {frm.cmbPresets.Items.Count, frm.cmbPresets.SelectedIndex})
+                 Assert.DoesNotContain("Gone", File.ReadAllText(Path.Combine(Folder, "UserPresets.kps")))
+                 frm.cmbPresets.SelectedItem = "NTSC Wide"
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DevicesFoldersAndANewFolderComeFromTheDeviceTool()
+        Dim device As String = Directory.CreateDirectory(Path.Combine(Folder, "Phone", "Music")).Parent.FullName
+        Environment.SetEnvironmentVariable("WMDMCMD_DEVICE", device)
+        OnUi(Sub()
+                 Dim frm = MainWindow()
+                 File.Copy(Path.Combine(Root, "stubs", "bin", "Debug", "Stubs.exe"), Path.Combine(Folder, "Engines", "WMDMCMD.exe"), True)
+                 frm.cmbPresets.SelectedItem = "MPEG-4"
+                 frm.tabCtrlSettings.SelectedTab = frm.tpDevices
+                 frm.chkSendToWpd.Checked = True
+                 frm.rbMtp.Checked = True
+                 frm.btnMtpSetup.PerformClick()
+                 Assert.Equal({"<Select Device>", "1: Phone"}, frm.cmbDeviceList.Items.Cast(Of String)())
+                 frm.cmbDeviceList.SelectedIndex = 1
+                 Raise(frm.cmbDeviceList, "OnSelectionChangeCommitted", EventArgs.Empty)
+                 Assert.Equal({"Music"}, frm.cmbDevDir.Items.Cast(Of String)())
+                 Using OnDialogs(Sub(dlg)
+                                     Dim box = DirectCast(dlg, KissDejaVu.MyInputBox)
+                                     box.txtNewWpdFolder.Text = "Videos"
+                                     box.cmdOk.PerformClick()
+                                 End Sub)
+                     frm.btnNewMtpFolder.PerformClick()
+                 End Using
+                 Assert.True(Directory.Exists(Path.Combine(device, "Videos")))
+                 Assert.Equal("Videos", frm.cmbDevDir.SelectedItem)
+                 ' No device: the list keeps only its placeholder, and the user is told.
+                 Environment.SetEnvironmentVariable("WMDMCMD_DEVICE", Path.Combine(Folder, "NoPhone"))
+                 Dim told As New List(Of String)
+                 Using OnDialogs(Sub(dlg)
+                                     told.Add(dlg.Text)
+                                     dlg.Close()
+                                 End Sub)
+                     frm.btnMtpSetup.PerformClick()
+                 End Using
+                 Assert.Equal({"Error"}, told)
+                 frm.tabCtrlSettings.SelectedTab = frm.tpVideoA
+                 frm.cmbPresets.SelectedItem = "NTSC Wide"
+             End Sub)
+    End Sub
+End Class
