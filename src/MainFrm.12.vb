@@ -569,7 +569,14 @@ Partial Friend Class MainFrm
             ' Only an MTP transfer passes a process id. The drive copy passes -1 and gets no
             ' tracer or timer.
             If PID >= 1 Then
-                ptrace = New processTracer(PID, New FileInfo(filename).Length)
+                Try
+                    ptrace = New processTracer(PID, New FileInfo(filename).Length)
+                Catch ex As Exception
+                    ' WMI is a Windows host (Mono throws NotImplementedException): the copy goes on
+                    ' without progress.
+                    ErrorLogger(ex)
+                    Return
+                End Try
 
                 wpdInsertTimer = New Timers.Timer(1000)
                 ' With Me as synchronizing object, Elapsed is raised on the UI thread, so
