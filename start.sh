@@ -7,7 +7,7 @@ cd "$(dirname "$0")"
 ROOT=$PWD
 dotnet build src/KissDejaVu.vbproj -nologo -v q
 dotnet build stubs/Stubs.vbproj -nologo -v q
-mkdir -p run/Engines run/bin
+mkdir -p run/Engines run/bin "${WMDMCMD_DEVICE:-run/Device}"
 cp -r src/bin/Debug/. run/
 sed -i '/<configuration>/r stubs/local.config' run/KissDejaVu.exe.config
 for tool in ffmpeg Comskip WMDMCMD; do cp stubs/bin/Debug/Stubs.exe "run/Engines/$tool.exe"; done

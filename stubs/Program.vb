@@ -10,6 +10,7 @@ Module Program
         End If
         Select Case tool
             Case "ffmpeg" : Return Ffmpeg.Main(args)
+            Case "wmdmcmd" : Return Wmdmcmd.Main(args)
             Case Else
                 Console.Error.WriteLine("Stubs: unknown tool " & tool)
                 Return 2
