@@ -136,8 +136,6 @@ Public Class RemoteTests
                  Dim frm = MainWindow()
                  Dim list = frm.grpBox1.Controls.OfType(Of MyListView)().Single()
                  Dim link As String = Served & "old.avi"
-                 ' Hidden, as Mono repaints an item of this owner-drawn list without end under DoEvents.
-                 list.Hide()
                  frm.cmbSrcPath.Text = link
                  frm.btnRefresh.PerformClick()
                  PumpUntil(Function() list.Items.Count > 0 AndAlso frm.cmbSrcPath.Enabled)
@@ -147,7 +145,6 @@ Public Class RemoteTests
                  Dim rows = RowsAddedBy(frm, AddressOf frm.cmdAdd.PerformClick)
                  Assert.Equal(Served & "dir/clip.avi", rows.Single()(0))
                  list.Items.Clear()
-                 list.Show()
                  frm.cmbSrcPath.Items.Remove(link)
              End Sub)
     End Sub
