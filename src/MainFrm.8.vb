@@ -240,6 +240,14 @@ Partial Friend Class MainFrm
         Dim myThemeSelector As ToolStripComboBox = CType(sender, ToolStripComboBox)
         If IsNothing(myThemeSelector.Tag) Then
             Dim myTheme As New Theme
+            For Each myTheme In myTheme.Themes
+                If myTheme.Name = myThemeSelector.Text Then Exit For
+            Next
+            For Each frm As Form In My.Application.OpenForms
+                frm.BackColor = myTheme.BackGroundColor
+                frm.ForeColor = myTheme.ForeGroundColor
+            Next
+            My.Settings.sActiveTheme = myTheme.Name
         ElseIf myThemeSelector.Tag Is "CancelEvent" Then
             Exit Sub
         End If

@@ -697,7 +697,6 @@ Partial Class MainFrm
         Me.ts_miTheme.Name = "ts_miTheme"
         Me.ts_miTheme.Size = New System.Drawing.Size(166, 22)
         Me.ts_miTheme.Text = "Theme"
-        Me.ts_miTheme.Visible = False
         '
         'tsmi_Define
         '

@@ -594,7 +594,8 @@ Public Module Mods
         Try
             ' Only Win32Exception is handled here; other exceptions reach the caller. Nothing
             ' comes back after a handled failure and also when Process.Start starts no new
-            ' process.
+            ' process. Mono opens nothing through the shell itself: there the desktop's xdg-open does.
+            If Environment.OSVersion.Platform = PlatformID.Unix Then Return Process.Start("xdg-open", addQuotes(filename))
             Dim p As Process = System.Diagnostics.Process.Start(filename)
             Return p
         Catch ex As System.ComponentModel.Win32Exception

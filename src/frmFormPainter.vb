@@ -95,21 +95,15 @@ Public Class frmFormPainter
             ' for a 168-pixel list.
             Dim rct As New Rectangle(e.Bounds.X + 2, e.Bounds.Y + 2, CInt(e.Bounds.Width / 7), e.Bounds.Height - 4)
             With e.Graphics
-                Try
-                    .FillRectangle(brsh, rct)
-                    .DrawRectangle(Pens.Black, rct)
-                    ' Selected items sit on the highlight colour, so their label is drawn in
-                    ' white.
-                    If (e.State And DrawItemState.Selected) = DrawItemState.Selected Then
-                        .DrawString(sLabel, cBo.Font, Brushes.White, rct.Right + 2, CSng(e.Bounds.Top))
-                    Else
-                        .DrawString(sLabel, cBo.Font, Brushes.Black, rct.Right + 2, CSng(e.Bounds.Top))
-                    End If
-                Finally
-                    If e.Graphics IsNot Nothing Then
-                        .Dispose()
-                    End If
-                End Try
+                .FillRectangle(brsh, rct)
+                .DrawRectangle(Pens.Black, rct)
+                ' Selected items sit on the highlight colour, so their label is drawn in
+                ' white.
+                If (e.State And DrawItemState.Selected) = DrawItemState.Selected Then
+                    .DrawString(sLabel, cBo.Font, Brushes.White, rct.Right + 2, CSng(e.Bounds.Top))
+                Else
+                    .DrawString(sLabel, cBo.Font, Brushes.Black, rct.Right + 2, CSng(e.Bounds.Top))
+                End If
             End With
         End Using
 
