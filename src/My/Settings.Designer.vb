@@ -122,7 +122,7 @@ Namespace My
 
         <Global.System.Configuration.UserScopedSettingAttribute(), _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
-         Global.System.Configuration.DefaultSettingValueAttribute("notepad.exe")> _
+         Global.System.Configuration.DefaultSettingValueAttribute("xdg-open")> _
         Public Property sScriptEditor() As String
             Get
                 Return CType(Me("sScriptEditor"), String)

@@ -1,0 +1,98 @@
+Imports KissDejaVu
+Imports KissDejaVu.Mods
+
+Public Class OptionsTests
+    <Fact>
+    Public Sub TempFolderChoiceIsKeptUsedAndCleared()
+        OnUi(Sub()
+                 Dim chosen As String = Directory.CreateDirectory(Path.Combine(Folder, "chosen temp")).FullName
+                 Try
+                     Dim win As New TempFilesWindow
+                     win.Show()
+                     win.rbUserDefinedTemp.Checked = True
+                     win.txtTempPath.Text = chosen
+                     win.btnOk.PerformClick()
+                     Assert.False(KissDejaVu.My.MySettings.Default.schkSystemTmp)
+                     Dim used As String = GetAppTempDir(tempDirType.SavedToMySettings)
+                     Assert.Equal(Path.Combine(chosen, "ktmp1"), used)
+                     Directory.CreateDirectory(Path.Combine(used, "job"))
+                     File.WriteAllText(Path.Combine(used, "clip"), "")
+                     win = New TempFilesWindow
+                     win.Show()
+                     Assert.Equal(used, win.txtTempPath.Text)
+                     win.btnClear.PerformClick()
+                     win.Close()
+                     Assert.Empty(Directory.GetFileSystemEntries(used))
+                 Finally
+                     KissDejaVu.My.MySettings.Default.sDefaultTempPath = ""
+                     KissDejaVu.My.MySettings.Default.schkSystemTmp = True
+                 End Try
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ChosenThemeIsAppliedAndKept()
+        OnUi(Sub()
+                 Dim frm = MainWindow()
+                 Dim themes = CType(frm.ts_miTheme.DropDownItems("tsmi_ThemesComboBox"), ToolStripComboBox)
+                 themes.SelectedItem = "Desert"
+                 Assert.Equal(Color.BurlyWood, frm.BackColor)
+                 Assert.Equal(Color.Black, frm.ForeColor)
+                 Assert.Equal("Desert", KissDejaVu.My.MySettings.Default.sActiveTheme)
+                 Assert.Equal(Color.BurlyWood, KissDejaVu.My.MySettings.Default.sBackColor)
+                 themes.SelectedItem = "None"
+                 Assert.Equal(SystemColors.Control, frm.BackColor)
+                 Assert.Equal("None", KissDejaVu.My.MySettings.Default.sActiveTheme)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ViewConfigListsTheEngineFilesOrTellsTheFolderIsMissing()
+        OnUi(Sub()
+                 Dim dir As String = Directory.CreateDirectory(Path.Combine(Folder, "config", "Engines")).Parent.FullName
+                 For Each f In {"ffmpeg.exe", "pthreadGC2.dll", "Comskip.ini", "notes.txt"}
+                     File.WriteAllText(Path.Combine(dir, "Engines", f), "")
+                 Next
+                 Try
+                     Directory.SetCurrentDirectory(dir)
+                     Dim listed As String() = ShowFiles.RequiredFilesStatus().Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
+                     Assert.Equal({"ffmpeg.exe", "pthreadGC2.dll", "Comskip.ini"}, listed.Select(Function(l) l.Split(vbTab(0))(0)))
+                     Assert.Equal("ffmpeg.exe" & vbTab & "True" & vbTab & Path.Combine(dir, "Engines", "ffmpeg.exe"), listed(0))
+                     Directory.SetCurrentDirectory(Path.Combine(dir, "Engines"))
+                     Assert.StartsWith("One or more of the required files were not found", ShowFiles.RequiredFilesStatus())
+                 Finally
+                     Directory.SetCurrentDirectory(Folder)
+                 End Try
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub InstallWritesBothShortcutsAndUninstallRemovesThemAndTheUserData()
+        Dim install As String = Directory.CreateDirectory(Path.Combine(Folder, "installed")).FullName
+        Dim data As String = Directory.CreateDirectory(Path.Combine(Folder, "data")).FullName
+        File.WriteAllText(Path.Combine(data, "jobs.kdp"), "")
+        File.WriteAllText(Path.Combine(data, "keep.txt"), "")
+        RunProgram("/Install installed ""/x {0F0F0F0F-1111-2222-3333-444444444444}""").WaitForExit()
+        Assert.Equal("[InternetShortcut]" & vbCrLf & "URL=" & KissDejaVu.My.Resources.HomePage,
+                     File.ReadAllText(Path.Combine(install, "Visit The Website.url")))
+        Dim link As Byte() = File.ReadAllBytes(Path.Combine(install, "Uninstall.lnk"))
+        Assert.Equal(&H4C, link(0))
+        Assert.Contains(BitConverter.ToString(Text.Encoding.Unicode.GetBytes("/x {0F0F0F0F-1111-2222-3333-444444444444}")), BitConverter.ToString(link))
+
+        Dim uninstall As Process = RunProgram("/Uninstall installed data")
+        Process.Start("xdotool", "search --sync --name ""KissDejaVu Uninstall""").WaitForExit()
+        Threading.Thread.Sleep(1000)
+        Process.Start("xdotool", "key Return").WaitForExit()
+        uninstall.WaitForExit()
+        Assert.False(Directory.Exists(install))
+        Assert.Equal({Path.Combine(data, "keep.txt")}, Directory.GetFiles(data))
+    End Sub
+
+    ''' <summary>Starts the program as the installer does, in the tests' folder, with its own home.</summary>
+    Private Function RunProgram(ByVal args As String) As Process
+        Dim start As New ProcessStartInfo("mono", """" & GetType(MainFrm).Assembly.Location & """ " & args) With {
+            .UseShellExecute = False, .WorkingDirectory = Folder}
+        start.EnvironmentVariables("HOME") = Folder
+        Return Process.Start(start)
+    End Function
+End Class
