@@ -10,6 +10,7 @@ Module Program
         End If
         Select Case tool
             Case "xdg-open" : Return XdgOpen.Main(args)
+            Case "ffmpeg" : Return Ffmpeg.Main(args)
             Case Else
                 Console.Error.WriteLine("Stubs: unknown tool " & tool)
                 Return 2
