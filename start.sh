@@ -9,6 +9,8 @@ dotnet build src/KissDejaVu.vbproj -nologo -v q
 dotnet build stubs/Stubs.vbproj -nologo -v q
 mkdir -p run/Engines run/bin "${WMDMCMD_DEVICE:-run/Device}"
 cp -r src/bin/Debug/. run/
+cp stubs/bin/Debug/Stubs.exe stubs/xdg-open run/bin/
+export PATH="$ROOT/run/bin:$PATH"
 sed -i '/<configuration>/r stubs/local.config' run/KissDejaVu.exe.config
 for tool in ffmpeg Comskip WMDMCMD; do cp stubs/bin/Debug/Stubs.exe "run/Engines/$tool.exe"; done
 # Mono starts a program named by a relative path only when it is marked executable.

@@ -9,6 +9,7 @@ Module Program
             args = args.Skip(1).ToArray()
         End If
         Select Case tool
+            Case "xdg-open" : Return XdgOpen.Main(args)
             Case "ffmpeg" : Return Ffmpeg.Main(args)
             Case "wmdmcmd" : Return Wmdmcmd.Main(args)
             Case Else
