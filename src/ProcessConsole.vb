@@ -104,10 +104,9 @@ Public Module ConsoleData
         Sub ProcessScanner()
             Try
                 ' Names match exactly and case-sensitively, without ".exe", and any other process
-                ' gets no handlers. The process must already be running, or ProcessName throws and
-                ' the error is logged. Comskip is known by the file it was started from, in any case,
-                ' as Mono names a managed stand-in's process after mono itself.
-                If iProcess.ProcessName = "ffmpeg" Then
+                ' gets no handlers. The name is that of the started file, as Mono names a managed
+                ' engine after its runtime. Comskip's name is matched in any case.
+                If Path.GetFileNameWithoutExtension(iProcess.StartInfo.FileName) = "ffmpeg" Then
                     AddHandler iProcess.ErrorDataReceived, AddressOf ffmpegOutputHandler
                     AddHandler iProcess.Exited, AddressOf stopffmpeg
                     iProcess.EnableRaisingEvents = True

@@ -10,6 +10,9 @@ Module Program
         End If
         Select Case tool
             Case "comskip" : Return Comskip.Main(args)
+            Case "xdg-open" : Return XdgOpen.Main(args)
+            Case "ffmpeg" : Return Ffmpeg.Main(args)
+            Case "wmdmcmd" : Return Wmdmcmd.Main(args)
             Case Else
                 Console.Error.WriteLine("Stubs: unknown tool " & tool)
                 Return 2
