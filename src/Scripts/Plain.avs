@@ -1,3 +1,3 @@
-# Plain AviSynth template for "Add to Encode List as script": %SourceFile% becomes the quoted
-# full path of the source clip.
+# Plain AviSynth template for "Add to Encode List as script": the program writes the source
+# clip's quoted full path in place of the marker on the line below.
 DirectShowSource(%SourceFile%)
