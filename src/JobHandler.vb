@@ -82,7 +82,10 @@ Public Class JobHandler
         ' Indexes 4 and 1 are Filename and FullPath when the grid columns follow the dgColumns
         ' order.
         Dim ToolTxt As String = MyConst.ToolTxtTpName + colDataasString(4).ToString + vbCrLf + MyConst.ToolTxtTpSrc + colDataasString(1).ToString
-        MyDataGrid.Rows(MyDataGrid.Rows.Add(colDataasString.ToArray)).Cells("Filename").ToolTipText = ToolTxt
+        ' Filled before it is added, as MainFrm.ItemsAdder does, for the RowsAdded handler.
+        Dim newRow As DataGridViewRow = CType(MyDataGrid.RowTemplate.Clone, DataGridViewRow)
+        newRow.CreateCells(MyDataGrid, colDataasString.ToArray)
+        MyDataGrid.Rows(MyDataGrid.Rows.Add(newRow)).Cells("Filename").ToolTipText = ToolTxt
       End If
     Loop
     objSr.Close()

@@ -18,17 +18,22 @@ Public Class KissProject
             prjName = "Project" & projectNumber
         Else
             prjName = System.IO.Path.GetFileNameWithoutExtension(projectFile)
+            ' The rows are loaded before the grid is placed, as Mods.DG1_RowAdded allows: they get
+            ' the cell locks of rows the user adds, and MainFrm's grid handlers, which read the
+            ' preset list, see them only once the grid is shown (a .kdp named at the start is
+            ' loaded before the presets are).
+            AddHandler grid.RowsAdded, AddressOf Mods.DG1_RowAdded
+            Dim jobs As New JobHandler(projectFile, grid)
+            jobs.WriteFileOrMemoryToGrid()
+            RemoveHandler grid.RowsAdded, AddressOf Mods.DG1_RowAdded
         End If
+        ' The name is also the project's output folder, so no two projects share one.
+        prjName = Mods.getNewName(prjName, Nothing, My.Forms.MainFrm.tsmiProjects.DropDownItems)
         Dim prjItem As New ToolStripMenuItem(prjName)
         prjItem.Tag = grid
         AddHandler prjItem.Click, AddressOf Mods.projectItemClicked
         My.Forms.MainFrm.tsmiProjects.DropDownItems.Add(prjItem)
-        ' Placing the grid in grpOutput makes it MainFrm's DG1 with its handlers attached, so the
-        ' loaded rows get the same set-up as rows the user adds.
+        ' Placing the grid in grpOutput makes it MainFrm's DG1 with its handlers attached.
         Mods.projectItemClicked(prjItem, Nothing)
-        If projectFile <> "" Then
-            Dim jobs As New JobHandler(projectFile, grid)
-            jobs.WriteFileOrMemoryToGrid()
-        End If
     End Sub
 End Class

@@ -17,6 +17,8 @@ Partial Friend Class MainFrm
         Dim winEdit As Form = CType(cmdOk.Parent, Form)
 
         For Each anyRow As DataGridViewRow In DG1.SelectedRows
+            ' A cell that its row's job type locks keeps its value, as it does when clicked.
+            If anyRow.Cells(colName).Tag Is "CancelEvent" Then Continue For
 
             Select Case colName
 
@@ -74,16 +76,15 @@ Partial Friend Class MainFrm
                         Case frameJobType.D_PAL_Full, frameJobType.C_PAL_Wide, frameJobType.B_NTSC_Full, frameJobType.A_NTSC_Wide
                             'Do nothing, these should not be able to be changed manually
 
-                        Case frameJobType.E_MPEG2, frameJobType.J_FLV, frameJobType.K_YouTubeSD_Up, frameJobType.L_YouTubeHD_Up, frameJobType.M_YouTubeRaw_Up, frameJobType.N_GIF
+                        Case frameJobType.E_MPEG2, frameJobType.F_MPEG4, frameJobType.G_SamsungSVI, frameJobType.H_iPod, frameJobType.I_PSP, frameJobType.J_FLV, frameJobType.K_YouTubeSD_Up, frameJobType.L_YouTubeHD_Up, frameJobType.M_YouTubeRaw_Up, frameJobType.N_GIF
                             Dim originalCrop As String = anyRow.Cells("CropPadSize").Value.ToString
                             Dim width As String = CType(winEdit.Controls.Item("widthbox"), TextBox).Text
                             Dim height As String = CType(winEdit.Controls.Item("heightBox"), TextBox).Text
                             Dim res As String = width.Trim & " x " & height.Trim
                             anyRow.Cells(colName).Value = res
-                            ' Replacing originalCrop with itself always yields the new text, so
-                            ' the cell becomes "-s " plus the resolution without spaces: "720 x
-                            ' 576" gives "-s 720x576".
-                            anyRow.Cells("CropPadSize").Value = "-s " & originalCrop.Replace(originalCrop, res.Replace(" ", ""))
+                            ' Only the -s option changes, so the row keeps its crop and pad: "720 x
+                            ' 576" turns "-croptop 8 -s 720x480" into "-croptop 8 -s 720x576".
+                            anyRow.Cells("CropPadSize").Value = System.Text.RegularExpressions.Regex.Replace(originalCrop, "-s\s\d*x\d*\b", "-s " & res.Replace(" ", ""))
                     End Select
 
                 Case "FPS"
@@ -101,6 +102,7 @@ Partial Friend Class MainFrm
                         Case frameJobType.J_FLV, frameJobType.N_GIF
                             anyRow.Cells(colName).Value = CSng(text)
                         Case Else
+                            anyRow.Cells(colName).Value = text
                             Select Case sItem1
                                 Case "PAL"
 
@@ -138,6 +140,8 @@ Partial Friend Class MainFrm
                     Else
                         anyRow.Cells(colName).Value = False
                     End If
+                    ' As on a double-click, one of the three processing steps stays on.
+                    If BinaryToByte(CBool(anyRow.Cells("Demux").Value), CBool(anyRow.Cells("- Ad(s)").Value), CBool(anyRow.Cells("Encode").Value)) <= 0 Then anyRow.Cells(colName).Value = True
 
                 ' This column is never edited here, so the row is skipped.
                 Case " - | +"
@@ -444,7 +448,7 @@ Partial Friend Class MainFrm
             .FileName = ActiveProjectName
             .AddExtension = True
             .DefaultExt = ".kdp"
-            .ShowDialog(Me)
+            If .ShowDialog(Me) <> DialogResult.OK Then Exit Sub
 
             If Not .FileName = "" Then
                 Dim writeJob As New JobHandler(.FileName, DG1)

@@ -174,6 +174,8 @@ Partial Friend Class MainFrm
             ' A control has one parent, so adding tpaVideoB here takes it out of tabCtrlSettings
             ' until it is inserted again below.
             .Controls.Add(tpaVideoB)
+            ' Mono leaves a page hidden when it leaves a tab control, here and on its way back.
+            tpaVideoB.Show()
         End With
         CgfF.Controls.Add(Tbc)
 
@@ -183,6 +185,7 @@ Partial Friend Class MainFrm
 
         ' Index 1 puts the page back in second position.
         tabCtrlSettings.TabPages.Insert(1, tpaVideoB)
+        tabCtrlSettings.SelectedTab.Show()
 
         'restore values
         upDnCropBtm.Value = CropBtm

@@ -545,7 +545,7 @@ Partial Friend Class MainFrm
                     End If
                 End If
             ElseIf FileTypeOk(DraggedItem, DirectCast(SrcArray_allSupported.ToArray(GetType(String)), String())) Then
-                Dim DropFiles_ContainsAppType As Boolean = SrcArray.Contains(".kdp")
+                Dim DropFiles_ContainsAppType As Boolean = SrcArray.Exists(Function(f) FileTypeOk(f, SrcArray_AppType))
                 If DropFiles_ContainsAppType = False Then
                 Else
                     If DropFiles_ContainsAppType = True Then

@@ -98,9 +98,11 @@ Partial Friend Class MainFrm
 
     ''' <summary>
     ''' The first project comes first, so DG1 exists for the grid menus that InitControls builds;
-    ''' the source list must exist before the source folder fills it.
+    ''' the source list must exist before the source folder fills it. The columns hidden at the
+    ''' last close are hidden again in every project grid.
     ''' </summary>
     Private Sub MainFrm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        MyConst.hiddenColsStr = My.Settings.sHiddenCols
         AddNewProject(ProjectType.FirstInstance)
         lstFileNames_Setup()
         SetupMainFrmCtrls()

@@ -9,6 +9,26 @@ Public Class MyDataGridView
         dgvFormat()
     End Sub
 
+    ''' <summary>
+    ''' No cell is edited in place. Mono's grid starts an in-place edit on a click on the current
+    ''' cell whatever the EditMode, and its editor would then write the old text over a value that
+    ''' the edit window set.
+    ''' </summary>
+    Protected Overrides Sub OnCellBeginEdit(ByVal e As DataGridViewCellCancelEventArgs)
+        e.Cancel = True
+        MyBase.OnCellBeginEdit(e)
+    End Sub
+
+    ''' <summary>
+    ''' A right-click keeps a selection of several rows for the cell menu's Quick Edit, as on
+    ''' Windows; Mono's grid would select the clicked row alone.
+    ''' </summary>
+    Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
+        Dim keptRows As DataGridViewRow() = If(e.Button = MouseButtons.Left, New DataGridViewRow() {}, SelectedRows.Cast(Of DataGridViewRow).ToArray)
+        MyBase.OnMouseDown(e)
+        If keptRows.Length >= 2 Then Array.ForEach(keptRows, Sub(r) r.Selected = True)
+    End Sub
+
     Private Sub dgvDimensions()
         With Me
             Mods.SetDgvSize(Me)
