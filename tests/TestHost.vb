@@ -47,4 +47,19 @@ Public Module TestHost
         Application.DoEvents()
         Return frm
     End Function
+
+    ''' <summary>
+    ''' Runs act on the first open form that fits, once it shows: for a dialog that the code under
+    ''' test opens modally on the UI thread (a Windows Forms timer ticks in its message loop).
+    ''' </summary>
+    Friend Sub WhenShown(ByVal fits As Func(Of Form, Boolean), ByVal act As Action(Of Form))
+        Dim tmr As New System.Windows.Forms.Timer With {.Interval = 50}
+        AddHandler tmr.Tick, Sub()
+                                 Dim f = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Visible AndAlso fits(x))
+                                 If f Is Nothing Then Return
+                                 tmr.Dispose()
+                                 act(f)
+                             End Sub
+        tmr.Start()
+    End Sub
 End Module
