@@ -660,7 +660,7 @@ Partial Friend Class MainFrm
                 fileName, _
                 myDurationStr, _
                 mySelFixes, _
-                myKar, _
+                ResolutionToString(False), _
                 myvar, _
                 myvFrameRate, _
                 myvBitRate, _
@@ -668,7 +668,7 @@ Partial Friend Class MainFrm
                 myhqMode, _
                 myFieldOrderNumb, _
                 myTwoPassMode, _
-                myTwoPassMode, _
+                myKar, _
                 myaCodec, _
                 myaSRateHz, _
                 myaBitRate, _
