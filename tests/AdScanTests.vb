@@ -15,15 +15,11 @@ Public Class AdScanTests
 
     ''' <summary>While the "..." dialog is open, sets one type's tick and presses OK, as a user would.</summary>
     Private Shared Sub TickInDialog(ByVal index As Integer, ByVal state As Boolean)
-        Dim t As New Timer With {.Interval = 200}
-        AddHandler t.Tick, Sub()
-                               Dim f = Application.OpenForms.OfType(Of KissDejaVu.frmFiles)().FirstOrDefault()
-                               If f Is Nothing Then Return
-                               t.Stop()
-                               f.chkLstBx.SetItemChecked(index, state)
-                               f.cmdOk.PerformClick()
-                           End Sub
-        t.Start()
+        WhenShown(Function(f) TypeOf f Is KissDejaVu.frmFiles, Sub(f)
+                                                                   Dim files = CType(f, KissDejaVu.frmFiles)
+                                                                   files.chkLstBx.SetItemChecked(index, state)
+                                                                   files.cmdOk.PerformClick()
+                                                               End Sub)
     End Sub
 
     <Fact>
