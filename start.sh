@@ -1,5 +1,5 @@
 #!/bin/bash
-# Builds KissDejaVu and its stand-ins, lays out run/ (the program, Engines/ and Scripts/ from
+# Builds KissDejaVu and its stand-ins, lays out run/ (the program with its Scripts/, Engines/ from
 # stubs/, the local service addresses in its config), starts the local stand-in servers and the
 # program, under Xvfb when there is no display. Arguments are handed to the program.
 set -e
