@@ -1,5 +1,5 @@
 #!/bin/bash
-# Builds KissDejaVu and its stand-ins, lays out run/ (the program, Engines/ and Scripts/ from
+# Builds KissDejaVu and its stand-ins, lays out run/ (the program with its Scripts/, Engines/ from
 # stubs/, the local service addresses in its config), starts the local stand-in servers and the
 # program, under Xvfb when there is no display. Arguments are handed to the program.
 set -e
@@ -7,10 +7,13 @@ cd "$(dirname "$0")"
 ROOT=$PWD
 dotnet build src/KissDejaVu.vbproj -nologo -v q
 dotnet build stubs/Stubs.vbproj -nologo -v q
-mkdir -p run/Engines run/bin
+mkdir -p run/Engines run/bin "${WMDMCMD_DEVICE:-run/Device}"
 cp -r src/bin/Debug/. run/
+cp stubs/bin/Debug/Stubs.exe stubs/xdg-open run/bin/
+export PATH="$ROOT/run/bin:$PATH"
 sed -i '/<configuration>/r stubs/local.config' run/KissDejaVu.exe.config
 for tool in ffmpeg Comskip WMDMCMD; do cp stubs/bin/Debug/Stubs.exe "run/Engines/$tool.exe"; done
+cp stubs/Comskip.ini run/Engines/
 # Mono starts a program named by a relative path only when it is marked executable.
 chmod +x run/Engines/*.exe
 trap 'kill $(jobs -p) 2> /dev/null' EXIT

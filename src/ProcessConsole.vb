@@ -105,7 +105,7 @@ Public Module ConsoleData
             Try
                 ' Names match exactly and case-sensitively, without ".exe", and any other process
                 ' gets no handlers. The name is that of the started file, as Mono names a managed
-                ' engine after its runtime.
+                ' engine after its runtime. Comskip's name is matched in any case.
                 If Path.GetFileNameWithoutExtension(iProcess.StartInfo.FileName) = "ffmpeg" Then
                     AddHandler iProcess.ErrorDataReceived, AddressOf ffmpegOutputHandler
                     AddHandler iProcess.Exited, AddressOf stopffmpeg
@@ -113,7 +113,7 @@ Public Module ConsoleData
                     ' ffmpeg writes its progress to stderr, and StandardError must be redirected
                     ' for this call.
                     iProcess.BeginErrorReadLine()
-                ElseIf iProcess.ProcessName = "comskip" Then
+                ElseIf Path.GetFileNameWithoutExtension(iProcess.StartInfo.FileName).ToLower = "comskip" Then
                     AddHandler iProcess.Exited, AddressOf stopComskip
                     AddHandler logFSW.Changed, AddressOf ComskipOutputHandler
                     iProcess.EnableRaisingEvents = True
