@@ -34,7 +34,10 @@ Public Class DvdAuthorTests
              End Sub)
     End Sub
 
-    ''' <summary>A Demux-only row of a DVD preset; the tab's layout is the shipped one with a red background and Play at x 20.</summary>
+    ''' <summary>
+    ''' A Demux-only row of a DVD preset, then a Demultiplex row that writes no project; the tab's
+    ''' layout is the shipped one with a red background and Play at x 20.
+    ''' </summary>
     <Theory>
     <InlineData("NTSC Full", "4:3", 480, "30000/1001", "29.97", 0)>
     <InlineData("PAL Wide", "16:9", 576, "25", "25", 3)>
@@ -48,22 +51,23 @@ Public Class DvdAuthorTests
                  Process.Start("ffmpeg", String.Format("-v error -y -f lavfi -i testsrc=d=3:s=720x{0}:r={1} -f lavfi -i sine=d=3:r=48000 -c:v mpeg2video -c:a ac3 -f dvd {2}", height, rate, clip)).WaitForExit()
                  settings.Item("TabSettings" & tab) = settings.Properties("TabSettings" & tab).DefaultValue.ToString.Replace("BackGroundColor:=-16777088", "BackGroundColor:=-65536").Replace("txtPlayLocX:=Center", "txtPlayLocX:=20")
                  Dim frm = MainWindow()
-                 Dim closer As New Timer With {.Interval = 100}
-                 AddHandler closer.Tick, Sub() Application.OpenForms.OfType(Of KissDejaVu.frmAllDone).ToList.ForEach(Sub(f) f.Close())
                  Try
                      frm.cmbPresets.SelectedItem = preset
                      frm.chkReCode.Checked = False
                      frm.chkOverWriteOn.Checked = True
                      frm.cmbOutputPath.Text = Folder
                      frm.ItemsAdder("Trip" & height, clip)
-                     closer.Start()
+                     frm.cmbPresets.SelectedItem = "Demultiplex"
+                     frm.ItemsAdder("Plain" & height, clip)
+                     WhenShown(Function(f) TypeOf f Is KissDejaVu.frmAllDone, Sub(f) f.Close())
                      frm.cmdGo.PerformClick()
                      Do
                          Application.DoEvents()
                      Loop Until frm.cmdGo.Enabled
                  Finally
-                     closer.Dispose()
                      frm.grpOutput.Controls.OfType(Of DataGridView)().Single().Rows.Clear()
+                     ' A finished run leaves the stop flag set, which the steps run alone by other tests read.
+                     GetType(KissDejaVu.MainFrm).GetField("processStoppedByUser", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(frm, False)
                      settings.Item("TabSettings" & tab) = saved
                  End Try
                  Dim gfd = Directory.GetFiles(Folder, "Trip" & height & ".gfd", SearchOption.AllDirectories).Single()
@@ -74,6 +78,7 @@ Public Class DvdAuthorTests
                      Assert.Contains(expected, text)
                  Next
                  Assert.True(File.Exists(Path.Combine(dir, "Trip" & height & ".m2v")))
+                 Assert.Empty(Directory.GetFiles(Path.Combine(dir, "..", "Plain" & height), "*.gfd"))
                  Using jpg As New Bitmap(Path.Combine(dir, "default.jpg"))
                      Assert.Equal(New Size(720, height), jpg.Size)
                      Assert.InRange(jpg.GetPixel(360, 200).R, 240, 255)
