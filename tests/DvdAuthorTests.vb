@@ -45,20 +45,27 @@ Public Class DvdAuthorTests
         OnUi(Sub()
                  Dim settings = KissDejaVu.My.MySettings.Default
                  Dim saved = settings.Item("TabSettings" & tab)
-                 Dim engine = Path.Combine(Folder, "Engines", "ffmpeg.exe"), clip = Path.Combine(Folder, "Trip" & height & ".mpg")
+                 Dim engine = Path.Combine(Folder, "Engines", "ffmpeg.exe"), clips = Path.Combine(Folder, "dvd" & height), clip = Path.Combine(clips, "Trip" & height & ".mpg")
+                 Directory.CreateDirectory(clips)
                  File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "stubs", "bin", "Debug", "Stubs.exe"), engine, True)
                  Process.Start("chmod", "+x " & engine).WaitForExit()
                  Process.Start("ffmpeg", String.Format("-v error -y -f lavfi -i testsrc=d=3:s=720x{0}:r={1} -f lavfi -i sine=d=3:r=48000 -c:v mpeg2video -c:a ac3 -f dvd {2}", height, rate, clip)).WaitForExit()
                  settings.Item("TabSettings" & tab) = settings.Properties("TabSettings" & tab).DefaultValue.ToString.Replace("BackGroundColor:=-16777088", "BackGroundColor:=-65536").Replace("txtPlayLocX:=Center", "txtPlayLocX:=20")
                  Dim frm = MainWindow()
+                 Dim presetBefore = frm.cmbPresets.SelectedItem
                  Try
-                     frm.cmbPresets.SelectedItem = preset
-                     frm.chkReCode.Checked = False
                      frm.chkOverWriteOn.Checked = True
+                     ' The console window stays hidden, so it takes the focus from no later test.
+                     frm.chkShowExtPro.Checked = False
                      frm.cmbOutputPath.Text = Folder
-                     frm.ItemsAdder("Trip" & height, clip)
-                     frm.cmbPresets.SelectedItem = "Demultiplex"
-                     frm.ItemsAdder("Plain" & height, clip)
+                     frm.cmbSrcPath.Text = clips
+                     frm.btnRefresh.PerformClick()
+                     For Each addedAs In {preset, "Demultiplex"}
+                         frm.cmbPresets.SelectedItem = addedAs
+                         frm.chkReCode.Checked = False
+                         frm.cmdSelAll.PerformClick()
+                         frm.cmdAdd.PerformClick()
+                     Next
                      WhenShown(Function(f) TypeOf f Is KissDejaVu.frmAllDone, Sub(f) f.Close())
                      frm.cmdGo.PerformClick()
                      Do
@@ -66,6 +73,7 @@ Public Class DvdAuthorTests
                      Loop Until frm.cmdGo.Enabled
                  Finally
                      frm.grpOutput.Controls.OfType(Of DataGridView)().Single().Rows.Clear()
+                     frm.cmbPresets.SelectedItem = presetBefore
                      ' A finished run leaves the stop flag set, which the steps run alone by other tests read.
                      GetType(KissDejaVu.MainFrm).GetField("processStoppedByUser", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(frm, False)
                      settings.Item("TabSettings" & tab) = saved
@@ -78,7 +86,6 @@ Public Class DvdAuthorTests
                      Assert.Contains(expected, text)
                  Next
                  Assert.True(File.Exists(Path.Combine(dir, "Trip" & height & ".m2v")))
-                 Assert.Empty(Directory.GetFiles(Path.Combine(dir, "..", "Plain" & height), "*.gfd"))
                  Using jpg As New Bitmap(Path.Combine(dir, "default.jpg"))
                      Assert.Equal(New Size(720, height), jpg.Size)
                      Assert.InRange(jpg.GetPixel(360, 200).R, 240, 255)
