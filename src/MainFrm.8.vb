@@ -356,7 +356,7 @@ Partial Friend Class MainFrm
     End Sub
 
     Private Sub cmdAdd_LoseFocus(ByVal sender As Object, ByVal e As EventArgs) _
-                                Handles cmdAdd.MouseLeave, cmdAdd.Leave, btnInfo.MouseEnter, btnInfo.Enter
+                                Handles cmdAdd.MouseLeave, cmdAdd.Leave, btnInfo.MouseLeave, btnInfo.Leave
         lstFileNames.ClearSelectedItems = True
     End Sub
 
@@ -615,7 +615,7 @@ Partial Friend Class MainFrm
             myaChannels = getText(cmbCHs)
 
             myFieldOrderNumb = ""
-            myDurationStr = ""
+            myDurationStr = "-"
             Dim checkDiff As Double = 0
             If chkDuration.Checked And txtClipDuration.Value > 0 Then
                 ' If the user declines a duration longer than the source, the source length is
@@ -652,7 +652,7 @@ Partial Friend Class MainFrm
                 fileName, _
                 myDurationStr, _
                 mySelFixes, _
-                myKar, _
+                ResolutionToString(False), _
                 myvar, _
                 myvFrameRate, _
                 myvBitRate, _
@@ -660,7 +660,7 @@ Partial Friend Class MainFrm
                 myhqMode, _
                 myFieldOrderNumb, _
                 myTwoPassMode, _
-                myTwoPassMode, _
+                myKar, _
                 myaCodec, _
                 myaSRateHz, _
                 myaBitRate, _
@@ -673,7 +673,11 @@ Partial Friend Class MainFrm
 
             Application.DoEvents()
             ClearSelected()
-            myMediaNumb = DG1.Rows.Add(mainObj)
+            ' The row gets its values before it is added: Mono's Rows.Add(values) adds the row
+            ' first, and the RowsAdded and SelectionChanged handlers read its cells.
+            Dim newRow As New DataGridViewRow
+            newRow.CreateCells(DG1, mainObj)
+            myMediaNumb = DG1.Rows.Add(newRow)
 
             DG1.Rows(myMediaNumb).Cells("Filename").ToolTipText = _
                 String.Format("  Name: {0}{1}Source: {2}", fileName, vbCrLf, fullPath)

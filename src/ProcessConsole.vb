@@ -70,6 +70,9 @@ Public Module ConsoleData
         Dim thrd As New Threading.Thread(AddressOf thrdCallProcessViewer)
         thrd.IsBackground = True
         thrd.Start()
+        ' The handlers are hooked before the caller waits for the process, so that its
+        ' WaitForExit also waits for the last lines of output.
+        thrd.Join()
     End Sub
 
     Private Sub thrdCallProcessViewer()
@@ -168,7 +171,7 @@ Public Module ConsoleData
         End Sub
 
         Private Sub stopffmpeg(ByVal sender As Object, ByVal e As System.EventArgs)
-            RemoveHandler iProcess.ErrorDataReceived, AddressOf ffmpegOutputHandler
+            ' The output handler stays until the output ends, as lines still come after the exit.
             RemoveHandler iProcess.Exited, AddressOf stopffmpeg
             iProcess.EnableRaisingEvents = False
         End Sub

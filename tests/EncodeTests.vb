@@ -1,0 +1,143 @@
+''' <summary>
+''' Encodes two short clips made with ffmpeg's test sources through the job grid and the Go button,
+''' with Engines/ffmpeg.exe the stand-in from stubs/.
+''' </summary>
+Public Class EncodeTests
+    Private Shared ReadOnly Clips As String() = MakeClips()
+
+    Private Shared Function Run(ByVal exe As String, ByVal args As String) As String
+        Dim p = Process.Start(New ProcessStartInfo(exe, args) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim out As String = p.StandardOutput.ReadToEnd
+        p.WaitForExit()
+        Return out.Trim
+    End Function
+
+    Private Shared Function MakeClips() As String()
+        OnUi(Sub() Directory.CreateDirectory(Folder))
+        Dim engine As String = Path.Combine(Folder, "Engines", "ffmpeg.exe")
+        File.Copy(Path.Combine(Path.GetDirectoryName(GetType(EncodeTests).Assembly.Location), "..", "..", "..", "stubs", "bin", "Debug", "Stubs.exe"), engine, True)
+        Run("chmod", "+x " & engine)
+        Dim a As String = Path.Combine(Folder, "clipA.avi"), b As String = Path.Combine(Folder, "clipB.mpg")
+        Run("ffmpeg", "-v error -y -f lavfi -i testsrc=size=320x240:rate=25 -f lavfi -i sine=sample_rate=44100 -t 2 -ac 2 -c:v mpeg4 -c:a libmp3lame -b:a 128k " & a)
+        Run("ffmpeg", "-v error -y -f lavfi -i smptebars=size=640x360:rate=30000/1001 -f lavfi -i sine=sample_rate=48000 -t 2 -ac 2 -aspect 16:9 -c:v mpeg2video -c:a mp2 " & b)
+        Return {a, b}
+    End Function
+
+    ''' <summary>Codecs, frame size and format name that ffprobe reads in a file.</summary>
+    Private Shared Function Probe(ByVal file As String) As String
+        Return Run("ffprobe", "-v error -show_entries format=format_name:stream=codec_name,width,height -of csv=p=0 """ & file & """").Replace(vbLf, " ")
+    End Function
+
+    ''' <summary>The preset's settings, with the Demux step of the DVD presets left off.</summary>
+    Private Shared Function Preset(ByVal name As String) As KissDejaVu.MainFrm
+        Dim frm = MainWindow()
+        frm.cmbPresets.SelectedItem = name
+        frm.chkDemux.Checked = False
+        Return frm
+    End Function
+
+    ''' <summary>Adds the clip with the settings in the window, runs Go and returns its grid row.</summary>
+    Private Shared Function Encode(ByVal frm As KissDejaVu.MainFrm, ByVal clip As String, ByVal outDir As String) As DataGridViewRow
+        Dim grid = frm.grpOutput.Controls.OfType(Of DataGridView)().Single()
+        grid.Rows.Clear()
+        Directory.CreateDirectory(outDir)
+        frm.cmbOutputPath.Text = outDir
+        frm.chkOverWriteOn.Checked = True
+        frm.ItemsAdder(Path.GetFileName(clip), clip)
+        Dim closer As New Timer With {.Interval = 100}
+        AddHandler closer.Tick, Sub() Application.OpenForms.OfType(Of KissDejaVu.frmAllDone).ToList.ForEach(Sub(f) f.Close())
+        closer.Start()
+        frm.cmdGo.PerformClick()
+        Do
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop Until frm.cmdGo.Enabled
+        closer.Dispose()
+        Return grid.Rows(0)
+    End Function
+
+    <Fact>
+    Public Sub InfoReadsDurationSizeAspectCodecsAndRates()
+        OnUi(Sub()
+                 Dim info As New KissDejaVu.ffmpegInfo(Clips(1))
+                 Assert.Equal(2, info.pDurationInSec(), 0)
+                 Assert.Equal("640x360", info.Resolution())
+                 Assert.Equal(16 / 9, info.GetDAR(), 3)
+                 Assert.Equal("MPEG2", info.vMediaType())
+                 Assert.Equal({"MP2", "48000", "stereo", "384"}, {info.GetAudioFormat(), info.aSamplingRate(), info.aChannels(), info.aBitRate()})
+             End Sub)
+    End Sub
+
+    <Theory>
+    <InlineData("NTSC Wide", 1, "mpeg2video,720,480 ac3 mpeg")>
+    <InlineData("NTSC Full", 0, "mpeg2video,720,480 ac3 mpeg")>
+    <InlineData("PAL Wide", 1, "mpeg2video,720,576 ac3 mpeg")>
+    <InlineData("PAL Full", 0, "mpeg2video,720,576 ac3 mpeg")>
+    <InlineData("MPEG-2", 0, "mpeg2video,720,480 mp2 mpeg")>
+    <InlineData("MPEG-4", 1, "mpeg4,640,480 aac mov,mp4")>
+    <InlineData("Samsung SVI", 0, "mpeg4,320,240 mp3 avi")>
+    <InlineData("iPod", 0, "mpeg4,320,240 aac mov,mp4")>
+    <InlineData("PSP", 1, "mpeg4,480,272 aac mov,mp4")>
+    <InlineData("FLV", 0, "flv1,320,240 flv")>
+    <InlineData("YouTube SD", 0, "flv1,320,240 flv")>
+    <InlineData("YouTube HD", 0, "mpeg4,480,360 aac mov,mp4")>
+    <InlineData("GIF", 0, "gif,320,240 gif")>
+    <InlineData("MP3", 1, "mp3 mp3")>
+    <InlineData("AAC", 0, "aac aac")>
+    Public Sub EveryPresetFamilyEncodesAPlayableFile(ByVal name As String, ByVal clip As Integer, ByVal expected As String)
+        OnUi(Sub()
+                 Dim outDir As String = Path.Combine(Folder, "out", name)
+                 Assert.Contains("Done!", Encode(Preset(name), Clips(clip), outDir).Cells("Comments").Value.ToString)
+                 Dim found As String = Probe(Directory.GetFiles(outDir, "*_New.*", SearchOption.AllDirectories).Single)
+                 For Each part As String In expected.Split(" "c)
+                     Assert.Contains(part, found)
+                 Next
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TwoPassDurationSizeAndBitrateReachFfmpegAndItsProgress()
+        OnUi(Sub()
+                 Dim frm = Preset("MPEG-4")
+                 frm.chkTwoPass.Checked = True
+                 frm.chkDuration.Checked = True
+                 frm.txtClipDuration.Value = 1
+                 frm.txtCustWidth.Text = "176"
+                 frm.txtCustHeight.Text = "144"
+                 frm.cmbVideoBitrate.Text = "300"
+                 Dim outDir As String = Path.Combine(Folder, "out", "2pass")
+                 ' The progress readers parse each stderr line as it arrives, as the encode timer does.
+                 Dim seconds As Double, frames As Integer
+                 Dim reader As KissDejaVu.ConsoleData.DataRecievedEventHandler = Sub(line)
+                                                                                     seconds = Math.Max(seconds, KissDejaVu.strToSeconds())
+                                                                                     frames = Math.Max(frames, KissDejaVu.strToFrameCount())
+                                                                                 End Sub
+                 AddHandler KissDejaVu.ConsoleData.DataRecieved, reader
+                 Assert.Contains("Done!", Encode(frm, Clips(0), outDir).Cells("Comments").Value.ToString)
+                 RemoveHandler KissDejaVu.ConsoleData.DataRecieved, reader
+                 Dim console As String = Application.OpenForms.OfType(Of KissDejaVu.ProcessConsole).Single.ConsoleText
+                 Assert.Contains("-pass 2 -passlogfile", console)
+                 Assert.Contains("-b 300k", console)
+                 Assert.Contains("Lsize=", console)
+                 Assert.Equal(1, seconds, 1)
+                 Assert.InRange(frames, 29, 31)
+                 Dim found As String = Directory.GetFiles(outDir, "*_New.*", SearchOption.AllDirectories).Single
+                 Assert.Contains("mpeg4,176,144", Probe(found))
+                 Assert.Equal(1, Val(Run("ffprobe", "-v error -show_entries format=duration -of csv=p=0 """ & found & """")), 0)
+                 frm.chkTwoPass.Checked = False
+                 frm.chkDuration.Checked = False
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AnFfmpegOptionErrorReachesTheRow()
+        OnUi(Sub()
+                 Dim frm = Preset("MPEG-4")
+                 frm.txtVideoCodec.Text = "nosuchcodec"
+                 Dim row = Encode(frm, Clips(0), Path.Combine(Folder, "out", "error"))
+                 frm.txtVideoCodec.Text = "MPEG-4"
+                 Assert.Equal("ffmpeg error: Unknown encoder 'nosuchcodec'", row.Cells("Comments").Value.ToString)
+                 Assert.Equal(Color.Red, row.DefaultCellStyle.ForeColor)
+             End Sub)
+    End Sub
+End Class
