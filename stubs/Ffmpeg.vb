@@ -122,8 +122,8 @@ Module Ffmpeg
 
     ''' <summary>Rewrites one line of Debian's ffmpeg into the form the old build printed.</summary>
     Private Function OldForm(ByVal line As String) As String
-        line = line.Replace("At least one output file must be specified", "Must supply at least one output file") _
-                   .Replace("No such file or directory", "no such file or directory") _
+        line = line.TrimEnd.Replace("At least one output file must be specified", "Must supply at least one output file") _
+                   .Replace("No such file or directory", "no such file or directory").Replace("Invalid framerate value", "Incorrect frame rate") _
                    .Replace("Unrecognized option", "unrecognized option").Replace("Output file #0 does not", "Output file does not")
         line = Regex.Replace(line, "#(\d+):(\d+)", "#$1.$2")
         line = Regex.Replace(line, "time=(-?)(\d+):(\d+):(\d+(\.\d+)?)", Function(t) "time=" & t.Groups(1).Value & _
