@@ -174,6 +174,8 @@ Partial Friend Class MainFrm
             ' A control has one parent, so adding tpaVideoB here takes it out of tabCtrlSettings
             ' until it is inserted again below.
             .Controls.Add(tpaVideoB)
+            ' Mono leaves a page hidden when it leaves a tab control, here and on its way back.
+            tpaVideoB.Show()
         End With
         CgfF.Controls.Add(Tbc)
 
@@ -183,6 +185,7 @@ Partial Friend Class MainFrm
 
         ' Index 1 puts the page back in second position.
         tabCtrlSettings.TabPages.Insert(1, tpaVideoB)
+        tabCtrlSettings.SelectedTab.Show()
 
         'restore values
         upDnCropBtm.Value = CropBtm
@@ -422,10 +425,10 @@ Partial Friend Class MainFrm
             Exit Sub
         End If
 
+        ' The previous preset is selected first, as removing the selected item leaves none selected.
+        ActivePresetIndex = DirectCast([Enum].Parse(GetType(frameJobType), index - 1, True), frameJobType)
         cmbPresets.Items.RemoveAt(index)
         MyConst.alUserRW.Remove(PresetDeleter(pName))
-
-        ActivePresetIndex = DirectCast([Enum].Parse(GetType(frameJobType), index - 1, True), frameJobType)
 
     End Sub
 
@@ -569,7 +572,14 @@ Partial Friend Class MainFrm
             ' Only an MTP transfer passes a process id. The drive copy passes -1 and gets no
             ' tracer or timer.
             If PID >= 1 Then
-                ptrace = New processTracer(PID, New FileInfo(filename).Length)
+                Try
+                    ptrace = New processTracer(PID, New FileInfo(filename).Length)
+                Catch ex As Exception
+                    ' WMI is a Windows host (Mono throws NotImplementedException): the copy goes on
+                    ' without progress.
+                    ErrorLogger(ex)
+                    Return
+                End Try
 
                 wpdInsertTimer = New Timers.Timer(1000)
                 ' With Me as synchronizing object, Elapsed is raised on the UI thread, so
@@ -611,7 +621,12 @@ Partial Friend Class MainFrm
     Private Sub btnAdd2Grid_Clicked(ByVal sender As Object, ByVal e As EventArgs)
         Dim msgForm = CType(DirectCast(sender, System.Windows.Forms.Button).Parent, Form)
         If Not msgForm.Tag Is Nothing Then
+            ' Mono disables this window while the list is shown modally, and ItemsAdder reads
+            ' disabled settings as "-", so the window is enabled for the adding.
+            Dim wasEnabled As Boolean = Enabled
+            Enabled = True
             DG_AddUrlItem(CType(msgForm.Tag, List(Of String())))
+            Enabled = wasEnabled
         End If
     End Sub
 

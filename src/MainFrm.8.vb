@@ -240,6 +240,14 @@ Partial Friend Class MainFrm
         Dim myThemeSelector As ToolStripComboBox = CType(sender, ToolStripComboBox)
         If IsNothing(myThemeSelector.Tag) Then
             Dim myTheme As New Theme
+            For Each myTheme In myTheme.Themes
+                If myTheme.Name = myThemeSelector.Text Then Exit For
+            Next
+            For Each frm As Form In My.Application.OpenForms
+                frm.BackColor = myTheme.BackGroundColor
+                frm.ForeColor = myTheme.ForeGroundColor
+            Next
+            My.Settings.sActiveTheme = myTheme.Name
         ElseIf myThemeSelector.Tag Is "CancelEvent" Then
             Exit Sub
         End If
@@ -673,9 +681,9 @@ Partial Friend Class MainFrm
 
             Application.DoEvents()
             ClearSelected()
-            ' The row gets its values before it is added: Mono's Rows.Add(values) adds the row
-            ' first, and the RowsAdded and SelectionChanged handlers read its cells.
-            Dim newRow As New DataGridViewRow
+            ' The row gets its values before it joins the grid, so the RowsAdded and SelectionChanged
+            ' handlers read them under Mono too, whose Rows.Add(values) adds the row first.
+            Dim newRow As DataGridViewRow = CType(DG1.RowTemplate.Clone, DataGridViewRow)
             newRow.CreateCells(DG1, mainObj)
             myMediaNumb = DG1.Rows.Add(newRow)
 

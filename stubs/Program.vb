@@ -9,7 +9,9 @@ Module Program
             args = args.Skip(1).ToArray()
         End If
         Select Case tool
+            Case "xdg-open" : Return XdgOpen.Main(args)
             Case "ffmpeg" : Return Ffmpeg.Main(args)
+            Case "wmdmcmd" : Return Wmdmcmd.Main(args)
             Case Else
                 Console.Error.WriteLine("Stubs: unknown tool " & tool)
                 Return 2
