@@ -28,13 +28,13 @@ Public Class MyListView
     Protected Overrides Sub OnDrawItem(ByVal e As System.Windows.Forms.DrawListViewItemEventArgs)
         e.DrawBackground()
         ' ForeColor is set on the item itself while drawing, so the item keeps the last colour
-        ' used.
+        ' used. It is set only when it changes, as Mono repaints the item on every set.
         If (e.State And ListViewItemStates.Selected) = ListViewItemStates.Selected Then
             e.Graphics.FillRectangle(SystemBrushes.Highlight, e.Bounds)
-            e.Item.ForeColor = SystemColors.HighlightText
+            If e.Item.ForeColor <> SystemColors.HighlightText Then e.Item.ForeColor = SystemColors.HighlightText
             e.DrawText(TextFormatFlags.EndEllipsis Or TextFormatFlags.NoPadding)
         Else
-            e.Item.ForeColor = SystemColors.WindowText
+            If e.Item.ForeColor <> SystemColors.WindowText Then e.Item.ForeColor = SystemColors.WindowText
             e.DrawText(TextFormatFlags.EndEllipsis Or TextFormatFlags.NoPadding)
         End If
     End Sub

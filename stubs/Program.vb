@@ -9,6 +9,7 @@ Module Program
             args = args.Skip(1).ToArray()
         End If
         Select Case tool
+            Case "youtube" : Return YouTubeServer.Main(args)
             Case Else
                 Console.Error.WriteLine("Stubs: unknown tool " & tool)
                 Return 2

@@ -388,6 +388,24 @@ Namespace My
                 Me("DeleteFileTypes") = value
             End Set
         End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://www.google.com/youtube/accounts/ClientLogin")> _
+        Public ReadOnly Property sYouTubeLoginUrl() As String
+            Get
+                Return CType(Me("sYouTubeLoginUrl"), String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://uploads.gdata.youtube.com/feeds/api/users/{0}/uploads")> _
+        Public ReadOnly Property sYouTubeUploadUrl() As String
+            Get
+                Return CType(Me("sYouTubeUploadUrl"), String)
+            End Get
+        End Property
     End Class
 
     <Global.Microsoft.VisualBasic.HideModuleNameAttribute(), _

@@ -180,10 +180,10 @@ Public Class Uploader
         ' Set up the Client Login Request
         Dim request As HttpWebRequest
         Try
-            Dim post As String = (("Email=" + user.Username) _
-                                  & ("&Passwd=" + user.Password) _
+            Dim post As String = (("Email=" + Uri.EscapeDataString(user.Username)) _
+                                  & ("&Passwd=" + Uri.EscapeDataString(user.Password)) _
                                   & ("&service=youtube&source=") & My.Application.Info.ProductName)
-            request = CType(WebRequest.Create("https://www.google.com/youtube/accounts/ClientLogin"),  _
+            request = CType(WebRequest.Create(My.Settings.sYouTubeLoginUrl),  _
                 HttpWebRequest)
             request.ContentType = "application/x-www-form-urlencoded"
             request.ContentLength = post.Length
@@ -285,10 +285,10 @@ Public Class Uploader
 
         out.Append("<?xml version=""1.0""?><entry xmlns=""http://www.w3.org/2005/Atom"" ")
         out.Append("xmlns:media=""http://search.yahoo.com/mrss/"" xmlns:yt=""http://gdata.youtube.com/schemas/2007"">")
-        out.AppendFormat("<media:group><media:title type=""plain"">{0}</media:title>", title)
-        out.AppendFormat("<media:description type=""plain"">{0}</media:description>", description)
+        out.AppendFormat("<media:group><media:title type=""plain"">{0}</media:title>", System.Security.SecurityElement.Escape(title))
+        out.AppendFormat("<media:description type=""plain"">{0}</media:description>", System.Security.SecurityElement.Escape(description))
         out.AppendFormat("<media:category scheme=""http://gdata.youtube.com/schemas/2007/categories.cat"">{0}</media:category>", videoCategory)
-        out.AppendFormat("<media:keywords>{0}</media:keywords>", keywords)
+        out.AppendFormat("<media:keywords>{0}</media:keywords>", System.Security.SecurityElement.Escape(keywords))
         out.Append("</media:group></entry>" & vbCrLf)
 
         out.Append("----trailsinthesand98238973287" & vbCrLf & _
@@ -362,7 +362,7 @@ Public Class Uploader
                 ' change once writing starts.
                 iTotalBytesToSend = CType(mime.BaseStream.Length + content.BaseStream.Length + footer.BaseStream.Length, Long)
                 ' Initialize the request object and stream to YouTube
-                Dim request As HttpWebRequest = CType(WebRequest.Create(String.Format("http://uploads.gdata.youtube.com/feeds/api/users/{0}/uploads", curUser.Username)), HttpWebRequest)
+                Dim request As HttpWebRequest = CType(WebRequest.Create(String.Format(My.Settings.sYouTubeUploadUrl, curUser.Username)), HttpWebRequest)
                 request.Method = "POST"
                 request.ContentType = String.Format("multipart/related; boundary={0};", boundaryheader)
                 request.ContentLength = iTotalBytesToSend
