@@ -673,7 +673,11 @@ Partial Friend Class MainFrm
 
             Application.DoEvents()
             ClearSelected()
-            myMediaNumb = DG1.Rows.Add(mainObj)
+            ' The row gets its values before it joins the grid, so the RowsAdded and SelectionChanged
+            ' handlers read them under Mono too, whose Rows.Add(values) adds the row first.
+            Dim newRow As DataGridViewRow = CType(DG1.RowTemplate.Clone, DataGridViewRow)
+            newRow.CreateCells(DG1, mainObj)
+            myMediaNumb = DG1.Rows.Add(newRow)
 
             DG1.Rows(myMediaNumb).Cells("Filename").ToolTipText = _
                 String.Format("  Name: {0}{1}Source: {2}", fileName, vbCrLf, fullPath)
