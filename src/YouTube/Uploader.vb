@@ -422,10 +422,11 @@ Public Class Uploader
 
             End Using
         Catch ex As Exception
-            ' A cancel is rethrown unchanged. Any other error is replaced by an UploadException
+            ' A cancel ends as ProcessStoppedByUserException, also when closing the unfinished
+            ' request stream throws in its place. Any other error is replaced by an UploadException
             ' carrying only its message.
-            If TypeOf (ex) Is ProcessStoppedByUserException Then
-                ThrowException(ex)
+            If iUploadCanceled Then
+                ThrowException(New ProcessStoppedByUserException("Upload was canceled by user"))
             Else
                 ThrowException(New Uploader.UploadException(ex.Message))
             End If

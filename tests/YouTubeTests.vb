@@ -1,0 +1,173 @@
+Imports System.Net
+Imports System.Threading
+Imports KissDejaVu.Data
+Imports KissDejaVu.YouTube
+
+''' <summary>Sign-in and upload against the stand-in (stubs/YouTubeServer.vb) on a free port.</summary>
+Public Class YouTubeTests
+    Private Shared service, address As String
+
+    ''' <summary>Starts the stand-in once, with the users it knows, and points the settings at it.</summary>
+    Private Shared Function StandIn() As String
+        If service Is Nothing Then
+            service = Path.Combine(Folder, "youtube")
+            Directory.CreateDirectory(service)
+            File.WriteAllText(Path.Combine(service, "users.txt"), "ann@example.com s3cret&x" & vbLf & "cat@example.com pw-cat" & vbLf)
+            Dim probe As New Sockets.TcpListener(IPAddress.Loopback, 0)
+            probe.Start()
+            Dim port As Integer = CType(probe.LocalEndpoint, IPEndPoint).Port
+            probe.Stop()
+            Dim stubs As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "stubs", "bin", "Debug", "Stubs.exe")
+            Dim server = Process.Start(New ProcessStartInfo(stubs, String.Format("youtube {0} ""{1}""", port, service)) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
+            server.StandardOutput.ReadLine()
+            AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() server.Kill()
+            AddHandler AppDomain.CurrentDomain.DomainUnload, Sub() server.Kill()
+            KissData.AddUser("cat@example.com").Password = "pw-cat"
+            KissData.AddUser("dan@example.com").Password = "wrong"
+            address = "http://127.0.0.1:" & port
+        End If
+        ' Set each time, as other tests reload the settings.
+        KissDejaVu.My.MySettings.Default("sYouTubeLoginUrl") = address & "/youtube/accounts/ClientLogin"
+        KissDejaVu.My.MySettings.Default("sYouTubeUploadUrl") = address & "/feeds/api/users/{0}/uploads"
+        Return service
+    End Function
+
+    ''' <summary>Runs act, then handles the first dialog of type T that it opens, and closes it.</summary>
+    Private Shared Sub WithDialog(Of T As Form)(ByVal act As Action, ByVal handle As Action(Of T))
+        Dim done As Boolean, failure As Exception = Nothing
+        Dim poll As New Windows.Forms.Timer With {.Interval = 100}
+        AddHandler poll.Tick, Sub()
+                                  Dim dlg As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
+                                  If dlg Is Nothing OrElse Not dlg.Visible Then Return
+                                  poll.Stop()
+                                  Try
+                                      handle(dlg)
+                                  Catch ex As Exception
+                                      failure = ex
+                                  End Try
+                                  dlg.Close()
+                                  done = True
+                              End Sub
+        poll.Start()
+        act()
+        Dim waited As Stopwatch = Stopwatch.StartNew()
+        Do Until done OrElse waited.Elapsed.TotalSeconds > 60
+            Application.DoEvents()
+            Thread.Sleep(20)
+        Loop
+        poll.Dispose()
+        If failure IsNot Nothing Then Throw failure
+        Assert.True(done)
+    End Sub
+
+    <Fact>
+    Public Sub UserManagerAddsUsersAuthorizesThemAndRemovesOne()
+        OnUi(Sub()
+                 StandIn()
+                 Dim mgr As New UserManager
+                 mgr.Show()
+                 For Each pair As String() In {New String() {"ann@example.com", "s3cret&x"}, New String() {"bob@example.com", "wrong"}}
+                     mgr.txtUserName.Text = pair(0)
+                     mgr.txtPassword.Text = pair(1)
+                     mgr.btnAdd2List.PerformClick()
+                 Next
+                 Assert.DoesNotContain("s3cret", File.ReadAllText("pData.dto"))
+                 Assert.Equal("s3cret&x", KissData.GetUser("ann@example.com").Password)
+                 mgr.btnVerify.PerformClick()
+                 Dim ann As ListViewItem = mgr.lstUser.Items("ann@example.com"), bob As ListViewItem = mgr.lstUser.Items("bob@example.com")
+                 Assert.True(ann.Checked)
+                 Assert.Equal("0 day(s) 0 hr(s) 0 min(s)", ann.SubItems(3).Text)
+                 Assert.False(bob.Checked)
+                 Assert.Equal("Not Authorized", bob.SubItems(3).Text)
+                 bob.Selected = True
+                 mgr.cmdClear.PerformClick()
+                 Assert.Null(mgr.lstUser.Items("bob@example.com"))
+                 mgr.Close()
+                 Assert.DoesNotContain("bob@example.com", DeCryptStr(File.ReadAllText("pData.dto")))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ClipsQueuedThroughTheUploadFormAreUploadedWithTheirMetadata()
+        OnUi(Sub()
+                 Dim kept As String = StandIn()
+                 Dim frm = MainWindow()
+                 Dim grid = frm.grpOutput.Controls.OfType(Of DataGridView)().Single()
+                 Dim sources = frm.grpBox1.Controls.OfType(Of MyListView)().Single()
+                 sources.Items.Clear()
+                 For Each name As String In {"clipA", "clipB"}
+                     Dim clip As String = Path.Combine(Folder, name & ".avi")
+                     File.WriteAllBytes(clip, Enumerable.Repeat(CByte(Asc(name(4))), 12000).ToArray())
+                     sources.Items.Add(New ListViewItem(New String() {name & ".avi", clip, clip})).Selected = True
+                 Next
+                 frm.cmbPresets.SelectedIndex = Mods.frameJobType.M_YouTubeRaw_Up
+                 Dim statuses As New List(Of String)
+                 WithDialog(Of frmYouTubeUploder)(AddressOf frm.cmdAdd.PerformClick,
+                     Sub(up)
+                         For Each user As String In {"dan@example.com", "cat@example.com"}
+                             up.cmbUsers.SelectedItem = user
+                             up.btnCheck.PerformClick()
+                             statuses.Add(up.lblStatus.Text)
+                         Next
+                         up.btnAddToGrid.PerformClick()
+                         statuses.Add(grid.Rows.Count & " " & up.lblFile.Text)
+                         For Each clip As String() In {New String() {"Tom & Jerry", "first <clip>", "cartoon cat"}, New String() {"clipB", "second clip", "more tags"}}
+                             up.txtTitle.Text = clip(0)
+                             up.txtDescription.Text = clip(1)
+                             up.txtTags.Text = clip(2)
+                             up.btnAddToGrid.PerformClick()
+                             statuses.Add(up.lblFile.Text)
+                         Next
+                     End Sub)
+                 Assert.Equal({Uploader.msgNG, Uploader.msgOK, "0 File: 1 of 2", "File: 2 of 2", ""}, statuses)
+                 Assert.Contains("uTubeTitle:=Tom & Jerry~±ÇuTubeDescription:=first <clip>~±ÇuTubeCategory:=Film~±ÇuTubeKeywords:=cartoon cat~±ÇuTubeUsername:=cat@example.com~±Ç", grid.Rows(0).Cells("Options").Value.ToString)
+                 frm.cmbOutputPath.Text = Folder
+                 Dim links As New List(Of String)
+                 WithDialog(Of frmAllDone)(AddressOf frm.cmdGo.PerformClick, Sub(done) links.AddRange(done.lstOutputDir.Items.Cast(Of ListViewItem).Select(Function(i) i.Text)))
+                 grid.Rows.Clear()
+                 Assert.Equal(2, links.Count)
+                 For Each link As String In links
+                     Dim id As String = link.Replace("http://www.youtube.com/watch?v=", "")
+                     Assert.Equal(11, id.Length)
+                     Dim entry As String = File.ReadAllText(Path.Combine(kept, id & ".xml"))
+                     Dim title As String = If(entry.Contains("Tom &amp; Jerry"), "A", "B")
+                     Assert.Contains(If(title = "A", "<media:description type=""plain"">first &lt;clip&gt;<", "second clip"), entry)
+                     Assert.Equal(File.ReadAllBytes(Path.Combine(Folder, "clip" & title & ".avi")), File.ReadAllBytes(Path.Combine(kept, id & ".avi")))
+                 Next
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TokenYoungerThanADayIsReusedAndAnOlderOneRenewed()
+        OnUi(Sub()
+                 Dim kept As String = StandIn()
+                 Dim user = KissData.GetUser("cat@example.com")
+                 user.AuthString = "kept-token"
+                 user.Tick = Now.AddHours(-23).Ticks.ToString
+                 Dim up As New Uploader("t", "d", "Film", "k", "x.avi", "cat@example.com", MainWindow())
+                 Assert.True(up.IsAuthorized())
+                 Assert.Equal("kept-token", up.AuthToken)
+                 user.Tick = Now.AddDays(-2).Ticks.ToString
+                 Assert.True(up.IsAuthorized())
+                 Assert.Equal(user.AuthString, up.AuthToken)
+                 Assert.Contains(up.AuthToken & " cat@example.com", File.ReadAllText(Path.Combine(kept, "tokens.txt")))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CancelledUploadRaisesProcessStoppedByUser()
+        OnUi(Sub()
+                 Dim kept As String = StandIn()
+                 Dim video As String = Path.Combine(Folder, "cancelled.avi")
+                 File.WriteAllBytes(video, New Byte(20000) {})
+                 Dim up As New Uploader("Cancelled", "d", "Film", "k", video, "cat@example.com", MainWindow())
+                 Assert.True(up.IsAuthorized())
+                 Dim cleaned As Boolean
+                 AddHandler up.OnProgress, Sub(s, e) up.Cancel()
+                 AddHandler up.OnCleanup, Sub(s) cleaned = True
+                 Assert.Throws(Of ProcessStoppedByUserException)(Sub() up.StartUpload(Uploader.StartMode.Synchronous))
+                 Assert.True(cleaned)
+                 Assert.DoesNotContain(Directory.GetFiles(kept, "*.xml"), Function(f) File.ReadAllText(f).Contains("Cancelled"))
+             End Sub)
+    End Sub
+End Class
