@@ -594,7 +594,8 @@ Public Module Mods
         Try
             ' Only Win32Exception is handled here; other exceptions reach the caller. Nothing
             ' comes back after a handled failure and also when Process.Start starts no new
-            ' process.
+            ' process. Mono opens nothing through the shell itself: there the desktop's xdg-open does.
+            If Environment.OSVersion.Platform = PlatformID.Unix Then Return Process.Start("xdg-open", addQuotes(filename))
             Dim p As Process = System.Diagnostics.Process.Start(filename)
             Return p
         Catch ex As System.ComponentModel.Win32Exception
@@ -1385,6 +1386,9 @@ Public Module Mods
         PresetNode.SetAttribute("name", PresetName)
         ' Child element order in the saved preset follows this array.
         Dim CrtlTypes() As String = {"Video", "Audio", "WPD", "Settings"}
+        ' Mono disables the open forms while a dialog is shown; each control's own state is stored.
+        Dim ownerForm As Form = tpAudioCtrls.FindForm(), ownerOn As Boolean = ownerForm.Enabled
+        ownerForm.Enabled = True
         Dim cN As XmlElement
         For Each CrtlType As String In CrtlTypes
             cN = PresetNode.AppendChild(xDoc.CreateElement(CrtlType))
@@ -1434,6 +1438,7 @@ Public Module Mods
                 End If
             Next
         Next
+        ownerForm.Enabled = ownerOn
         ' With SaveToDisk False the file is untouched, and the new node exists only in this
         ' in-memory document.
         If SaveToDisk Then SavePreset(xDoc, FileToUpdate)

@@ -28,7 +28,8 @@ Public Class MyListView
     Protected Overrides Sub OnDrawItem(ByVal e As System.Windows.Forms.DrawListViewItemEventArgs)
         e.DrawBackground()
         ' ForeColor is set on the item itself while drawing, so the item keeps the last colour
-        ' used. It is set only when it changes, as Mono repaints the item on every set.
+        ' used. It is set only when it changes: setting it repaints the item, and under Mono every
+        ' repaint would come back here without end.
         If (e.State And ListViewItemStates.Selected) = ListViewItemStates.Selected Then
             e.Graphics.FillRectangle(SystemBrushes.Highlight, e.Bounds)
             If e.Item.ForeColor <> SystemColors.HighlightText Then e.Item.ForeColor = SystemColors.HighlightText

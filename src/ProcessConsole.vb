@@ -104,16 +104,16 @@ Public Module ConsoleData
         Sub ProcessScanner()
             Try
                 ' Names match exactly and case-sensitively, without ".exe", and any other process
-                ' gets no handlers. The process must already be running, or ProcessName throws and
-                ' the error is logged.
-                If iProcess.ProcessName = "ffmpeg" Then
+                ' gets no handlers. The name is that of the started file, as Mono names a managed
+                ' engine after its runtime. Comskip's name is matched in any case.
+                If Path.GetFileNameWithoutExtension(iProcess.StartInfo.FileName) = "ffmpeg" Then
                     AddHandler iProcess.ErrorDataReceived, AddressOf ffmpegOutputHandler
                     AddHandler iProcess.Exited, AddressOf stopffmpeg
                     iProcess.EnableRaisingEvents = True
                     ' ffmpeg writes its progress to stderr, and StandardError must be redirected
                     ' for this call.
                     iProcess.BeginErrorReadLine()
-                ElseIf iProcess.ProcessName = "comskip" Then
+                ElseIf Path.GetFileNameWithoutExtension(iProcess.StartInfo.FileName).ToLower = "comskip" Then
                     AddHandler iProcess.Exited, AddressOf stopComskip
                     AddHandler logFSW.Changed, AddressOf ComskipOutputHandler
                     iProcess.EnableRaisingEvents = True

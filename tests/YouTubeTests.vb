@@ -32,34 +32,6 @@ Public Class YouTubeTests
         Return service
     End Function
 
-    ''' <summary>Runs act, then handles the first dialog of type T that it opens, and closes it.</summary>
-    Private Shared Sub WithDialog(Of T As Form)(ByVal act As Action, ByVal handle As Action(Of T))
-        Dim done As Boolean, failure As Exception = Nothing
-        Dim poll As New Windows.Forms.Timer With {.Interval = 100}
-        AddHandler poll.Tick, Sub()
-                                  Dim dlg As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
-                                  If dlg Is Nothing OrElse Not dlg.Visible Then Return
-                                  poll.Stop()
-                                  Try
-                                      handle(dlg)
-                                  Catch ex As Exception
-                                      failure = ex
-                                  End Try
-                                  dlg.Close()
-                                  done = True
-                              End Sub
-        poll.Start()
-        act()
-        Dim waited As Stopwatch = Stopwatch.StartNew()
-        Do Until done OrElse waited.Elapsed.TotalSeconds > 60
-            Application.DoEvents()
-            Thread.Sleep(20)
-        Loop
-        poll.Dispose()
-        If failure IsNot Nothing Then Throw failure
-        Assert.True(done)
-    End Sub
-
     <Fact>
     Public Sub UserManagerAddsUsersAuthorizesThemAndRemovesOne()
         OnUi(Sub()
@@ -102,28 +74,40 @@ Public Class YouTubeTests
                  Next
                  frm.cmbPresets.SelectedIndex = Mods.frameJobType.M_YouTubeRaw_Up
                  Dim statuses As New List(Of String)
-                 WithDialog(Of frmYouTubeUploder)(AddressOf frm.cmdAdd.PerformClick,
-                     Sub(up)
-                         For Each user As String In {"dan@example.com", "cat@example.com"}
-                             up.cmbUsers.SelectedItem = user
-                             up.btnCheck.PerformClick()
-                             statuses.Add(up.lblStatus.Text)
-                         Next
-                         up.btnAddToGrid.PerformClick()
-                         statuses.Add(grid.Rows.Count & " " & up.lblFile.Text)
-                         For Each clip As String() In {New String() {"Tom & Jerry", "first <clip>", "cartoon cat"}, New String() {"clipB", "second clip", "more tags"}}
-                             up.txtTitle.Text = clip(0)
-                             up.txtDescription.Text = clip(1)
-                             up.txtTags.Text = clip(2)
-                             up.btnAddToGrid.PerformClick()
-                             statuses.Add(up.lblFile.Text)
-                         Next
-                     End Sub)
+                 WhenShown(Function(f) TypeOf f Is frmYouTubeUploder,
+                           Sub(f)
+                               Dim up = CType(f, frmYouTubeUploder)
+                               For Each user As String In {"dan@example.com", "cat@example.com"}
+                                   up.cmbUsers.SelectedItem = user
+                                   up.btnCheck.PerformClick()
+                                   statuses.Add(up.lblStatus.Text)
+                               Next
+                               up.btnAddToGrid.PerformClick()
+                               statuses.Add(grid.Rows.Count & " " & up.lblFile.Text)
+                               For Each clip As String() In {New String() {"Tom & Jerry", "first <clip>", "cartoon cat"}, New String() {"clipB", "second clip", "more tags"}}
+                                   up.txtTitle.Text = clip(0)
+                                   up.txtDescription.Text = clip(1)
+                                   up.txtTags.Text = clip(2)
+                                   up.btnAddToGrid.PerformClick()
+                                   statuses.Add(up.lblFile.Text)
+                               Next
+                               up.Close()
+                           End Sub)
+                 frm.cmdAdd.PerformClick()
                  Assert.Equal({Uploader.msgNG, Uploader.msgOK, "0 File: 1 of 2", "File: 2 of 2", ""}, statuses)
                  Assert.Contains("uTubeTitle:=Tom & Jerry~±ÇuTubeDescription:=first <clip>~±ÇuTubeCategory:=Film~±ÇuTubeKeywords:=cartoon cat~±ÇuTubeUsername:=cat@example.com~±Ç", grid.Rows(0).Cells("Options").Value.ToString)
                  frm.cmbOutputPath.Text = Folder
                  Dim links As New List(Of String)
-                 WithDialog(Of frmAllDone)(AddressOf frm.cmdGo.PerformClick, Sub(done) links.AddRange(done.lstOutputDir.Items.Cast(Of ListViewItem).Select(Function(i) i.Text)))
+                 WhenShown(Function(f) TypeOf f Is frmAllDone, Sub(f)
+                                                                   links.AddRange(CType(f, frmAllDone).lstOutputDir.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+                                                                   f.Close()
+                                                               End Sub)
+                 frm.cmdGo.PerformClick()
+                 Dim waited As Stopwatch = Stopwatch.StartNew()
+                 Do Until frm.cmdGo.Enabled AndAlso links.Count > 0 OrElse waited.Elapsed.TotalMinutes > 1
+                     Application.DoEvents()
+                     Thread.Sleep(20)
+                 Loop
                  grid.Rows.Clear()
                  Assert.Equal(2, links.Count)
                  For Each link As String In links

@@ -122,7 +122,7 @@ Namespace My
 
         <Global.System.Configuration.UserScopedSettingAttribute(), _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
-         Global.System.Configuration.DefaultSettingValueAttribute("notepad.exe")> _
+         Global.System.Configuration.DefaultSettingValueAttribute("xdg-open")> _
         Public Property sScriptEditor() As String
             Get
                 Return CType(Me("sScriptEditor"), String)
@@ -406,6 +406,15 @@ Namespace My
             Set(ByVal value As String)
                 Me("DeleteFileTypes") = value
             End Set
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("ftp://download.example/public_html")> _
+        Public ReadOnly Property sUpdateFtpFolder() As String
+            Get
+                Return CType(Me("sUpdateFtpFolder"), String)
+            End Get
         End Property
 
         <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
