@@ -23,6 +23,9 @@ Public Module TestHost
                                   End Sub)
             uiThread.SetApartmentState(ApartmentState.STA)
             uiThread.IsBackground = True
+            ' The main window is disposed while it lives: Mono's finalizer would lay it out again, with
+            ' its images already finalized, for the dialogs it still owns, and fail the unload.
+            AddHandler AppDomain.CurrentDomain.DomainUnload, Sub() OnUi(Sub() Application.OpenForms.OfType(Of KissDejaVu.MainFrm)().ToList().ForEach(Sub(f) f.Dispose()))
             uiThread.Start()
         End If
         Dim failure As Exception = Nothing

@@ -72,6 +72,7 @@ Public Class YouTubeTests
                      File.WriteAllBytes(clip, Enumerable.Repeat(CByte(Asc(name(4))), 12000).ToArray())
                      sources.Items.Add(New ListViewItem(New String() {name & ".avi", clip, clip})).Selected = True
                  Next
+                 Dim preset As Integer = frm.cmbPresets.SelectedIndex
                  frm.cmbPresets.SelectedIndex = Mods.frameJobType.M_YouTubeRaw_Up
                  Dim statuses As New List(Of String)
                  WhenShown(Function(f) TypeOf f Is frmYouTubeUploder,
@@ -108,7 +109,10 @@ Public Class YouTubeTests
                      Application.DoEvents()
                      Thread.Sleep(20)
                  Loop
+                 ' The window is left as it was: the preset, no rows, and the stop flag that a run leaves set.
                  grid.Rows.Clear()
+                 frm.cmbPresets.SelectedIndex = preset
+                 GetType(MainFrm).GetField("processStoppedByUser", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(frm, False)
                  Assert.Equal(2, links.Count)
                  For Each link As String In links
                      Dim id As String = link.Replace("http://www.youtube.com/watch?v=", "")
