@@ -444,8 +444,12 @@ Partial Friend Class MainFrm
 
     Private Sub AddYouTube(ByVal sender As Object, ByVal e As YouTubeClipAddedEventArgs)
         ' The event args are passed on so the title, description and other upload fields end up in
-        ' the extra options.
+        ' the extra options. Mono disables this window under the modal upload form, and ItemsAdder
+        ' would then read every setting as a disabled one ("-"), so the window is enabled meanwhile.
+        Dim underModal As Boolean = Not Enabled
+        Enabled = True
         ItemsAdder(e.Filename, e.FullPath, e)
+        Enabled = Not underModal
         EndWait()
     End Sub
 

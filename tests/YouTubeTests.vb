@@ -72,8 +72,9 @@ Public Class YouTubeTests
                      File.WriteAllBytes(clip, Enumerable.Repeat(CByte(Asc(name(4))), 12000).ToArray())
                      sources.Items.Add(New ListViewItem(New String() {name & ".avi", clip, clip})).Selected = True
                  Next
-                 Dim preset As Integer = frm.cmbPresets.SelectedIndex
-                 frm.cmbPresets.SelectedIndex = Mods.frameJobType.M_YouTubeRaw_Up
+                 Dim preset As Integer = frm.cmbPresets.SelectedIndex, keepDar As Boolean = frm.chkKeepDAR.Checked
+                 frm.cmbPresets.SelectedIndex = Mods.frameJobType.K_YouTubeSD_Up
+                 frm.chkKeepDAR.Checked = False
                  Dim statuses As New List(Of String)
                  WhenShown(Function(f) TypeOf f Is frmYouTubeUploder,
                            Sub(f)
@@ -85,18 +86,23 @@ Public Class YouTubeTests
                                Next
                                up.btnAddToGrid.PerformClick()
                                statuses.Add(grid.Rows.Count & " " & up.lblFile.Text)
-                               For Each clip As String() In {New String() {"Tom & Jerry", "first <clip>", "cartoon cat"}, New String() {"clipB", "second clip", "more tags"}}
+                               For Each clip As String() In {New String() {"clipA", "first clip", "cartoon cat"}, New String() {"Tom & Jerry", "second <clip>", "more tags"}}
                                    up.txtTitle.Text = clip(0)
                                    up.txtDescription.Text = clip(1)
                                    up.txtTags.Text = clip(2)
                                    up.btnAddToGrid.PerformClick()
                                    statuses.Add(up.lblFile.Text)
+                                   ' Raw Feed for the second clip, as choosing it in the form does.
+                                   frm.cmbPresets.SelectedIndex = Mods.frameJobType.M_YouTubeRaw_Up
                                Next
                                up.Close()
                            End Sub)
                  frm.cmdAdd.PerformClick()
                  Assert.Equal({Uploader.msgNG, Uploader.msgOK, "0 File: 1 of 2", "File: 2 of 2", ""}, statuses)
-                 Assert.Contains("uTubeTitle:=Tom & Jerry~±ÇuTubeDescription:=first <clip>~±ÇuTubeCategory:=Film~±ÇuTubeKeywords:=cartoon cat~±ÇuTubeUsername:=cat@example.com~±Ç", grid.Rows(0).Cells("Options").Value.ToString)
+                 Assert.Equal("500", grid.Rows(0).Cells("BR(v)").Value)
+                 Assert.Contains("uTubeTitle:=Tom & Jerry~±ÇuTubeDescription:=second <clip>~±ÇuTubeCategory:=Film~±ÇuTubeKeywords:=more tags~±ÇuTubeUsername:=cat@example.com~±Ç", grid.Rows(1).Cells("Options").Value.ToString)
+                 ' The SD clip's encode belongs to the encode tests; the raw one is uploaded as it is.
+                 grid.Rows.RemoveAt(0)
                  frm.cmbOutputPath.Text = Folder
                  Dim links As New List(Of String)
                  WhenShown(Function(f) TypeOf f Is frmAllDone, Sub(f)
@@ -109,19 +115,15 @@ Public Class YouTubeTests
                      Application.DoEvents()
                      Thread.Sleep(20)
                  Loop
-                 ' The window is left as it was: the preset, no rows, and the stop flag that a run leaves set.
+                 ' The window is left as it was: preset, no rows, and the stop flag that a run leaves set.
                  grid.Rows.Clear()
                  frm.cmbPresets.SelectedIndex = preset
+                 frm.chkKeepDAR.Checked = keepDar
                  GetType(MainFrm).GetField("processStoppedByUser", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(frm, False)
-                 Assert.Equal(2, links.Count)
-                 For Each link As String In links
-                     Dim id As String = link.Replace("http://www.youtube.com/watch?v=", "")
-                     Assert.Equal(11, id.Length)
-                     Dim entry As String = File.ReadAllText(Path.Combine(kept, id & ".xml"))
-                     Dim title As String = If(entry.Contains("Tom &amp; Jerry"), "A", "B")
-                     Assert.Contains(If(title = "A", "<media:description type=""plain"">first &lt;clip&gt;<", "second clip"), entry)
-                     Assert.Equal(File.ReadAllBytes(Path.Combine(Folder, "clip" & title & ".avi")), File.ReadAllBytes(Path.Combine(kept, id & ".avi")))
-                 Next
+                 Dim id As String = links.Single().Replace("http://www.youtube.com/watch?v=", "")
+                 Dim entry As String = File.ReadAllText(Path.Combine(kept, id & ".xml"))
+                 Assert.Contains("<media:title type=""plain"">Tom &amp; Jerry</media:title><media:description type=""plain"">second &lt;clip&gt;</media:description>", entry)
+                 Assert.Equal(File.ReadAllBytes(Path.Combine(Folder, "clipB.avi")), File.ReadAllBytes(Path.Combine(kept, id & ".avi")))
              End Sub)
     End Sub
 
