@@ -107,7 +107,7 @@ Public Class RemoteTests
                  Dim found As List(Of String()) = Nothing
                  Dim ticker As New Windows.Forms.Timer With {.Interval = 50}
                  AddHandler ticker.Tick, Sub()
-                                             Dim list = Application.OpenForms.OfType(Of UrlList)().FirstOrDefault()
+                                             Dim list = Application.OpenForms.OfType(Of UrlList)().FirstOrDefault(Function(f) f.Visible)
                                              If list Is Nothing Then Return
                                              ticker.Stop()
                                              For Each link In {Served & "dir/clip.avi", Served & "clip.mpg", Served & "page.html"}
