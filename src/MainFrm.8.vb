@@ -627,7 +627,7 @@ Partial Friend Class MainFrm
             myaChannels = getText(cmbCHs)
 
             myFieldOrderNumb = ""
-            myDurationStr = ""
+            myDurationStr = "-"
             Dim checkDiff As Double = 0
             If chkDuration.Checked And txtClipDuration.Value > 0 Then
                 ' If the user declines a duration longer than the source, the source length is
