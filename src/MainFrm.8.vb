@@ -364,7 +364,7 @@ Partial Friend Class MainFrm
     End Sub
 
     Private Sub cmdAdd_LoseFocus(ByVal sender As Object, ByVal e As EventArgs) _
-                                Handles cmdAdd.MouseLeave, cmdAdd.Leave, btnInfo.MouseEnter, btnInfo.Enter
+                                Handles cmdAdd.MouseLeave, cmdAdd.Leave, btnInfo.MouseLeave, btnInfo.Leave
         lstFileNames.ClearSelectedItems = True
     End Sub
 
