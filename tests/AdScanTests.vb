@@ -61,6 +61,8 @@ Public Class AdScanTests
                  Dim console = Field(frm, "frmConsole")
                  If console.GetValue(frm) Is Nothing Then Run(frm, "ConsoleSetup")
                  Field(frm, "MovieOutputDir").SetValue(frm, out)
+                 ' As a run's start does, the stop flag that the last run left set is cleared.
+                 Field(frm, "processStoppedByUser").SetValue(frm, False)
                  ' As A_RunJob does for a scan, the name suffix is blanked while comskip runs.
                  Dim suffix As String = appendStr
                  appendStr = ""

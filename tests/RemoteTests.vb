@@ -104,6 +104,8 @@ Public Class RemoteTests
     Public Sub UrlListTicksFoundLinksAndAddsThemToTheGrid()
         OnUi(Sub()
                  Dim frm = MainWindow()
+                 ' A preset with its video bitrate in use, whatever an earlier test left chosen.
+                 frm.cmbPresets.SelectedItem = "MPEG-4"
                  Dim found As List(Of String()) = Nothing
                  Dim ticker As New Windows.Forms.Timer With {.Interval = 50}
                  AddHandler ticker.Tick, Sub()
