@@ -9,6 +9,8 @@ Module Program
             args = args.Skip(1).ToArray()
         End If
         Select Case tool
+            Case "youtube" : Return YouTubeServer.Main(args)
+            Case "comskip" : Return Comskip.Main(args)
             Case "xdg-open" : Return XdgOpen.Main(args)
             Case "ffmpeg" : Return Ffmpeg.Main(args)
             Case "wmdmcmd" : Return Wmdmcmd.Main(args)

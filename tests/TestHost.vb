@@ -16,6 +16,9 @@ Public Module TestHost
         If uiThread Is Nothing Then
             Directory.CreateDirectory(Path.Combine(Folder, "Engines"))
             Directory.SetCurrentDirectory(Folder)
+            ' Mono's form finalizers at the unload lay out the owner with images already finalized,
+            ' which hangs the unload; the forms are left to the end of the process.
+            AddHandler AppDomain.CurrentDomain.DomainUnload, Sub() Application.OpenForms.Cast(Of Form).ToList.ForEach(AddressOf GC.SuppressFinalize)
             uiThread = New Thread(Sub()
                                       For Each a In work.GetConsumingEnumerable()
                                           a()
@@ -23,6 +26,9 @@ Public Module TestHost
                                   End Sub)
             uiThread.SetApartmentState(ApartmentState.STA)
             uiThread.IsBackground = True
+            ' The main window is disposed while it lives: Mono's finalizer would lay it out again, with
+            ' its images already finalized, for the dialogs it still owns, and fail the unload.
+            AddHandler AppDomain.CurrentDomain.DomainUnload, Sub() OnUi(Sub() Application.OpenForms.OfType(Of KissDejaVu.MainFrm)().ToList().ForEach(Sub(f) f.Dispose()))
             uiThread.Start()
         End If
         Dim failure As Exception = Nothing
