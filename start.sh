@@ -20,5 +20,7 @@ trap 'kill $(jobs -p) 2> /dev/null' EXIT
 # The update server: Update.xml over FTP, the installer over HTTP.
 /usr/bin/python3 -m pyftpdlib -i 127.0.0.1 -p 8621 -d stubs/update -u USERNAME -P PASSWORD > /dev/null 2>&1 &
 /usr/bin/python3 -m http.server -b 127.0.0.1 -d stubs/update 8622 > /dev/null 2>&1 &
+# The sign-in and upload service, with its accounts in run/youtube/users.txt ("name password" a line).
+mono stubs/bin/Debug/Stubs.exe youtube 8623 run/youtube > /dev/null 2>&1 &
 cd run
 if [ -z "$DISPLAY" ]; then xvfb-run -a -s "-screen 0 1280x1024x24" mono KissDejaVu.exe "$@"; else mono KissDejaVu.exe "$@"; fi

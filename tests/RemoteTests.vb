@@ -104,10 +104,12 @@ Public Class RemoteTests
     Public Sub UrlListTicksFoundLinksAndAddsThemToTheGrid()
         OnUi(Sub()
                  Dim frm = MainWindow()
+                 ' A preset with its video bitrate in use, whatever an earlier test left chosen.
+                 frm.cmbPresets.SelectedItem = "MPEG-4"
                  Dim found As List(Of String()) = Nothing
                  Dim ticker As New Windows.Forms.Timer With {.Interval = 50}
                  AddHandler ticker.Tick, Sub()
-                                             Dim list = Application.OpenForms.OfType(Of UrlList)().FirstOrDefault()
+                                             Dim list = Application.OpenForms.OfType(Of UrlList)().FirstOrDefault(Function(f) f.Visible)
                                              If list Is Nothing Then Return
                                              ticker.Stop()
                                              For Each link In {Served & "dir/clip.avi", Served & "clip.mpg", Served & "page.html"}
