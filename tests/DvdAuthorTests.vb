@@ -52,7 +52,7 @@ Public Class DvdAuthorTests
                  Process.Start("ffmpeg", String.Format("-v error -y -f lavfi -i testsrc=d=3:s=720x{0}:r={1} -f lavfi -i sine=d=3:r=48000 -c:v mpeg2video -c:a ac3 -f dvd {2}", height, rate, clip)).WaitForExit()
                  settings.Item("TabSettings" & tab) = settings.Properties("TabSettings" & tab).DefaultValue.ToString.Replace("BackGroundColor:=-16777088", "BackGroundColor:=-65536").Replace("txtPlayLocX:=Center", "txtPlayLocX:=20")
                  Dim frm = MainWindow()
-                 Dim presetBefore = frm.cmbPresets.SelectedItem
+                 Dim presetBefore = frm.cmbPresets.SelectedItem, allDone As Form = Nothing
                  Try
                      frm.chkOverWriteOn.Checked = True
                      ' The console window stays hidden, so it takes the focus from no later test.
@@ -66,12 +66,17 @@ Public Class DvdAuthorTests
                          frm.cmdSelAll.PerformClick()
                          frm.cmdAdd.PerformClick()
                      Next
-                     WhenShown(Function(f) TypeOf f Is KissDejaVu.frmAllDone, Sub(f) f.Close())
+                     WhenShown(Function(f) TypeOf f Is KissDejaVu.frmAllDone, Sub(f)
+                                                                                    allDone = f
+                                                                                    f.Close()
+                                                                                End Sub)
                      frm.cmdGo.PerformClick()
                      Do
                          Application.DoEvents()
                      Loop Until frm.cmdGo.Enabled
                  Finally
+                     ' Disposed here, as Mono's finalizer of a closed dialog lays out its owner again.
+                     If allDone IsNot Nothing Then allDone.Dispose()
                      frm.grpOutput.Controls.OfType(Of DataGridView)().Single().Rows.Clear()
                      frm.cmbPresets.SelectedItem = presetBefore
                      ' A finished run leaves the stop flag set, which the steps run alone by other tests read.

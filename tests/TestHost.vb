@@ -16,9 +16,6 @@ Public Module TestHost
         If uiThread Is Nothing Then
             Directory.CreateDirectory(Path.Combine(Folder, "Engines"))
             Directory.SetCurrentDirectory(Folder)
-            ' Mono's form finalizers at the unload lay out the owner with images already finalized,
-            ' which hangs the unload; the forms are left to the end of the process.
-            AddHandler AppDomain.CurrentDomain.DomainUnload, Sub() Application.OpenForms.Cast(Of Form).ToList.ForEach(AddressOf GC.SuppressFinalize)
             uiThread = New Thread(Sub()
                                       For Each a In work.GetConsumingEnumerable()
                                           a()
