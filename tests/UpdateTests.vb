@@ -3,14 +3,22 @@ Public Class UpdateTests
     Implements IDisposable
     Private ReadOnly servers As New List(Of Process)
     Private ReadOnly root As String = Path.Combine(Folder, "update")
+    Private ReadOnly ftpPort As Integer = FreePort(), httpPort As Integer = FreePort()
+
+    Private Shared Function FreePort() As Integer
+        Dim probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        probe.Start()
+        FreePort = CType(probe.LocalEndpoint, Net.IPEndPoint).Port
+        probe.Stop()
+    End Function
 
     Public Sub New()
         Directory.CreateDirectory(Path.Combine(root, "public_html"))
         File.WriteAllBytes(Path.Combine(root, "setup.msi"), Enumerable.Repeat(CByte(7), 30000).ToArray())
-        For Each server In {"pyftpdlib -i 127.0.0.1 -p 8631 -u USERNAME -P PASSWORD -d " & root, "http.server -b 127.0.0.1 -d " & root & " 8632"}
+        For Each server In {"pyftpdlib -i 127.0.0.1 -p " & ftpPort & " -u USERNAME -P PASSWORD -d " & root, "http.server -b 127.0.0.1 -d " & root & " " & httpPort}
             servers.Add(Process.Start(New ProcessStartInfo("/usr/bin/python3", "-m " & server) With {.UseShellExecute = False, .RedirectStandardError = True}))
         Next
-        For Each port In {8631, 8632}
+        For Each port In {ftpPort, httpPort}
             Dim limit As Date = Now.AddSeconds(20)
             Do
                 Try
@@ -22,7 +30,7 @@ Public Class UpdateTests
                 End Try
             Loop
         Next
-        KissDejaVu.My.MySettings.Default("sUpdateFtpFolder") = "ftp://127.0.0.1:8631/public_html"
+        KissDejaVu.My.MySettings.Default("sUpdateFtpFolder") = "ftp://127.0.0.1:" & ftpPort & "/public_html"
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -32,7 +40,7 @@ Public Class UpdateTests
     Private Sub Publish(ByVal version As String)
         File.WriteAllText(Path.Combine(root, "public_html", "Update.xml"), "<?xml version=""1.0"" encoding=""utf-8""?><Settings>" &
             "<Setting name=""ProductVersion"">" & version & "</Setting><Setting name=""ProductName"">KissDejaVu</Setting>" &
-            "<Setting name=""ProductDownloadUri"">http://127.0.0.1:8632/setup.msi</Setting><Setting name=""ProductChangeLog"">Log " & version & "</Setting></Settings>")
+            "<Setting name=""ProductDownloadUri"">http://127.0.0.1:" & httpPort & "/setup.msi</Setting><Setting name=""ProductChangeLog"">Log " & version & "</Setting></Settings>")
     End Sub
 
     ''' <summary>Answers the next message box with the button of that text, and returns its caption.</summary>
