@@ -65,6 +65,7 @@ Public Class YouTubeTests
                  Dim kept As String = StandIn()
                  Dim frm = MainWindow()
                  Dim grid = frm.grpOutput.Controls.OfType(Of DataGridView)().Single()
+                 grid.Rows.Clear()
                  Dim sources = frm.grpBox1.Controls.OfType(Of MyListView)().Single()
                  sources.Items.Clear()
                  For Each name As String In {"clipA", "clipB"}
