@@ -18,6 +18,8 @@ Public Class GridTests
         frm.cmbPresets.SelectedIndex = 4
         frm.chkKeepDAR.Checked = False
         frm.cmbSrcPath.Text = clips
+        ' A wait that an earlier test left open keeps Refresh disabled, and a disabled button ignores PerformClick.
+        frm.btnRefresh.Enabled = True
         frm.btnRefresh.PerformClick()
         frm.cmdSelAll.PerformClick()
         frm.cmdAdd.PerformClick()
