@@ -29,6 +29,19 @@ Public Class MyDataGridView
         If keptRows.Length >= 2 Then Array.ForEach(keptRows, Sub(r) r.Selected = True)
     End Sub
 
+    ''' <summary>
+    ''' Keeps the text "True" or "False" that rows are made of as a Boolean. Windows converts the
+    ''' text when it paints the box; Mono's check box paints only a Boolean value as ticked.
+    ''' </summary>
+    Friend Class CheckBoxCell
+        Inherits DataGridViewCheckBoxCell
+        Protected Overrides Function SetValue(ByVal rowIndex As Integer, ByVal value As Object) As Boolean
+            Dim ticked As Boolean
+            If TypeOf value Is String AndAlso Boolean.TryParse(value, ticked) Then value = ticked
+            Return MyBase.SetValue(rowIndex, value)
+        End Function
+    End Class
+
     Private Sub dgvDimensions()
         With Me
             Mods.SetDgvSize(Me)
@@ -60,6 +73,7 @@ Public Class MyDataGridView
                 If MyConst.dgColumns(index).Equals("2-Pass") Or MyConst.dgColumns(index).Equals("Hi-Q") Or MyConst.dgColumns(index).Equals("Encode") _
                     Or MyConst.dgColumns(index).Equals("- Ad(s)") Or MyConst.dgColumns(index).Equals("Demux") Then
                     Dim dgcb As New DataGridViewCheckBoxColumn(False)
+                    dgcb.CellTemplate = New CheckBoxCell
                     dgcb.Name = MyConst.dgColumns(index)
                     .Columns.Add(dgcb)
                 Else

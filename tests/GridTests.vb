@@ -143,6 +143,42 @@ Public Class GridTests
              End Sub)
     End Sub
 
+    ''' <summary>Which of a row's check boxes are drawn ticked: those with more dark pixels than the row's emptiest box.</summary>
+    Private Shared Function DrawnTicked(ByVal grid As DataGridView, ByVal row As Integer) As Boolean()
+        Dim boxes = grid.Columns.OfType(Of DataGridViewCheckBoxColumn)().Select(Function(c) grid.GetCellDisplayRectangle(c.Index, row, True)).ToArray()
+        Using shot As New Bitmap(grid.Width, grid.Height)
+            grid.DrawToBitmap(shot, New Rectangle(Point.Empty, grid.Size))
+            Dim dark = boxes.Select(Function(b) Enumerable.Range(b.Left + 2, b.Width - 4).Sum(Function(x) Enumerable.Range(b.Top + 2, b.Height - 4).Count(Function(y) shot.GetPixel(x, y).GetBrightness() < 0.3))).ToArray()
+            Return dark.Select(Function(d) d > dark.Min()).ToArray()
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub CheckBoxesShowEachRowsStepsAndADoubleClickTogglesDemux()
+        OnUi(Sub()
+                 Dim frm = MainWindow()
+                 Dim grid = NewProjectWith(frm, "a")
+                 grid.Width = 1200 ' every column shown
+                 For Each preset In {"MP3", "NTSC Wide"}
+                     frm.cmbPresets.SelectedItem = preset
+                     frm.chkKeepDAR.Checked = False
+                     frm.cmdSelAll.PerformClick()
+                     frm.cmdAdd.PerformClick()
+                 Next
+                 ' Hi-Q, 2-Pass, Encode, - Ad(s), Demux of the MPEG-2, MP3 and NTSC Wide rows.
+                 Assert.Equal({True, False, True, False, False}, DrawnTicked(grid, 0))
+                 Assert.Equal({False, False, True, False, False}, DrawnTicked(grid, 1))
+                 Assert.Equal({True, False, True, False, True}, DrawnTicked(grid, 2))
+                 For Each demux In {False, True}
+                     grid.ClearSelection()
+                     grid.Rows(2).Selected = True
+                     Raise(grid, "OnCellDoubleClick", New DataGridViewCellEventArgs(grid.Columns("Demux").Index, 2))
+                     Assert.Equal({True, False, True, False, demux}, DrawnTicked(grid, 2))
+                 Next
+                 frm.tsBtnRemovePrj.PerformClick()
+             End Sub)
+    End Sub
+
     <Fact>
     Public Sub FileAssociationWritesThenRemovesItsKeys()
         OnUi(Sub()
