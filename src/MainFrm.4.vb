@@ -664,7 +664,9 @@ Partial Friend Class MainFrm
             cmbControl.Items.Remove(NewItemSelected)
             cmbControl.Items.Insert(0, NewItemSelected)
         End If
-        ' Selecting the item raises the combo's selection events.
+        ' Selecting the item raises the combo's selection events. Mono keeps index 0 selected through
+        ' the insert above, with the old text, so the selection is cleared first.
+        cmbControl.SelectedIndex = -1
         cmbControl.SelectedItem = NewItemSelected
     End Sub
 End Class

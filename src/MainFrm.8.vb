@@ -10,6 +10,10 @@ Partial Friend Class MainFrm
         ' cached player and editor paths are refreshed from them.
         cmbPresets.SelectedIndex = 0
         My.Settings.Reset()
+        ' Windows' bindings show the reset values at once; Mono's keep the old ones until read.
+        For Each settingBinding As Binding In BindingContext(My.Settings).Bindings
+            settingBinding.ReadValue()
+        Next
         RestoreSourceOutputPaths()
         mnuDefaultMediaPlayer.Text = changeMenuText(mnuDefaultMediaPlayer.Text,  _
                                 My.Settings.sMediaPlayer)

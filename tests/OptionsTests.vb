@@ -30,6 +30,47 @@ Public Class OptionsTests
              End Sub)
     End Sub
 
+    ''' <summary>Answers the next folder dialog as a user who picks the folder and presses OK.</summary>
+    Private Shared Sub ChooseFolder(ByVal chosen As String)
+        WhenShown(Function(f) f.GetType().Name = "DialogForm", Sub(f)
+                                                                  Dim dialog = f.GetType().GetField("owner", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f)
+                                                                  CType(dialog, FolderBrowserDialog).SelectedPath = chosen
+                                                                  f.DialogResult = DialogResult.OK
+                                                              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub FoldersChosenWithTheDialogAreShownAndListed()
+        OnUi(Sub()
+                 Dim frm = MainWindow()
+                 Dim source As String = Directory.CreateDirectory(Path.Combine(Folder, "chosen source " & System.Guid.NewGuid.ToString("N"))).FullName
+                 Dim output As String = Directory.CreateDirectory(Path.Combine(Folder, "chosen output " & System.Guid.NewGuid.ToString("N"))).FullName
+                 File.WriteAllText(Path.Combine(source, "picked.mpg"), "")
+                 ChooseFolder(source)
+                 frm.btnSrcPath.PerformClick()
+                 Assert.Equal(source, frm.cmbSrcPath.Text)
+                 frm.btnRefresh.Enabled = True
+                 frm.btnRefresh.PerformClick()
+                 Assert.Equal({"picked.mpg"}, frm.grpBox1.Controls.OfType(Of MyListView)().Single().Items.Cast(Of ListViewItem)().Select(Function(i) i.Text))
+                 ChooseFolder(output)
+                 frm.cmdOutputDir.PerformClick()
+                 Assert.Equal(output, frm.cmbOutputPath.Text)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LoadDefaultsShowsTheDefaultsAtOnce()
+        OnUi(Sub()
+                 Dim frm = MainWindow()
+                 frm.BackColor = Color.Red
+                 frm.chkDuration.Checked = Not frm.chkDuration.Checked
+                 frm.ClearAllSettingsToolStripMenuItem.PerformClick()
+                 Assert.Equal(KissDejaVu.My.MySettings.Default.sBackColor, frm.BackColor)
+                 Assert.NotEqual(Color.Red, frm.BackColor)
+                 Assert.Equal(KissDejaVu.My.MySettings.Default.sDuration, frm.chkDuration.Checked)
+             End Sub)
+    End Sub
+
     <Fact>
     Public Sub ChosenThemeIsAppliedAndKept()
         OnUi(Sub()
