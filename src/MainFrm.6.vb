@@ -361,17 +361,19 @@ case5:
 
                         Case 2, 3
                             ' appendStr is blanked while comskip runs and restored before the
-                            ' demux, so only the demux sees it.
+                            ' demux, so only the demux sees it; a refused row restores it too.
+                            ' The cut list names the audio format that the demux writes.
                             Dim s_appendStr As String = appendStr
                             appendStr = ""
 
                             If FileTypeOk(fullpath, ComskipFileTypes) Then
                                 makeDir(Filename, False)
-                                runComSkip(fullpath, strACodecNotLong)
+                                runComSkip(fullpath, streamToDemux)
                                 appendStr = s_appendStr
                                 runDemux(fullpath, streamToDemux, "")
                                 DG1.Invoke(New DG_CommentsOK_Invoker(AddressOf DG_CommentsOK), New Object() {"Comskip", Job})
                             Else
+                                appendStr = s_appendStr
                                 DG1.Invoke(New DG_CommentsNG_Invoker(AddressOf DG_CommentsNG), New Object() {"Comskip", Job})
                             End If
                             Continue For

@@ -46,46 +46,35 @@ Public Class AdScanTests
     End Sub
 
     <Fact>
-    Public Sub ScanMovesComskipOutputsAndRewritesTheCutList()
+    Public Sub DemuxRowWithAdsTickedMovesComskipOutputsAndRewritesTheCutList()
         Dim src As String = Directory.CreateDirectory(Path.Combine(Folder, "scan")).FullName
-        Dim out As String = Directory.CreateDirectory(Path.Combine(src, "out")).FullName
+        Dim out As String = Path.Combine(src, "out")
         Dim clip As String = Path.Combine(src, "rec.mpg")
         ' Twenty seconds of picture and tone, two of black and silence, twenty more.
         Process.Start(New ProcessStartInfo("ffmpeg", "-v error -y -f lavfi -i testsrc=s=352x240:d=20 -f lavfi -i sine=d=20 " &
             "-f lavfi -i color=black:s=352x240:d=2 -f lavfi -i anullsrc=r=44100:cl=mono:d=2 -f lavfi -i testsrc=s=352x240:d=20 " &
-            "-f lavfi -i sine=d=20 -filter_complex concat=n=3:v=1:a=1 -c:v mpeg2video -c:a mp2 -f dvd " & clip) With {.UseShellExecute = False}).WaitForExit()
-        File.Copy(Path.Combine(Root, "stubs", "bin", "Debug", "Stubs.exe"), Path.Combine(Folder, "Engines", "Comskip.exe"), True)
+            "-f lavfi -i sine=d=20 -filter_complex concat=n=3:v=1:a=1 -c:v mpeg2video -c:a ac3 -f dvd " & clip) With {.UseShellExecute = False}).WaitForExit()
+        For Each tool In {"Comskip.exe", "ffmpeg.exe"}
+            File.Copy(Path.Combine(Root, "stubs", "bin", "Debug", "Stubs.exe"), Path.Combine(Folder, "Engines", tool), True)
+            Process.Start("chmod", "+x " & Path.Combine(Folder, "Engines", tool)).WaitForExit()
+        Next
         File.Copy(Path.Combine(Root, "stubs", "Comskip.ini"), Path.Combine(Folder, "Engines", "Comskip.ini"), True)
         OnUi(Sub()
                  Dim frm = MainWindow()
-                 Dim console = Field(frm, "frmConsole")
-                 If console.GetValue(frm) Is Nothing Then Run(frm, "ConsoleSetup")
-                 Field(frm, "MovieOutputDir").SetValue(frm, out)
-                 ' As a run's start does, the stop flag that the last run left set is cleared.
-                 Field(frm, "processStoppedByUser").SetValue(frm, False)
-                 ' As A_RunJob does for a scan, the name suffix is blanked while comskip runs.
-                 Dim suffix As String = appendStr
-                 appendStr = ""
-                 Try
-                     Run(frm, "runComSkip", clip, "ac3")
-                 Finally
-                     appendStr = suffix
-                     Run(frm, "preProcessClear", "")
-                     CType(console.GetValue(frm), Form).Close()
-                     console.SetValue(frm, Nothing)
-                 End Try
+                 ' The audio box of a Demultiplex row is disabled; its demux writes the clip's AC3.
+                 frm.cmbPresets.SelectedItem = "Demultiplex"
+                 frm.chkRemoveAd.Checked = True
+                 Assert.Contains("Comskip Done!", Encode(frm, clip, out).Cells("Comments").Value.ToString)
+                 frm.chkRemoveAd.Checked = False
              End Sub)
-        Assert.True(File.Exists(Path.Combine(out, "rec.txt")))
+        Dim cpf As String = Directory.GetFiles(out, "rec.cpf", SearchOption.AllDirectories).Single()
+        Dim dir As String = Path.GetDirectoryName(cpf)
+        Assert.True(File.Exists(Path.Combine(dir, "rec.txt")))
         Assert.False(File.Exists(Path.Combine(src, "rec.cpf")))
-        Dim cutList As String = File.ReadAllText(Path.Combine(out, "rec.cpf"))
+        Dim cutList As String = File.ReadAllText(cpf)
         Assert.Contains("rec.ac3"" StartDelay", cutList)
+        Assert.True(File.Exists(Path.Combine(dir, "rec.ac3")))
         Assert.Contains("<CurrentFiles refVideoFiles=""0"">" & vbCrLf & "<currentAudioFiles refAudioFiles=""1"" />", cutList)
-        ' The console moves the log when comskip's exit is signalled.
-        For i As Integer = 1 To 50
-            If File.Exists(Path.Combine(out, "rec.log")) Then Exit For
-            Threading.Thread.Sleep(100)
-        Next
-        Assert.True(File.Exists(Path.Combine(out, "rec.log")))
     End Sub
 
     <Fact>

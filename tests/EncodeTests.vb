@@ -36,29 +36,6 @@ Public Class EncodeTests
         Return frm
     End Function
 
-    ''' <summary>Drops the clip on the window, runs Go and returns its grid row.</summary>
-    Private Shared Function Encode(ByVal frm As KissDejaVu.MainFrm, ByVal clip As String, ByVal outDir As String) As DataGridViewRow
-        Dim grid = frm.grpOutput.Controls.OfType(Of DataGridView)().Single()
-        grid.Rows.Clear()
-        Directory.CreateDirectory(outDir)
-        frm.cmbOutputPath.Text = outDir
-        frm.chkOverWriteOn.Checked = True
-        ' A shown console would take the focus, and the source list its selection, from later tests.
-        frm.chkShowExtPro.Checked = False
-        ' Dropped on the window, which adds it with the preset and settings shown.
-        GetType(Form).GetMethod("OnDragDrop", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(frm, {New DragEventArgs(New DataObject(DataFormats.FileDrop, {clip}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)})
-        Dim closer As New Timer With {.Interval = 100}
-        AddHandler closer.Tick, Sub() Application.OpenForms.OfType(Of KissDejaVu.frmAllDone).ToList.ForEach(Sub(f) f.Close())
-        closer.Start()
-        frm.cmdGo.PerformClick()
-        Do
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop Until frm.cmdGo.Enabled
-        closer.Dispose()
-        Return grid.Rows(0)
-    End Function
-
     <Fact>
     Public Sub InfoReadsDurationSizeAspectCodecsAndRates()
         OnUi(Sub()
@@ -95,6 +72,18 @@ Public Class EncodeTests
                  For Each part As String In expected.Split(" "c)
                      Assert.Contains(part, found)
                  Next
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ARefusedAdScanRowLeavesTheSuffixOfLaterEncodes()
+        OnUi(Sub()
+                 ' comskip takes no .avi, so the scan row is refused.
+                 Dim scan = Encode(Preset("Ad scan"), Clips(0), Path.Combine(Folder, "out", "refused"))
+                 Assert.StartsWith("Incorrect file type", scan.Cells("Comments").Value.ToString)
+                 Dim outDir As String = Path.Combine(Folder, "out", "after-refused")
+                 Encode(Preset("MPEG-2"), Clips(1), outDir)
+                 Assert.Single(Directory.GetFiles(outDir, "*_New.*", SearchOption.AllDirectories))
              End Sub)
     End Sub
 

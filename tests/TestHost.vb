@@ -65,4 +65,27 @@ Public Module TestHost
                              End Sub
         tmr.Start()
     End Sub
+
+    ''' <summary>Drops the clip on the window, runs Go and returns its grid row.</summary>
+    Friend Function Encode(ByVal frm As KissDejaVu.MainFrm, ByVal clip As String, ByVal outDir As String) As DataGridViewRow
+        Dim grid = frm.grpOutput.Controls.OfType(Of DataGridView)().Single()
+        grid.Rows.Clear()
+        Directory.CreateDirectory(outDir)
+        frm.cmbOutputPath.Text = outDir
+        frm.chkOverWriteOn.Checked = True
+        ' A shown console would take the focus, and the source list its selection, from later tests.
+        frm.chkShowExtPro.Checked = False
+        ' Dropped on the window, which adds it with the preset and settings shown.
+        GetType(Form).GetMethod("OnDragDrop", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(frm, {New DragEventArgs(New DataObject(DataFormats.FileDrop, {clip}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)})
+        Dim closer As New System.Windows.Forms.Timer With {.Interval = 100}
+        AddHandler closer.Tick, Sub() Application.OpenForms.OfType(Of KissDejaVu.frmAllDone).ToList.ForEach(Sub(f) f.Close())
+        closer.Start()
+        frm.cmdGo.PerformClick()
+        Do
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop Until frm.cmdGo.Enabled
+        closer.Dispose()
+        Return grid.Rows(0)
+    End Function
 End Module
