@@ -587,10 +587,9 @@ Partial Public Class frmDvdAuthor
             Me.Close()
         ElseIf btn.Equals(btnDefaults) Then
             Dim ScreenHolder As New Byte
-            ' With Apply to All, every tab is reset. Otherwise, the loop runs from tab 0 up to the
-            ' selected tab's tag.
+            ' With Apply to All, every tab is reset. Otherwise, only the selected tab is.
             If chkApplyAll.Checked = True Then ScreenHolder = tcBgSetup.TabPages.Count - 1 Else : ScreenHolder = tcBgSetup.SelectedTab.Tag
-            For i As Integer = 0 To ScreenHolder
+            For i As Integer = If(chkApplyAll.Checked, 0, ScreenHolder) To ScreenHolder
                 RectSettings(i) = My.Settings.Properties("TabSettings" & i).DefaultValue.ToString
                 CustomTextHolder(i) = Mods.getInfo(RectSettings(i), "ExtraInfoText:=", "±")
                 ' Empty custom text falls back to the product name.

@@ -9,7 +9,7 @@ Public Class DvdAuthorTests
     Public Sub DesignerAlignsAndDragsCaptionsAndOkStoresTheLayout()
         OnUi(Sub()
                  Dim settings = KissDejaVu.My.MySettings.Default
-                 Dim saved = settings.TabSettings0
+                 Dim saved = settings.TabSettings0, savedPal = settings.TabSettings3
                  Dim frm As New KissDejaVu.frmDvdAuthor()
                  Try
                      frm.Show()
@@ -24,12 +24,16 @@ Public Class DvdAuthorTests
                      Mouse(pb, "Down", 90, 59)
                      Mouse(pb, "Move", 100, 64)
                      Mouse(pb, "Up", 100, 64)
+                     ' Load Default on PAL 16:9, without Apply to All, leaves NTSC 4:3 as set.
+                     frm.tcBgSetup.SelectedIndex = 3
+                     frm.btnDefaults.PerformClick()
                      frm.btnOK.PerformClick()
                      Assert.Contains("txtMovieLocX:=Left±txtMovieLocY:=Top±", settings.TabSettings0)
                      Assert.Matches("txtPlayLocX:=\d+±txtPlayLocY:=\d+±", settings.TabSettings0)
                  Finally
                      frm.Dispose()
                      settings.TabSettings0 = saved
+                     settings.TabSettings3 = savedPal
                  End Try
              End Sub)
     End Sub
