@@ -12,8 +12,8 @@ Friend Class DownloadInfo
 
     Public Sub New(ByVal UrlAddress As String, ByVal thisLink As LinkType)
         ' create a download file retriever
-        Dim getResponse As System.Net.HttpWebResponse = Nothing
-        Dim vrequest As System.Net.HttpWebRequest = Nothing
+        Dim getResponse As System.Net.WebResponse = Nothing
+        Dim vrequest As System.Net.WebRequest = Nothing
 
         Select Case thisLink
             Case LinkType.A_YouTube ' from youtube
@@ -44,8 +44,9 @@ Friend Class DownloadInfo
                     UrlAddress = getResponse.ResponseUri.AbsoluteUri
                 End If
             Case LinkType.C_RemoteFile
-                vrequest = DirectCast(System.Net.WebRequest.Create(UrlAddress), System.Net.HttpWebRequest)
-                getResponse = DirectCast(vrequest.GetResponse, System.Net.HttpWebResponse)
+                ' http, https and ftp links alike.
+                vrequest = System.Net.WebRequest.Create(UrlAddress)
+                getResponse = vrequest.GetResponse
                 ' The name is taken from the URI after redirects, not from the address given.
                 iDisplayName = IO.Path.GetFileName(getResponse.ResponseUri.AbsoluteUri)
         End Select
@@ -53,7 +54,7 @@ Friend Class DownloadInfo
         ' finishup
         If getResponse IsNot Nothing Then
             ' ContentLength is -1 when the server sends no length, so FileSize can be -1.
-            SetProperties(iDisplayName, getResponse.ResponseUri.AbsoluteUri, vrequest.Address.AbsolutePath, getResponse.ContentLength)
+            SetProperties(iDisplayName, getResponse.ResponseUri.AbsoluteUri, getResponse.ResponseUri.AbsolutePath, getResponse.ContentLength)
             getResponse.Close()
         End If
     End Sub

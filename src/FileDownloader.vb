@@ -55,7 +55,7 @@ Public Class FileDownloader
         Try
             Dim getFileResponse As WebRequest = WebRequest.Create(iUri)
             getFileResponse.CachePolicy = New System.Net.Cache.RequestCachePolicy(iCacheType)
-            getFileResponse.Credentials = Credential
+            If Credential IsNot Nothing Then getFileResponse.Credentials = Credential
 
             Using rqsResponse As WebResponse = getFileResponse.GetResponse
                 Using responseStream As Stream = getFileResponse.GetResponse.GetResponseStream
@@ -64,10 +64,11 @@ Public Class FileDownloader
                         Using InStream As New FileStream(SaveAsFilename, FileMode.Create)
                             Using WriteBinary As New BinaryWriter(InStream)
                                 Dim sWatch As Stopwatch = Stopwatch.StartNew
+                                Dim block() As Byte
 
                                 ' The loop always reads at least one block and stops once the file
                                 ' length reaches ContentLength. When the server sends no length
-                                ' (-1), only the first block is read.
+                                ' (-1, as Mono's ftp download response does), it stops at a short block.
                                 Do
                                     If iDownloadCanceled Then
                                         InStream.Dispose()
@@ -77,7 +78,8 @@ Public Class FileDownloader
                                         Exit Sub
                                     Else
 
-                                        WriteBinary.Write(responseReader.ReadBytes(byteSize))
+                                        block = responseReader.ReadBytes(byteSize)
+                                        WriteBinary.Write(block)
                                         iTotalBytesReceived = InStream.Length
                                         iTotalmilliSeconds = sWatch.ElapsedMilliseconds
                                         If Me.SyncForm Is Nothing Then
@@ -88,7 +90,7 @@ Public Class FileDownloader
                                             Me.SyncForm.Invoke(New FireOnProgessEvent_Invoker(AddressOf FireOnProgessEvent))
                                         End If
                                     End If
-                                Loop While iTotalBytesReceived < iTotalBytesToReceive
+                                Loop While iTotalBytesReceived < iTotalBytesToReceive OrElse (iTotalBytesToReceive < 0 AndAlso block.Length = byteSize)
 
                                 sWatch.Stop()
                             End Using

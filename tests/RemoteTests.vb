@@ -4,7 +4,7 @@ Imports KissDejaVu.Data
 ''' <summary>Remote sources, served by a listener on loopback that the tests start.</summary>
 Public Class RemoteTests
     Private Shared ReadOnly Clip As Byte() = Enumerable.Range(0, 50000).Select(Function(i) CByte(i Mod 251)).ToArray()
-    Private Shared ReadOnly Served As String = Serve()
+    Private Shared ReadOnly Served As String = Serve(), Ftp As String = ServeFtp()
 
     ''' <summary>/dir/clip.avi and /clip.mpg give Clip with its length, /old.avi redirects to the first, the rest is 404.</summary>
     Private Shared Function Serve() As String
@@ -33,6 +33,15 @@ Public Class RemoteTests
                                       End Sub) With {.IsBackground = True}
         t.Start()
         Return root
+    End Function
+
+    ''' <summary>/clip.avi gives Clip over ftp, from Debian's pyftpdlib, anonymous.</summary>
+    Private Shared Function ServeFtp() As String
+        Dim dir As String = Directory.CreateDirectory(Path.Combine(Folder, "ftp")).FullName, port As Integer = UpdateTests.FreePort()
+        File.WriteAllBytes(Path.Combine(dir, "clip.avi"), Clip)
+        Dim server As Process = UpdateTests.Serve("pyftpdlib -i 127.0.0.1 -p " & port & " -d " & dir, port)
+        AddHandler AppDomain.CurrentDomain.DomainUnload, Sub() server.Kill()
+        Return "ftp://127.0.0.1:" & port & "/"
     End Function
 
     Private Shared Sub PumpUntil(ByVal done As Func(Of Boolean))
@@ -83,21 +92,24 @@ Public Class RemoteTests
     Public Sub DownloadWritesTheFileWithProgressAndDoneAndStopsOnAbort()
         Dim target As String = Path.GetTempFileName()
         Dim reports As Integer, done As FileDownloader.DownloadDoneEventArgs = Nothing
-        For Each abort In {True, False}
-            reports = 0
-            Dim dl As New FileDownloader(Served & "dir/clip.avi", target, Nothing)
-            ' The main window shows the remaining time through TimeSpan.FromSeconds.
-            AddHandler dl.OnProgress, Sub(e)
-                                          TimeSpan.FromSeconds(e.SecsRemaining)
-                                          reports += 1
-                                          If abort Then e.AbortDownload()
-                                      End Sub
-            AddHandler dl.OnDownloadDone, Sub(s, e) done = e
-            dl.Start()
-            Assert.Equal({abort, Not abort}, {done.DownloadCanceled, done.DownloadSuccessful})
-            Assert.Equal(If(abort, 1, 7), reports)
+        ' The ftp server sends no length; the main window downloads with no credentials.
+        For Each link In {Served & "dir/clip.avi", Ftp & "clip.avi"}
+            For Each abort In {True, False}
+                reports = 0
+                Dim dl As New FileDownloader(link, target, Nothing)
+                ' The main window shows the remaining time through TimeSpan.FromSeconds.
+                AddHandler dl.OnProgress, Sub(e)
+                                              TimeSpan.FromSeconds(e.SecsRemaining)
+                                              reports += 1
+                                              If abort Then e.AbortDownload()
+                                          End Sub
+                AddHandler dl.OnDownloadDone, Sub(s, e) done = e
+                dl.Start()
+                Assert.Equal({abort, Not abort}, {done.DownloadCanceled, done.DownloadSuccessful})
+                Assert.Equal(If(abort, 1, 7), reports)
+            Next
+            Assert.Equal(Clip, File.ReadAllBytes(target))
         Next
-        Assert.Equal(Clip, File.ReadAllBytes(target))
     End Sub
 
     <Fact>
@@ -112,7 +124,7 @@ Public Class RemoteTests
                                              Dim list = Application.OpenForms.OfType(Of UrlList)().FirstOrDefault(Function(f) f.Visible)
                                              If list Is Nothing Then Return
                                              ticker.Stop()
-                                             For Each link In {Served & "dir/clip.avi", Served & "clip.mpg", Served & "page.html"}
+                                             For Each link In {Served & "dir/clip.avi", Served & "clip.mpg", Served & "page.html", Ftp & "clip.avi"}
                                                  list.txtAddBox.Text = link
                                                  list.btnAdd2List.PerformClick()
                                              Next
@@ -126,26 +138,29 @@ Public Class RemoteTests
                                                  ticker.Start()
                                                  frm.tsBtnDownloadURI.PerformClick()
                                              End Sub)
-                 Assert.Equal({"clip.avi", "clip.mpg"}, found.Select(Function(f) f(0)))
+                 Assert.Equal({"clip.avi", "clip.mpg", "clip.avi"}, found.Select(Function(f) f(0)))
                  Assert.Equal({Served & "dir/clip.avi", frm.cmbVideoBitrate.Text}, rows(0))
-                 Assert.Equal(2, rows.Count)
+                 Assert.Equal({Served & "dir/clip.avi", Served & "clip.mpg", Ftp & "clip.avi"}, rows.Select(Function(r) r(0)))
              End Sub)
     End Sub
 
-    <Fact>
-    Public Sub TypedLinkIsListedAndAddedLikeALocalClip()
+    ''' <summary>An http link by its redirect, and an ftp link, whose server sends no length.</summary>
+    <Theory>
+    <InlineData(False, "old.avi", "dir/clip.avi", "50000")>
+    <InlineData(True, "clip.avi", "clip.avi", "-1")>
+    Public Sub TypedLinkIsListedAndAddedLikeALocalClip(ByVal overFtp As Boolean, ByVal typed As String, ByVal found As String, ByVal size As String)
         OnUi(Sub()
                  Dim frm = MainWindow()
                  Dim list = frm.grpBox1.Controls.OfType(Of MyListView)().Single()
-                 Dim link As String = Served & "old.avi"
+                 Dim root As String = If(overFtp, Ftp, Served), link As String = root & typed
                  frm.cmbSrcPath.Text = link
                  frm.btnRefresh.PerformClick()
                  PumpUntil(Function() list.Items.Count > 0 AndAlso frm.cmbSrcPath.Enabled)
                  Dim item = list.Items(0)
-                 Assert.Equal({"clip.avi", Served & "dir/clip.avi", "50000"}, {item.Text, item.SubItems(1).Text, item.SubItems(3).Text})
+                 Assert.Equal({"clip.avi", root & found, size}, {item.Text, item.SubItems(1).Text, item.SubItems(3).Text})
                  item.Selected = True
                  Dim rows = RowsAddedBy(frm, AddressOf frm.cmdAdd.PerformClick)
-                 Assert.Equal(Served & "dir/clip.avi", rows.Single()(0))
+                 Assert.Equal(root & found, rows.Single()(0))
                  list.Items.Clear()
                  frm.cmbSrcPath.Items.Remove(link)
              End Sub)
