@@ -13,7 +13,7 @@ Friend Class DownloadInfo
     Public Sub New(ByVal UrlAddress As String, ByVal thisLink As LinkType)
         ' create a download file retriever
         Dim getResponse As System.Net.WebResponse = Nothing
-        Dim vrequest As System.Net.WebRequest = Nothing
+        Dim vrequest As System.Net.HttpWebRequest = Nothing
 
         Select Case thisLink
             Case LinkType.A_YouTube ' from youtube
@@ -45,8 +45,7 @@ Friend Class DownloadInfo
                 End If
             Case LinkType.C_RemoteFile
                 ' http, https and ftp links alike.
-                vrequest = System.Net.WebRequest.Create(UrlAddress)
-                getResponse = vrequest.GetResponse
+                getResponse = System.Net.WebRequest.Create(UrlAddress).GetResponse
                 ' The name is taken from the URI after redirects, not from the address given.
                 iDisplayName = IO.Path.GetFileName(getResponse.ResponseUri.AbsoluteUri)
         End Select
@@ -54,7 +53,7 @@ Friend Class DownloadInfo
         ' finishup
         If getResponse IsNot Nothing Then
             ' ContentLength is -1 when the server sends no length, so FileSize can be -1.
-            SetProperties(iDisplayName, getResponse.ResponseUri.AbsoluteUri, getResponse.ResponseUri.AbsolutePath, getResponse.ContentLength)
+            SetProperties(iDisplayName, getResponse.ResponseUri.AbsoluteUri, If(vrequest IsNot Nothing, vrequest.Address, getResponse.ResponseUri).AbsolutePath, getResponse.ContentLength)
             getResponse.Close()
         End If
     End Sub
