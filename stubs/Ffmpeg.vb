@@ -3,6 +3,10 @@
 ' into the older text the program's parsers read: "Stream #0.0: Video: codec, pixfmt, WxH [PAR a:b
 ' DAR c:d], N kb/s, R tb(r)", "Audio: codec, N Hz, channels, N kb/s", time= in seconds, one
 ' progress line per line, and "Must supply at least one output file" after a bare -i.
+' It also stands in for AviSynth, the Windows frame server through which that build read .avs
+' scripts: an -i input ending in .avs is read as a script, and the clip named in its
+' DirectShowSource("...") call is handed to Debian's ffmpeg in its place, for the probe and the
+' encode. Nothing else of the script is interpreted.
 Imports System.Globalization
 Imports System.Text.RegularExpressions
 
@@ -15,6 +19,10 @@ Module Ffmpeg
         Dim out As New List(Of String), steps As New List(Of Integer())
         Dim size() As Integer = Nothing
         Dim k As Integer = 0
+        Dim at As Integer = Array.IndexOf(args, "-i") + 1
+        If at > 0 AndAlso at < args.Length AndAlso args(at).EndsWith(".avs", StringComparison.OrdinalIgnoreCase) Then
+            args(at) = Regex.Match(File.ReadAllText(args(at)), "DirectShowSource\(""([^""]*)""", RegexOptions.IgnoreCase).Groups(1).Value
+        End If
         Source = args.SkipWhile(Function(a) a <> "-i").Skip(1).FirstOrDefault
         While k < args.Length
             Dim a As String = args(k), v As String = If(k + 1 < args.Length, args(k + 1), "")

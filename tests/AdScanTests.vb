@@ -87,33 +87,4 @@ Public Class AdScanTests
         Next
         Assert.True(File.Exists(Path.Combine(out, "rec.log")))
     End Sub
-
-    <Fact>
-    Public Sub ScriptRowIsWrittenFromATemplate()
-        Dim src As String = Directory.CreateDirectory(Path.Combine(Folder, "avs")).FullName
-        File.WriteAllText(Path.Combine(src, "kdv-avs.mpg"), "")
-        Directory.CreateDirectory(Path.Combine(Folder, "Scripts"))
-        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Scripts", "Plain.avs"), Path.Combine(Folder, "Scripts", "Plain.avs"), True)
-        OnUi(Sub()
-                 Dim frm = MainWindow()
-                 Dim keepDar As Boolean = frm.chkKeepDAR.Checked
-                 Dim grid = CType(Field(frm, "DG1").GetValue(frm), DataGridView)
-                 Run(frm, "FillList", src)
-                 CType(Field(frm, "lstFileNames").GetValue(frm), ListView).Items(0).Selected = True
-                 Run(frm, "addToScript_DropDownOpening", frm.mnuAddToScript, EventArgs.Empty)
-                 Dim template = frm.mnuAddToScript.DropDownItems(0)
-                 Assert.Equal("Plain.avs", template.Text)
-                 frm.chkKeepDAR.Checked = False
-                 Try
-                     Run(frm, "addToScriptDropDownItems_Click", template, EventArgs.Empty)
-                 Finally
-                     frm.chkKeepDAR.Checked = keepDar
-                 End Try
-                 Dim script As String = Path.Combine(GetAppTempDir(tempDirType.SavedToMySettings), "kdv-avs.avs")
-                 Assert.Contains("DirectShowSource(""" & Path.Combine(src, "kdv-avs.mpg") & """)", File.ReadAllText(script))
-                 Dim row = grid.Rows(grid.Rows.Count - 1)
-                 Assert.Equal(script, row.Cells("FullPath").Value)
-                 grid.Rows.Remove(row)
-             End Sub)
-    End Sub
 End Class

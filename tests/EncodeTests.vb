@@ -36,8 +36,8 @@ Public Class EncodeTests
         Return frm
     End Function
 
-    ''' <summary>Drops the clip on the window, runs Go and returns its grid row.</summary>
-    Private Shared Function Encode(ByVal frm As KissDejaVu.MainFrm, ByVal clip As String, ByVal outDir As String) As DataGridViewRow
+    ''' <summary>Drops the clip on the window (or adds the row with add), runs Go and returns its grid row.</summary>
+    Private Shared Function Encode(ByVal frm As KissDejaVu.MainFrm, ByVal clip As String, ByVal outDir As String, Optional ByVal add As Action = Nothing) As DataGridViewRow
         Dim grid = frm.grpOutput.Controls.OfType(Of DataGridView)().Single()
         grid.Rows.Clear()
         Directory.CreateDirectory(outDir)
@@ -46,7 +46,7 @@ Public Class EncodeTests
         ' A shown console would take the focus, and the source list its selection, from later tests.
         frm.chkShowExtPro.Checked = False
         ' Dropped on the window, which adds it with the preset and settings shown.
-        GetType(Form).GetMethod("OnDragDrop", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(frm, {New DragEventArgs(New DataObject(DataFormats.FileDrop, {clip}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)})
+        If add IsNot Nothing Then add() Else GetType(Form).GetMethod("OnDragDrop", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(frm, {New DragEventArgs(New DataObject(DataFormats.FileDrop, {clip}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)})
         Dim closer As New Timer With {.Interval = 100}
         AddHandler closer.Tick, Sub() Application.OpenForms.OfType(Of KissDejaVu.frmAllDone).ToList.ForEach(Sub(f) f.Close())
         closer.Start()
@@ -129,6 +129,37 @@ Public Class EncodeTests
                  Assert.Equal(1, Val(Run("ffprobe", "-v error -show_entries format=duration -of csv=p=0 """ & found & """")), 0)
                  frm.chkTwoPass.Checked = False
                  frm.chkDuration.Checked = False
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ScriptRowIsAddedWithAShippedPresetAndEncodes()
+        ' The folder's name is the run's own, and so is the script's in the shared temp folder.
+        Dim src As String = Directory.CreateDirectory(Path.Combine(Folder, "avs")).FullName, name As String = Path.GetFileName(Folder)
+        File.Copy(Clips(0), Path.Combine(src, name & ".avi"), True)
+        Directory.CreateDirectory(Path.Combine(Folder, "Scripts"))
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Scripts", "Plain.avs"), Path.Combine(Folder, "Scripts", "Plain.avs"), True)
+        OnUi(Sub()
+                 ' The shipped preset as it is, chosen afresh, as an earlier test may have changed what it
+                 ' set: Keep Aspect Ratio on, so Add probes the script.
+                 MainWindow().cmbPresets.SelectedIndex = 0
+                 Dim frm = Preset("MPEG-4")
+                 Dim outDir As String = Path.Combine(Folder, "out", "avs")
+                 Dim script As String = Path.Combine(KissDejaVu.GetAppTempDir(KissDejaVu.Mods.tempDirType.SavedToMySettings), name & ".avs")
+                 Dim row = Encode(frm, Nothing, outDir, Sub()
+                                                            frm.cmbSrcPath.Text = src
+                                                            frm.btnRefresh.PerformClick()
+                                                            frm.cmdSelAll.PerformClick()
+                                                            GetType(ToolStripItem).GetMethod("OnMouseHover", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(frm.mnuAddToScript, {EventArgs.Empty})
+                                                            ' Add's error box, should it show, is closed, and the row must be there.
+                                                            Using WhenShown(Function(f) f.Text = "Error", Sub(f) f.Close())
+                                                                frm.mnuAddToScript.DropDownItems(0).PerformClick()
+                                                            End Using
+                                                            Assert.Equal(script, frm.grpOutput.Controls.OfType(Of DataGridView)().Single().Rows(0).Cells("FullPath").Value)
+                                                        End Sub)
+                 Assert.Contains("DirectShowSource(""" & Path.Combine(src, name & ".avi") & """)", File.ReadAllText(script))
+                 Assert.Contains("Done!", row.Cells("Comments").Value.ToString)
+                 Assert.Contains("mpeg4,640,480 aac ""mov,mp4", Probe(Directory.GetFiles(outDir, "*_New.*", SearchOption.AllDirectories).Single))
              End Sub)
     End Sub
 

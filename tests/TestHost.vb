@@ -53,9 +53,10 @@ Public Module TestHost
 
     ''' <summary>
     ''' Runs act on the first open form that fits, once it shows: for a dialog that the code under
-    ''' test opens modally on the UI thread (a Windows Forms timer ticks in its message loop).
+    ''' test opens modally on the UI thread (a Windows Forms timer ticks in its message loop). Disposing
+    ''' the result stops the wait.
     ''' </summary>
-    Friend Sub WhenShown(ByVal fits As Func(Of Form, Boolean), ByVal act As Action(Of Form))
+    Friend Function WhenShown(ByVal fits As Func(Of Form, Boolean), ByVal act As Action(Of Form)) As IDisposable
         Dim tmr As New System.Windows.Forms.Timer With {.Interval = 50}
         AddHandler tmr.Tick, Sub()
                                  Dim f = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Visible AndAlso fits(x))
@@ -64,5 +65,6 @@ Public Module TestHost
                                  act(f)
                              End Sub
         tmr.Start()
-    End Sub
+        Return tmr
+    End Function
 End Module
