@@ -122,6 +122,37 @@ Public Class EncodeTests
     End Sub
 
     <Fact>
+    Public Sub ScriptRowIsAddedWithAShippedPresetAndEncodes()
+        ' The folder's name is the run's own, and so is the script's in the shared temp folder.
+        Dim src As String = Directory.CreateDirectory(Path.Combine(Folder, "avs")).FullName, name As String = Path.GetFileName(Folder)
+        File.Copy(Clips(0), Path.Combine(src, name & ".avi"), True)
+        Directory.CreateDirectory(Path.Combine(Folder, "Scripts"))
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Scripts", "Plain.avs"), Path.Combine(Folder, "Scripts", "Plain.avs"), True)
+        OnUi(Sub()
+                 ' The shipped preset as it is, chosen afresh, as an earlier test may have changed what it
+                 ' set: Keep Aspect Ratio on, so Add probes the script.
+                 MainWindow().cmbPresets.SelectedIndex = 0
+                 Dim frm = Preset("MPEG-4")
+                 Dim outDir As String = Path.Combine(Folder, "out", "avs")
+                 Dim script As String = Path.Combine(KissDejaVu.GetAppTempDir(KissDejaVu.Mods.tempDirType.SavedToMySettings), name & ".avs")
+                 Dim row = Encode(frm, Nothing, outDir, Sub()
+                                                            frm.cmbSrcPath.Text = src
+                                                            frm.btnRefresh.PerformClick()
+                                                            frm.cmdSelAll.PerformClick()
+                                                            GetType(ToolStripItem).GetMethod("OnMouseHover", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(frm.mnuAddToScript, {EventArgs.Empty})
+                                                            ' Add's error box, should it show, is closed, and the row must be there.
+                                                            Using WhenShown(Function(f) f.Text = "Error", Sub(f) f.Close())
+                                                                frm.mnuAddToScript.DropDownItems(0).PerformClick()
+                                                            End Using
+                                                            Assert.Equal(script, frm.grpOutput.Controls.OfType(Of DataGridView)().Single().Rows(0).Cells("FullPath").Value)
+                                                        End Sub)
+                 Assert.Contains("DirectShowSource(""" & Path.Combine(src, name & ".avi") & """)", File.ReadAllText(script))
+                 Assert.Contains("Done!", row.Cells("Comments").Value.ToString)
+                 Assert.Contains("mpeg4,640,480 aac ""mov,mp4", Probe(Directory.GetFiles(outDir, "*_New.*", SearchOption.AllDirectories).Single))
+             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub AnFfmpegOptionErrorReachesTheRow()
         OnUi(Sub()
                  Dim frm = Preset("MPEG-4")

@@ -165,9 +165,11 @@ Public Class GridTests
                      frm.cmdSelAll.PerformClick()
                      frm.cmdAdd.PerformClick()
                  Next
-                 ' Hi-Q, 2-Pass, Encode, - Ad(s), Demux of the MPEG-2, MP3 and NTSC Wide rows.
-                 Assert.Equal({True, False, True, False, False}, DrawnTicked(grid, 0))
-                 Assert.Equal({False, False, True, False, False}, DrawnTicked(grid, 1))
+                 ' Each row's boxes show its values (an earlier test may have left the MPEG-2 and MP3
+                 ' rows' steps otherwise); NTSC Wide is Hi-Q, Encode and Demux.
+                 For Each row As DataGridViewRow In grid.Rows
+                     Assert.Equal(grid.Columns.OfType(Of DataGridViewCheckBoxColumn)().Select(Function(c) CBool(row.Cells(c.Index).Value)), DrawnTicked(grid, row.Index))
+                 Next
                  Assert.Equal({True, False, True, False, True}, DrawnTicked(grid, 2))
                  For Each demux In {False, True}
                      grid.ClearSelection()

@@ -53,9 +53,10 @@ Public Module TestHost
 
     ''' <summary>
     ''' Runs act on the first open form that fits, once it shows: for a dialog that the code under
-    ''' test opens modally on the UI thread (a Windows Forms timer ticks in its message loop).
+    ''' test opens modally on the UI thread (a Windows Forms timer ticks in its message loop). Disposing
+    ''' the result stops the wait.
     ''' </summary>
-    Friend Sub WhenShown(ByVal fits As Func(Of Form, Boolean), ByVal act As Action(Of Form))
+    Friend Function WhenShown(ByVal fits As Func(Of Form, Boolean), ByVal act As Action(Of Form)) As IDisposable
         Dim tmr As New System.Windows.Forms.Timer With {.Interval = 50}
         AddHandler tmr.Tick, Sub()
                                  Dim f = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Visible AndAlso fits(x))
@@ -64,10 +65,11 @@ Public Module TestHost
                                  act(f)
                              End Sub
         tmr.Start()
-    End Sub
+        Return tmr
+    End Function
 
-    ''' <summary>Drops the clip on the window, runs Go and returns its grid row.</summary>
-    Friend Function Encode(ByVal frm As KissDejaVu.MainFrm, ByVal clip As String, ByVal outDir As String) As DataGridViewRow
+    ''' <summary>Drops the clip on the window (or adds the row with add), runs Go and returns its grid row.</summary>
+    Friend Function Encode(ByVal frm As KissDejaVu.MainFrm, ByVal clip As String, ByVal outDir As String, Optional ByVal add As Action = Nothing) As DataGridViewRow
         Dim grid = frm.grpOutput.Controls.OfType(Of DataGridView)().Single()
         grid.Rows.Clear()
         Directory.CreateDirectory(outDir)
@@ -76,7 +78,7 @@ Public Module TestHost
         ' A shown console would take the focus, and the source list its selection, from later tests.
         frm.chkShowExtPro.Checked = False
         ' Dropped on the window, which adds it with the preset and settings shown.
-        GetType(Form).GetMethod("OnDragDrop", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(frm, {New DragEventArgs(New DataObject(DataFormats.FileDrop, {clip}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)})
+        If add IsNot Nothing Then add() Else GetType(Form).GetMethod("OnDragDrop", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(frm, {New DragEventArgs(New DataObject(DataFormats.FileDrop, {clip}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)})
         Dim closer As New System.Windows.Forms.Timer With {.Interval = 100}
         AddHandler closer.Tick, Sub() Application.OpenForms.OfType(Of KissDejaVu.frmAllDone).ToList.ForEach(Sub(f) f.Close())
         closer.Start()
