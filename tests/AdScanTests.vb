@@ -54,10 +54,7 @@ Public Class AdScanTests
         Process.Start(New ProcessStartInfo("ffmpeg", "-v error -y -f lavfi -i testsrc=s=352x240:d=20 -f lavfi -i sine=d=20 " &
             "-f lavfi -i color=black:s=352x240:d=2 -f lavfi -i anullsrc=r=44100:cl=mono:d=2 -f lavfi -i testsrc=s=352x240:d=20 " &
             "-f lavfi -i sine=d=20 -filter_complex concat=n=3:v=1:a=1 -c:v mpeg2video -c:a ac3 -f dvd " & clip) With {.UseShellExecute = False}).WaitForExit()
-        For Each tool In {"Comskip.exe", "ffmpeg.exe"}
-            File.Copy(Path.Combine(Root, "stubs", "bin", "Debug", "Stubs.exe"), Path.Combine(Folder, "Engines", tool), True)
-            Process.Start("chmod", "+x " & Path.Combine(Folder, "Engines", tool)).WaitForExit()
-        Next
+        InstallStubs("Comskip.exe", "ffmpeg.exe")
         File.Copy(Path.Combine(Root, "stubs", "Comskip.ini"), Path.Combine(Folder, "Engines", "Comskip.ini"), True)
         OnUi(Sub()
                  Dim frm = MainWindow()

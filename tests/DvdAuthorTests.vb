@@ -49,10 +49,9 @@ Public Class DvdAuthorTests
         OnUi(Sub()
                  Dim settings = KissDejaVu.My.MySettings.Default
                  Dim saved = settings.Item("TabSettings" & tab)
-                 Dim engine = Path.Combine(Folder, "Engines", "ffmpeg.exe"), clips = Path.Combine(Folder, "dvd" & height), clip = Path.Combine(clips, "Trip" & height & ".mpg")
+                 Dim clips = Path.Combine(Folder, "dvd" & height), clip = Path.Combine(clips, "Trip" & height & ".mpg")
                  Directory.CreateDirectory(clips)
-                 File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "stubs", "bin", "Debug", "Stubs.exe"), engine, True)
-                 Process.Start("chmod", "+x " & engine).WaitForExit()
+                 InstallStubs("ffmpeg.exe")
                  Process.Start("ffmpeg", String.Format("-v error -y -f lavfi -i testsrc=d=3:s=720x{0}:r={1} -f lavfi -i sine=d=3:r=48000 -c:v mpeg2video -c:a ac3 -f dvd {2}", height, rate, clip)).WaitForExit()
                  settings.Item("TabSettings" & tab) = settings.Properties("TabSettings" & tab).DefaultValue.ToString.Replace("BackGroundColor:=-16777088", "BackGroundColor:=-65536").Replace("txtPlayLocX:=Center", "txtPlayLocX:=20")
                  Dim frm = MainWindow()

@@ -14,9 +14,7 @@ Public Class EncodeTests
 
     Private Shared Function MakeClips() As String()
         OnUi(Sub() Directory.CreateDirectory(Folder))
-        Dim engine As String = Path.Combine(Folder, "Engines", "ffmpeg.exe")
-        File.Copy(Path.Combine(Path.GetDirectoryName(GetType(EncodeTests).Assembly.Location), "..", "..", "..", "stubs", "bin", "Debug", "Stubs.exe"), engine, True)
-        Run("chmod", "+x " & engine)
+        InstallStubs("ffmpeg.exe")
         Dim a As String = Path.Combine(Folder, "clipA.avi"), b As String = Path.Combine(Folder, "clipB.mpg")
         Run("ffmpeg", "-v error -y -f lavfi -i testsrc=size=320x240:rate=25 -f lavfi -i sine=sample_rate=44100 -t 2 -ac 2 -c:v mpeg4 -c:a libmp3lame -b:a 128k " & a)
         Run("ffmpeg", "-v error -y -f lavfi -i smptebars=size=640x360:rate=30000/1001 -f lavfi -i sine=sample_rate=48000 -t 2 -ac 2 -aspect 16:9 -c:v mpeg2video -c:a mp2 " & b)

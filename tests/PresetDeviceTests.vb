@@ -1,8 +1,6 @@
 Imports System.Reflection
 
 Public Class PresetDeviceTests
-    Private Shared ReadOnly Root As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", ".."))
-
     ''' <summary>Hands each modal dialog the program opens to act, until the returned timer is disposed.</summary>
     Private Shared Function OnDialogs(ByVal act As Action(Of Form)) As Timer
         Dim seen As New HashSet(Of Form)
@@ -78,7 +76,7 @@ Public Class PresetDeviceTests
         Environment.SetEnvironmentVariable("WMDMCMD_DEVICE", device)
         OnUi(Sub()
                  Dim frm = MainWindow()
-                 File.Copy(Path.Combine(Root, "stubs", "bin", "Debug", "Stubs.exe"), Path.Combine(Folder, "Engines", "WMDMCMD.exe"), True)
+                 InstallStubs("WMDMCMD.exe")
                  frm.cmbPresets.SelectedItem = "MPEG-4"
                  frm.tabCtrlSettings.SelectedTab = frm.tpDevices
                  frm.chkSendToWpd.Checked = True

@@ -37,9 +37,9 @@ Public Class RemoteTests
 
     ''' <summary>/clip.avi gives Clip over ftp, from Debian's pyftpdlib, anonymous.</summary>
     Private Shared Function ServeFtp() As String
-        Dim dir As String = Directory.CreateDirectory(Path.Combine(Folder, "ftp")).FullName, port As Integer = UpdateTests.FreePort()
+        Dim dir As String = Directory.CreateDirectory(Path.Combine(Folder, "ftp")).FullName, port As Integer = FreePort()
         File.WriteAllBytes(Path.Combine(dir, "clip.avi"), Clip)
-        Dim server As Process = UpdateTests.Serve("pyftpdlib -i 127.0.0.1 -p " & port & " -d " & dir, port)
+        Dim server As Process = TestHost.Serve("pyftpdlib -i 127.0.0.1 -p " & port & " -d " & dir, port)
         AddHandler AppDomain.CurrentDomain.DomainUnload, Sub() server.Kill()
         Return "ftp://127.0.0.1:" & port & "/"
     End Function

@@ -68,6 +68,38 @@ Public Module TestHost
         Return tmr
     End Function
 
+    ''' <summary>A loopback port that no one listens on now.</summary>
+    Friend Function FreePort() As Integer
+        Dim probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        probe.Start()
+        FreePort = CType(probe.LocalEndpoint, Net.IPEndPoint).Port
+        probe.Stop()
+    End Function
+
+    ''' <summary>Starts a server module of Debian's python3 and waits until its port answers.</summary>
+    Friend Function Serve(ByVal server As String, ByVal port As Integer) As Process
+        Serve = Process.Start(New ProcessStartInfo("/usr/bin/python3", "-m " & server) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
+        Dim limit As Date = Now.AddSeconds(20)
+        Do
+            Try
+                Using probe As New Net.Sockets.TcpClient("127.0.0.1", port)
+                End Using
+                Exit Do
+            Catch ex As Net.Sockets.SocketException When Now < limit
+                Threading.Thread.Sleep(200)
+            End Try
+        Loop
+    End Function
+
+    ''' <summary>Puts the stand-ins' Stubs.exe into the tests' Engines/ under each tool's name, runnable.</summary>
+    Friend Sub InstallStubs(ByVal ParamArray tools() As String)
+        For Each tool In tools
+            Dim engine As String = Path.Combine(Directory.CreateDirectory(Path.Combine(Folder, "Engines")).FullName, tool)
+            File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "stubs", "bin", "Debug", "Stubs.exe"), engine, True)
+            Process.Start("chmod", "+x " & engine).WaitForExit()
+        Next
+    End Sub
+
     ''' <summary>Drops the clip on the window (or adds the row with add), runs Go and returns its grid row.</summary>
     Friend Function Encode(ByVal frm As KissDejaVu.MainFrm, ByVal clip As String, ByVal outDir As String, Optional ByVal add As Action = Nothing) As DataGridViewRow
         Dim grid = frm.grpOutput.Controls.OfType(Of DataGridView)().Single()

@@ -5,28 +5,6 @@ Public Class UpdateTests
     Private ReadOnly root As String = Path.Combine(Folder, "update")
     Private ReadOnly ftpPort As Integer = FreePort(), httpPort As Integer = FreePort()
 
-    Friend Shared Function FreePort() As Integer
-        Dim probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        probe.Start()
-        FreePort = CType(probe.LocalEndpoint, Net.IPEndPoint).Port
-        probe.Stop()
-    End Function
-
-    ''' <summary>Starts a server module of Debian's python3 and waits until its port answers.</summary>
-    Friend Shared Function Serve(ByVal server As String, ByVal port As Integer) As Process
-        Serve = Process.Start(New ProcessStartInfo("/usr/bin/python3", "-m " & server) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
-        Dim limit As Date = Now.AddSeconds(20)
-        Do
-            Try
-                Using probe As New Net.Sockets.TcpClient("127.0.0.1", port)
-                End Using
-                Exit Do
-            Catch ex As Net.Sockets.SocketException When Now < limit
-                Threading.Thread.Sleep(200)
-            End Try
-        Loop
-    End Function
-
     Public Sub New()
         Directory.CreateDirectory(Path.Combine(root, "public_html"))
         File.WriteAllBytes(Path.Combine(root, "setup.msi"), Enumerable.Repeat(CByte(7), 30000).ToArray())
