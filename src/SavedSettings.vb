@@ -69,9 +69,9 @@ Public Class SavedSettings
                 End If
             Next
             OutStr = line2.Substring(0, cutlocation)
-            ' Drops the last four characters of the second line before "..." is added. A second
+            ' Drops the last four characters of a cut second line before "..." is added. A cut
             ' line shorter than four characters throws here.
-            Dim tmpsLine2 As String = OutStr.Substring(0, OutStr.Length - 4)
+            Dim tmpsLine2 As String = If(more = "", OutStr, OutStr.Substring(0, OutStr.Length - 4))
             Dim outtmp As String = workStr & vbNewLine & tmpsLine2 & more
             Return outtmp
         Catch ex As ArgumentOutOfRangeException

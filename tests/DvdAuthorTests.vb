@@ -101,4 +101,21 @@ Public Class DvdAuthorTests
                  End Using
              End Sub)
     End Sub
+
+    ''' <summary>
+    ''' A title a little wider than the NTSC 16:9 safe area, whose rest fits the second line, is
+    ''' written whole, as the demux step of a DVD job hands it on.
+    ''' </summary>
+    <Fact>
+    Public Sub ATitleWrappedOntoTwoLinesKeepsItsEnd()
+        OnUi(Sub()
+                 Dim dir = Directory.CreateDirectory(Path.Combine(Folder, "wrap")).FullName, video = Path.Combine(dir, "Trip.m2v")
+                 InstallStubs("ffmpeg.exe")
+                 Process.Start("ffmpeg", "-v error -y -f lavfi -i testsrc=d=1:s=720x480 -c:v mpeg2video " & video).WaitForExit()
+                 Dim gfd As New KissDejaVu.DvdAuthorFw("A Summer Holiday", "720 x 480", "16:9", "NTSC")
+                 gfd.PassFileNames(video, Path.Combine(dir, "Trip.ac3"))
+                 gfd.WriteDvdAuthorGFD()
+                 Assert.Contains("Text=A Summer " & vbCrLf & "Holiday""", File.ReadAllText(Path.Combine(dir, "Trip.gfd")))
+             End Sub)
+    End Sub
 End Class
