@@ -367,22 +367,22 @@ Partial Public Class frmDvdAuthor
         bgColor.SelectedItem = tmpBGColor
     End Sub
     ''' <summary>
-    ''' Top and left are clamped to 0. Bottom and right are clamped to curBounds with a 1-pixel
-    ''' margin. For example, a bottom of 144 and a height of 20 give y = 123.
+    ''' Top and left are clamped to curBounds. Bottom and right are clamped to curBounds with a
+    ''' 1-pixel margin. For example, a bottom of 144 and a height of 20 give y = 123.
     ''' </summary>
     Private Sub FixedImageBounds(Optional ByVal UseTvSafeRect As Boolean = False)
         Dim curBounds As Rectangle
         If UseTvSafeRect Then curBounds = bgm.tvSafeRectS Else curBounds = Rectangle.Round(pbImagePreview.Image.GetBounds(GraphicsUnit.Pixel))
         With bgm.getTextRectangle(SelectedTextRectangle)
             If curBounds.Contains(.Rectangle()) = False Then
-                If .Rectangle().Top < 0 Then
-                    .Location() = New Point(.Location().X, 0)
+                If .Rectangle().Top < curBounds.Top Then
+                    .Location() = New Point(.Location().X, curBounds.Top)
                 End If
                 If .Rectangle().Bottom > curBounds.Bottom Then
                     .Location() = New Point(.Location().X, curBounds.Bottom - (.Rectangle.Height + 1))
                 End If
-                If .Rectangle().Left < 0 Then
-                    .Location() = New Point(0, .Location().Y)
+                If .Rectangle().Left < curBounds.Left Then
+                    .Location() = New Point(curBounds.Left, .Location().Y)
                 End If
                 If .Rectangle().Right > curBounds.Right Then
                     .Location() = New Point(curBounds.Right - (.Rectangle.Width + 1), .Location().Y)
