@@ -212,7 +212,9 @@ Public Class SavedSettings
             Dim vFName As String = sGet(Label_Font(lblFonts.txtMovieFnt))
             Dim vSize As Integer = sGet(Label_Font(lblFonts.txtMovieFntSz))
             Dim vStyle As FontStyle = sGet(Label_Font(lblFonts.txtMovieFntStyle))
-            Return GetFullSizeFont(New Font(vFName, vSize, vStyle))
+            Using fnt As New Font(vFName, vSize, vStyle)
+                Return GetFullSizeFont(fnt)
+            End Using
         End Get
     End Property
     Private ReadOnly Property ExtraInfoFont() As Font
@@ -315,8 +317,10 @@ Public Class SavedSettings
     Private ReadOnly Property MovieRectangle(Optional ByVal iMovietext As String = Nothing) As Rectangle
         Get
             If IsNothing(iMovietext) Then iMovietext = Me.MovieTitle
-            Return New Rectangle(New Point(0, 0), _
-                       TextRenderer.MeasureText(iMovietext, Me.MovieFont, New Size(0, 0)))
+            Using fnt As Font = Me.MovieFont
+                Return New Rectangle(New Point(0, 0), _
+                           TextRenderer.MeasureText(iMovietext, fnt, New Size(0, 0)))
+            End Using
         End Get
     End Property
     Private ReadOnly Property ExtraInfoRectangle() As Rectangle
