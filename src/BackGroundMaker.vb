@@ -185,22 +185,29 @@ Class BackGroundMaker
         Dim Mypen As New Pen(Color.Yellow)
         Mypen.DashStyle = DashStyle.Dash
         g.DrawRectangle(Mypen, drawnRectS)
+        Mypen.Dispose()
         If Not IsNothing(SelectedRect) Then
             For Each r As TextRectangle In tRectCollection
                 If Not r.Equals(SelectedRect) Then
-                    g.FillRectangle(New SolidBrush(r.BackColor), r.Rectangle)
-                    TextRenderer.DrawText(g, r.Text, r.Font, r.Rectangle, r.ForeColor, r.FormatFlags)
-                    g.DrawRectangle(New Pen(r.ForeColor), r.Rectangle)
+                    Using br As New SolidBrush(r.BackColor), pn As New Pen(r.ForeColor)
+                        g.FillRectangle(br, r.Rectangle)
+                        TextRenderer.DrawText(g, r.Text, r.Font, r.Rectangle, r.ForeColor, r.FormatFlags)
+                        g.DrawRectangle(pn, r.Rectangle)
+                    End Using
                 End If
             Next
-            g.FillRectangle(New SolidBrush(SelectedRect.HighLightBackColor), SelectedRect.Rectangle)
-            TextRenderer.DrawText(g, SelectedRect.Text, SelectedRect.Font, SelectedRect.Rectangle, SelectedRect.HighLightForeColor, SelectedRect.FormatFlags)
-            g.DrawRectangle(New Pen(SelectedRect.HighLightBorderColor), SelectedRect.Rectangle)
+            Using br As New SolidBrush(SelectedRect.HighLightBackColor), pn As New Pen(SelectedRect.HighLightBorderColor)
+                g.FillRectangle(br, SelectedRect.Rectangle)
+                TextRenderer.DrawText(g, SelectedRect.Text, SelectedRect.Font, SelectedRect.Rectangle, SelectedRect.HighLightForeColor, SelectedRect.FormatFlags)
+                g.DrawRectangle(pn, SelectedRect.Rectangle)
+            End Using
         ElseIf IsNothing(SelectedRect) Then
             For Each r As TextRectangle In tRectCollection
-                g.FillRectangle(New SolidBrush(r.BackColor), r.Rectangle)
-                TextRenderer.DrawText(g, r.Text, r.Font, r.Rectangle, r.ForeColor, r.FormatFlags)
-                g.DrawRectangle(New Pen(r.ForeColor), r.Rectangle)
+                Using br As New SolidBrush(r.BackColor), pn As New Pen(r.ForeColor)
+                    g.FillRectangle(br, r.Rectangle)
+                    TextRenderer.DrawText(g, r.Text, r.Font, r.Rectangle, r.ForeColor, r.FormatFlags)
+                    g.DrawRectangle(pn, r.Rectangle)
+                End Using
             Next
         End If
     End Sub
