@@ -187,13 +187,15 @@ Public Class DvdAuthorFw
     ''' </summary>
     Private Sub writeFile(ByVal fileData As String)
         Try
-            Dim tw As StreamWriter
             Dim strTmpFileToWrite As New FileInfo(Path.GetTempFileName)
-            tw = strTmpFileToWrite.CreateText
-            tw.Write(fileData)
-            tw.Close()
-            strTmpFileToWrite.CopyTo(Me.DvdAuthorConfigFileName, True)
-            strTmpFileToWrite.Delete()
+            Try
+                Using tw As StreamWriter = strTmpFileToWrite.CreateText
+                    tw.Write(fileData)
+                End Using
+                strTmpFileToWrite.CopyTo(Me.DvdAuthorConfigFileName, True)
+            Finally
+                strTmpFileToWrite.Delete()
+            End Try
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Information, "Error")
         End Try
@@ -225,6 +227,7 @@ Public Class DvdAuthorFw
             gBackGround.SaveToDisk()
             gBackGround.Dispose()
         Catch ex As Exception
+            If Not IsNothing(gBackGround) Then gBackGround.Dispose()
             ' Replaces any drawing error, so the original exception is lost.
             Throw New Exception("BackGround Drawing Error")
         End Try
