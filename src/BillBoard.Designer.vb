@@ -9,6 +9,8 @@ Partial Class BillBoard
             If disposing AndAlso components IsNot Nothing Then
                 components.Dispose()
             End If
+            ' The rotation's timers are not in components; a running rotation is stopped here.
+            If disposing Then [Stop]()
         Finally
             MyBase.Dispose(disposing)
         End Try

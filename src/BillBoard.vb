@@ -22,7 +22,9 @@ Public Class BillBoard
 		'control.backcolor => the color to use
 		'pAlpaValue => the alpha value to use for blend with back color
 		Dim br As Color = Color.FromArgb(CInt(pAlphaValue * 255 / 100), Me.BackColor)
-		e.Graphics.FillRectangle(New SolidBrush(br), e.ClipRectangle)
+		Using brush As New SolidBrush(br)
+			e.Graphics.FillRectangle(brush, e.ClipRectangle)
+		End Using
 	End Sub
 	Public Sub New()
 		InitializeComponent()
