@@ -8,6 +8,8 @@ Partial Class SplashScreen1
         If disposing AndAlso components IsNot Nothing Then
             components.Dispose()
         End If
+        ' The tick timer is not in components, so it is stopped here with the form.
+        If disposing Then frmTimer.Dispose()
         MyBase.Dispose(disposing)
     End Sub
 

@@ -31,6 +31,7 @@ Public NotInheritable Class SplashScreen1
             ' form's full width.
             Dim lgBrush As New System.Drawing.Drawing2D.LinearGradientBrush(New Point(0, 0), New Point(Me.Width, 0), Color.White, Color.LightBlue)
             g.FillRectangle(lgBrush, Me.ClientRectangle)
+            lgBrush.Dispose()
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
