@@ -69,9 +69,9 @@ Public Class SavedSettings
                 End If
             Next
             OutStr = line2.Substring(0, cutlocation)
-            ' Drops the last four characters of the second line before "..." is added. A second
+            ' Drops the last four characters of a cut second line before "..." is added. A cut
             ' line shorter than four characters throws here.
-            Dim tmpsLine2 As String = OutStr.Substring(0, OutStr.Length - 4)
+            Dim tmpsLine2 As String = If(more = "", OutStr, OutStr.Substring(0, OutStr.Length - 4))
             Dim outtmp As String = workStr & vbNewLine & tmpsLine2 & more
             Return outtmp
         Catch ex As ArgumentOutOfRangeException
@@ -212,7 +212,9 @@ Public Class SavedSettings
             Dim vFName As String = sGet(Label_Font(lblFonts.txtMovieFnt))
             Dim vSize As Integer = sGet(Label_Font(lblFonts.txtMovieFntSz))
             Dim vStyle As FontStyle = sGet(Label_Font(lblFonts.txtMovieFntStyle))
-            Return GetFullSizeFont(New Font(vFName, vSize, vStyle))
+            Using fnt As New Font(vFName, vSize, vStyle)
+                Return GetFullSizeFont(fnt)
+            End Using
         End Get
     End Property
     Private ReadOnly Property ExtraInfoFont() As Font
@@ -315,8 +317,10 @@ Public Class SavedSettings
     Private ReadOnly Property MovieRectangle(Optional ByVal iMovietext As String = Nothing) As Rectangle
         Get
             If IsNothing(iMovietext) Then iMovietext = Me.MovieTitle
-            Return New Rectangle(New Point(0, 0), _
-                       TextRenderer.MeasureText(iMovietext, Me.MovieFont, New Size(0, 0)))
+            Using fnt As Font = Me.MovieFont
+                Return New Rectangle(New Point(0, 0), _
+                           TextRenderer.MeasureText(iMovietext, fnt, New Size(0, 0)))
+            End Using
         End Get
     End Property
     Private ReadOnly Property ExtraInfoRectangle() As Rectangle
