@@ -16,6 +16,19 @@ Public Class DataTests
     End Sub
 
     <Fact>
+    Public Sub UserWithAnApostropheInItsNameIsStoredAndFound()
+        OnUi(Sub()
+                 KissData.AddUser("o'neil@example.com").Password = "pw-o"
+                 Assert.Equal("pw-o", KissData.GetUser("o'neil@example.com").Password)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub UserThatIsNotStoredIsNotRecognized()
+        OnUi(Sub() Assert.Equal(YouTube.Uploader.msgNG, YouTube.Uploader.GetAuthToken("nobody@example.com")(0)))
+    End Sub
+
+    <Fact>
     Public Sub VersionTextAndComparison()
         Assert.Equal("2012.R05.3", Info.GetVersionStr(New Version(2012, 0, 5, 3)))
         Assert.Equal(Info.VersionCompare.A_NewerThan_B, Info.CompareAtoB(New Version(2012, 0, 10, 1), New Version(2012, 0, 9, 7)))

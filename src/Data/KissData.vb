@@ -362,6 +362,14 @@ Public Class KissData
 
         Const attribUsername As Byte = 0
 
+        ''' <summary>
+        ''' The User element of that name, or Nothing. The name is compared as a value and not written
+        ''' into the XPath text, so quote characters in it match as themselves.
+        ''' </summary>
+        Private Shared Function FindUser(ByVal UserName As String) As XmlNode
+            Return xDoc.SelectNodes(cUserNode).Cast(Of XmlNode)().FirstOrDefault(Function(n) n.Attributes(attribUsername).Value = UserName)
+        End Function
+
         Public Sub New()
             KissData.LoadXml()
         End Sub
@@ -387,7 +395,7 @@ Public Class KissData
 
         Public Sub DeleteUser(ByVal UserName As String)
             Dim oUsers As XmlNode = xDoc.SelectSingleNode(cUsersNode)
-            Dim oUser As XmlNode = xDoc.SelectSingleNode(String.Format("{0}[@name='{1}']", cUserNode, UserName))
+            Dim oUser As XmlNode = FindUser(UserName)
             ' The user must exist, or RemoveChild receives Nothing and throws.
             oUsers.RemoveChild(oUser)
             RaiseEvent UserDeleted(UserName)
@@ -401,8 +409,9 @@ Public Class KissData
 
         Default Public ReadOnly Property GetUser(ByVal UserName As String) As User
             Get
-                Dim oUser As XmlNode = xDoc.SelectSingleNode(String.Format("{0}[@name='{1}']", cUserNode, UserName))
-                ' An unknown name leaves oUser as Nothing, and reading its attributes throws.
+                Dim oUser As XmlNode = FindUser(UserName)
+                ' An unknown name gives Nothing.
+                If oUser Is Nothing Then Return Nothing
                 Return New User(oUser.Attributes(AppUsers.attribUsername).Value)
             End Get
         End Property
@@ -460,7 +469,7 @@ Public Class KissData
             End Property
 
             Private Function GetValue(ByVal usersetting As String) As String
-                Dim us As XmlNode = xDoc.SelectSingleNode(String.Format("{0}[@name='{1}']", cUserNode, Username))
+                Dim us As XmlNode = FindUser(Username)
                 ' The user element must exist. A missing item returns Nothing, whereas
                 ' AppSetting.GetValue returns "".
                 Dim use As XmlNode = us.SelectSingleNode(usersetting)
@@ -473,7 +482,7 @@ Public Class KissData
             Private Sub SetValue(ByVal SettingName As String, ByVal SettingValue As String)
                 Dim u As XmlNode = xDoc.SelectSingleNode(cUserNode)
 
-                Dim us As XmlNode = xDoc.SelectSingleNode(String.Format("{0}[@name='{1}']", cUserNode, iusername))
+                Dim us As XmlNode = FindUser(iusername)
                 Dim use As XmlNode = xDoc.CreateElement(SettingName)
                 use.InnerText = SettingValue
 

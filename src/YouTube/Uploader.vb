@@ -132,7 +132,9 @@ Public Class Uploader
 
 
     Protected Function IsAuthorized(ByVal username As String) As Boolean
-        Return IsAuthorized(Data.KissData.GetUser(username))
+        ' A name that is not stored is not authorized.
+        Dim user As Data.KissData.AppUsers.User = Data.KissData.GetUser(username)
+        Return user IsNot Nothing AndAlso IsAuthorized(user)
     End Function
 
     ''' <summary>
