@@ -161,4 +161,20 @@ Public Class YouTubeTests
                  Assert.DoesNotContain(Directory.GetFiles(kept, "*.xml"), Function(f) File.ReadAllText(f).Contains("Cancelled"))
              End Sub)
     End Sub
+
+    <Fact>
+    Public Sub FailedAsynchronousUploadEndsWithCleanupAndTheProgramRuns()
+        OnUi(Sub()
+                 Dim up As New Uploader("Gone", "d", "Film", "k", Path.Combine(Folder, "gone.avi"), "cat@example.com", MainWindow())
+                 Dim cleaned As Boolean
+                 AddHandler up.OnCleanup, Sub(s) cleaned = True
+                 up.StartUpload(Uploader.StartMode.Asynchronous)
+                 Dim waited As Stopwatch = Stopwatch.StartNew()
+                 Do Until waited.Elapsed.TotalSeconds > 2
+                     Application.DoEvents()
+                     Thread.Sleep(20)
+                 Loop
+                 Assert.True(cleaned)
+             End Sub)
+    End Sub
 End Class

@@ -306,12 +306,21 @@ Public Class Uploader
     End Enum
 
     ''' <summary>
-    ''' Asynchronous runs Upload on a new thread, so its exceptions surface on that thread, not in
-    ''' the caller. Synchronous blocks the caller until the response arrives.
+    ''' Asynchronous runs Upload on a new thread, where a failure ends the upload after OnCleanup,
+    ''' without OnUploadDone, and does not reach the caller. Synchronous blocks the caller until the
+    ''' response arrives.
     ''' </summary>
     Public Sub StartUpload(ByVal StartType As StartMode)
         Select Case StartType
-            Case StartMode.Asynchronous : Dim uploadThread As Thread = New Thread(AddressOf Upload) : uploadThread.Start()
+            Case StartMode.Asynchronous
+                ' Unhandled on its own thread, the exception would end the whole program.
+                Dim uploadThread As Thread = New Thread(Sub()
+                                                            Try
+                                                                Upload()
+                                                            Catch
+                                                            End Try
+                                                        End Sub)
+                uploadThread.Start()
             Case StartMode.Synchronous : Upload()
         End Select
     End Sub
@@ -397,7 +406,7 @@ Public Class Uploader
                         Do
                             If iUploadCanceled Then
                                 sw.Stop()
-                                ThrowException(New ProcessStoppedByUserException("Upload was canceled by user"))
+                                Throw New ProcessStoppedByUserException("Upload was canceled by user")
                             Else
                                 Dim abuffer As Byte() = r.ReadBytes(5000)
                                 req.Write(abuffer)
@@ -417,16 +426,17 @@ Public Class Uploader
                         If VideoUrlFound(request) Then
                             SyncFrm.Invoke(New RaiseUploadDoneEvent_Invoker(AddressOf RaiseUploadDoneEvent))
                         Else
-                            ThrowException(New Uploader.UploadException("Video url was not found!"))
+                            Throw New Uploader.UploadException("Video url was not found!")
                         End If
                     End If
                 End Using
 
             End Using
         Catch ex As Exception
-            ' A cancel ends as ProcessStoppedByUserException, also when closing the unfinished
-            ' request stream throws in its place. Any other error is replaced by an UploadException
-            ' carrying only its message.
+            ' The only place that raises OnCleanup for a failure. A cancel ends as
+            ' ProcessStoppedByUserException, also when closing the unfinished request stream throws
+            ' in its place. Any other error is replaced by an UploadException carrying only its
+            ' message.
             If iUploadCanceled Then
                 ThrowException(New ProcessStoppedByUserException("Upload was canceled by user"))
             Else
