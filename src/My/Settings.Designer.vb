@@ -428,7 +428,7 @@ Namespace My
 
         <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
-         Global.System.Configuration.DefaultSettingValueAttribute("http://uploads.gdata.youtube.com/feeds/api/users/{0}/uploads")> _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://uploads.gdata.youtube.com/feeds/api/users/{0}/uploads")> _
         Public ReadOnly Property sYouTubeUploadUrl() As String
             Get
                 Return CType(Me("sYouTubeUploadUrl"), String)
