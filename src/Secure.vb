@@ -37,7 +37,7 @@ Module Secure
         StringIn = StripNull(StringIn)
         'Convert string in into byte array
         Dim bytestringin() As Byte
-        bytestringin = System.Text.ASCIIEncoding.ASCII.GetBytes(StringIn.ToCharArray())
+        bytestringin = System.Text.Encoding.UTF8.GetBytes(StringIn.ToCharArray())
         'convert key to byte array
         Dim byteKey() As Byte
         byteKey = System.Text.ASCIIEncoding.ASCII.GetBytes(EncryptionKey.ToCharArray())
@@ -95,7 +95,7 @@ Module Secure
         Catch 'problems setting up or reading the CryptoStream
         End Try
         'Return value as a string containing the decrypted data
-        Return StripNull(System.Text.Encoding.ASCII.GetString(outputarray))
+        Return StripNull(System.Text.Encoding.UTF8.GetString(outputarray))
     End Function
 
     Public Function StripNull(ByVal vstrStringWithNulls As String) As String
@@ -106,7 +106,7 @@ Module Secure
         lngPosition = 1
         Do While lngPosition > 0
             lngPosition = InStr(lngPosition, _
-                vstrStringWithNulls, NULL_CHARACTER)
+                strDataReturn, NULL_CHARACTER)
             If lngPosition > 0 Then
                 strDataReturn = Left$(strDataReturn, _
                     lngPosition - 1) & Right$(strDataReturn, _
