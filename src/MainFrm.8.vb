@@ -421,6 +421,7 @@ Partial Friend Class MainFrm
                 MyYouTubePanel.ShowDialog(Me)
                 RemoveHandler MyYouTubePanel.YouTubeClipAdded, AddressOf AddYouTube
                 RemoveHandler MyYouTubePanel.YouTubeClipQualityChanged, AddressOf YouTubeQualityChanged
+                MyYouTubePanel.Dispose()
             Case Else
                 For Each MyCurItem In lstFileNames.SelectedItems
                     ItemsAdder(MyCurItem.SubItems(0).Text, MyCurItem.SubItems(1).Text)

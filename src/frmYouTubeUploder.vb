@@ -133,9 +133,8 @@ Public NotInheritable Class frmYouTubeUploder
             .RestoreDirectory = True
             .Multiselect = False
             .Title = String.Format("Browse for file types: {0}", Mods.strFileTypes(Mods.srcFileTypes))
-            ' On cancel FileName is empty, so the source box is cleared.
-            .ShowDialog(Me)
-            txtSource.Text = .FileName
+            ' On cancel the source box keeps its file.
+            If .ShowDialog(Me) = DialogResult.OK Then txtSource.Text = .FileName
         End With
 
         txtSource_TextChanged()
