@@ -69,16 +69,17 @@ Public Class FileDownloader
                                 ' The loop always reads at least one block and stops once the file
                                 ' length reaches ContentLength. When the server sends no length
                                 ' (-1, as Mono's ftp download response does), it stops at a short block.
+                                ' A connection that ends before ContentLength is a WebException.
                                 Do
                                     If iDownloadCanceled Then
                                         InStream.Dispose()
                                         ' Cancelling leaves the partial file on disk.
-                                        ' DownloadCanceled is True in the done event.
-                                        FireOnDownloadDoneEvent()
+                                        ' DownloadCanceled is True in the done event that Finally raises.
                                         Exit Sub
                                     Else
 
                                         block = responseReader.ReadBytes(byteSize)
+                                        If block.Length = 0 AndAlso InStream.Length < iTotalBytesToReceive Then Throw New WebException("The connection closed before the whole file was received.", WebExceptionStatus.ConnectionClosed)
                                         WriteBinary.Write(block)
                                         iTotalBytesReceived = InStream.Length
                                         iTotalmilliSeconds = sWatch.ElapsedMilliseconds
@@ -154,12 +155,19 @@ Public Class FileDownloader
 
     ''' <summary>
     ''' GetFile runs on a new thread and its events are invoked on SyncForm's thread, so the form
-    ''' must stay alive until done.
+    ''' must stay alive until done; once it is gone, the download stops without its done event.
     ''' </summary>
     Public Sub StartAsync(ByVal SyncForm As Form)
         RaiseEvent DownloadStarted()
         Me.SyncForm = SyncForm
-        Dim vThread As New Thread(AddressOf GetFile)
+        ' An exception that escaped GetFile would end the program, as nothing on the new thread
+        ' handles it: the done event has told the failure, or the form is gone.
+        Dim vThread As New Thread(Sub()
+                                      Try
+                                          GetFile()
+                                      Catch ex As Exception
+                                      End Try
+                                  End Sub)
         vThread.Start()
     End Sub
 

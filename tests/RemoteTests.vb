@@ -6,7 +6,7 @@ Public Class RemoteTests
     Private Shared ReadOnly Clip As Byte() = Enumerable.Range(0, 50000).Select(Function(i) CByte(i Mod 251)).ToArray()
     Private Shared ReadOnly Served As String = Serve(), Ftp As String = ServeFtp()
 
-    ''' <summary>/dir/clip.avi and /clip.mpg give Clip with its length, /old.avi redirects to the first, the rest is 404.</summary>
+    ''' <summary>/dir/clip.avi and /clip.mpg give Clip with its length, /old.avi redirects to the first, /cut.avi ends after 10000 bytes of it, the rest is 404.</summary>
     Private Shared Function Serve() As String
         Dim free As New Sockets.TcpListener(IPAddress.Loopback, 0)
         free.Start()
@@ -24,6 +24,10 @@ Public Class RemoteTests
                                                       Case "/dir/clip.avi", "/clip.mpg"
                                                           c.Response.ContentLength64 = Clip.Length
                                                           c.Response.OutputStream.Write(Clip, 0, Clip.Length)
+                                                      Case "/cut.avi"
+                                                          c.Response.ContentLength64 = Clip.Length
+                                                          c.Response.OutputStream.Write(Clip, 0, 10000)
+                                                          c.Response.Abort()
                                                       Case Else : c.Response.StatusCode = 404
                                                   End Select
                                                   c.Response.Close()
@@ -110,6 +114,52 @@ Public Class RemoteTests
             Next
             Assert.Equal(Clip, File.ReadAllBytes(target))
         Next
+    End Sub
+
+    <Fact>
+    Public Sub ADownloadCutShortFails()
+        Dim done As FileDownloader.DownloadDoneEventArgs = Nothing, reports As Integer
+        Dim dl As New FileDownloader(Served & "cut.avi", Path.GetTempFileName(), Nothing)
+        ' Stops it past the blocks that the clip has, where it would read on for ever.
+        AddHandler dl.OnProgress, Sub(e)
+                                      reports += 1
+                                      If reports > 10 Then e.AbortDownload()
+                                  End Sub
+        AddHandler dl.OnDownloadDone, Sub(s, e) done = e
+        dl.Start()
+        Assert.Equal({False, False, True}, {done.DownloadSuccessful, done.DownloadCanceled, done.DownloadError IsNot Nothing})
+    End Sub
+
+    ''' <summary>As the update window downloads: on a thread of its own, its events on the form's thread.</summary>
+    <Fact>
+    Public Sub AnAsyncDownloadAbortedIsDoneOnceOnTheFormsThread()
+        OnUi(Sub()
+                 Dim form As New Form, ui As Integer = Threading.Thread.CurrentThread.ManagedThreadId, done As New List(Of Integer)
+                 form.Show()
+                 Dim dl As New FileDownloader(Served & "dir/clip.avi", Path.GetTempFileName(), Nothing)
+                 AddHandler dl.OnProgress, Sub(e) e.AbortDownload()
+                 AddHandler dl.OnDownloadDone, Sub(s, e) done.Add(Threading.Thread.CurrentThread.ManagedThreadId)
+                 dl.StartAsync(form)
+                 PumpUntil(Function() done.Contains(ui))
+                 Assert.Equal({ui}, done)
+                 form.Close()
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AnAsyncDownloadToALockedFileFailsAndTheProgramRunsOn()
+        OnUi(Sub()
+                 Dim form As New Form, done As FileDownloader.DownloadDoneEventArgs = Nothing, target As String = Path.GetTempFileName()
+                 form.Show()
+                 Dim dl As New FileDownloader(Served & "dir/clip.avi", target, Nothing)
+                 AddHandler dl.OnDownloadDone, Sub(s, e) done = e
+                 Using lock As New FileStream(target, FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+                     dl.StartAsync(form)
+                     PumpUntil(Function() done IsNot Nothing)
+                 End Using
+                 Assert.False(done.DownloadSuccessful)
+                 form.Close()
+             End Sub)
     End Sub
 
     <Fact>
