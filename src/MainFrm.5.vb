@@ -457,14 +457,17 @@ Partial Class MainFrm
 
         Catch ex As DirectoryNotFoundException
             ErrorLogger(ex, "")
+            EndWait()
 
         Catch ex As UriFormatException
             ErrorLogger(ex, "")
             lstFileNames.Items.Add("Item could not be found!")
+            EndWait()
 
         Catch ex As Net.WebException
             ErrorLogger(ex, "")
             lstFileNames.Items.Add("Item could not be found!")
+            EndWait()
         End Try
     End Sub
 #End Region
@@ -489,7 +492,7 @@ Partial Class MainFrm
                        )
             End If
 
-        Catch ex As System.Net.WebException
+        Catch ex As Exception When TypeOf ex Is System.Net.WebException OrElse TypeOf ex Is UriFormatException
             Invoke(New errorThrown_Invoker(AddressOf errorThrown))
             MessageBox.Show(ex.Message, "Network Error", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try

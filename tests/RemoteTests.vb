@@ -217,6 +217,21 @@ Public Class RemoteTests
     End Sub
 
     <Fact>
+    Public Sub TypedTextThatIsNoLinkEndsTheWait()
+        OnUi(Sub()
+                 Dim frm = MainWindow(), told As Boolean
+                 frm.cmbSrcPath.Text = "see " & Served & "dir/clip.avi"
+                 Using WhenShown(Function(f) f.Text = "Network Error", Sub(f)
+                                                                           told = True
+                                                                           f.Close()
+                                                                       End Sub)
+                     frm.btnRefresh.PerformClick()
+                     PumpUntil(Function() told AndAlso frm.cmbSrcPath.Enabled)
+                 End Using
+             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub YouTubeLinkStaysUnresolvedWithoutTheUnlockCode()
         OnUi(Sub()
                  ' Any request would go to this loopback trap, which never answers.
