@@ -186,7 +186,13 @@ Public Class UpdateGui
         Loop
         EndWait()
 
-        online = getVerInvoker.EndInvoke(rslt)
+        Try
+            online = getVerInvoker.EndInvoke(rslt)
+        Catch ex As Exception
+            ' An unreachable server or a malformed Update.xml; nothing above this click handles it.
+            MessageBox.Show(ex.Message, "Update", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Exit Sub
+        End Try
         current = AppInfo.version
 
         If Versioning.Info.CompareAtoB(online, current) = Versioning.Info.VersionCompare.A_NewerThan_B Then

@@ -66,6 +66,18 @@ Public Class UpdateTests
     End Sub
 
     <Fact>
+    Public Sub AnUnreachableServerIsToldAndTheWindowStays()
+        KissDejaVu.My.MySettings.Default("sUpdateFtpFolder") = "ftp://127.0.0.1:" & FreePort() & "/public_html"
+        OnUi(Sub()
+                 Dim dlg As New KissDejaVu.UpdateGui
+                 dlg.Show()
+                 Assert.Equal("Update", Answer("OK", Sub() dlg.btnCheck.PerformClick()))
+                 Assert.True(dlg.btnCheck.Enabled AndAlso Not dlg.btnSaveAs.Enabled)
+                 dlg.Close()
+             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub AnEqualVersionSaysItIsTheLatest()
         Publish(KissDejaVu.AppInfo.version.ToString)
         OnUi(Sub()
