@@ -33,6 +33,7 @@ Friend Class DownloadInfo
                     Dim fileGETstr As String = System.Text.RegularExpressions.Regex. _
                         Match(WebContent, "\b(?<=watch_fullscreen).*\b(?<=title)").ToString
 
+                    getResponse.Close()
                     fileGETstr.Replace("?video_id=", "")
                     Dim fileGET_URL As String = "http://www.youtube.com/get_video?" & _
                         fileGETstr.Replace("?video_id=", "video_id=")

@@ -61,6 +61,7 @@ Partial Friend Class MainFrm
             End With
             RemoveHandler .cmdOk.Click, AddressOf OkClicked
         End With
+        f.Dispose()
     End Sub
 
     Private Sub OkClicked(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -195,26 +196,28 @@ Partial Friend Class MainFrm
         Dim w, wNew As Integer
         Dim cmb As ComboBox = sender
         With cmb
-            Select Case cmb.Items.Count
-                ' An empty list, or a single item that already fits, resets the drop-down to the
-                ' control width.
-                Case Is < 1
-                    GoTo SubExit
-                Case Is = 1
-                    wNew = cmb.CreateGraphics.MeasureString(cmb.Items(0).ToString, cmb.Font).Width
-                    If wNew > cmb.Width Then
-                        cmb.DropDownWidth = wNew
-                    Else
+            Using g As Graphics = cmb.CreateGraphics
+                Select Case cmb.Items.Count
+                    ' An empty list, or a single item that already fits, resets the drop-down to the
+                    ' control width.
+                    Case Is < 1
                         GoTo SubExit
-                    End If
-                Case Is >= 2
-                    w = cmb.Width
-                    For i As Integer = 0 To cmb.Items.Count - 1
-                        wNew = cmb.CreateGraphics.MeasureString(cmb.Items(i).ToString, cmb.Font).Width
-                        If wNew > w Then w = wNew
-                    Next
-                    cmb.DropDownWidth = w
-            End Select
+                    Case Is = 1
+                        wNew = g.MeasureString(cmb.Items(0).ToString, cmb.Font).Width
+                        If wNew > cmb.Width Then
+                            cmb.DropDownWidth = wNew
+                        Else
+                            GoTo SubExit
+                        End If
+                    Case Is >= 2
+                        w = cmb.Width
+                        For i As Integer = 0 To cmb.Items.Count - 1
+                            wNew = g.MeasureString(cmb.Items(i).ToString, cmb.Font).Width
+                            If wNew > w Then w = wNew
+                        Next
+                        cmb.DropDownWidth = w
+                End Select
+            End Using
         End With
         Exit Sub
 SubExit:
@@ -305,8 +308,9 @@ SubExit:
 
     Private Sub tsmiCheckUpdate_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsmiCheckUpdate.Click
         Try
-            Dim dlg As New UpdateGui
-            dlg.ShowDialog(Me)
+            Using dlg As New UpdateGui
+                dlg.ShowDialog(Me)
+            End Using
         Catch wex As System.Net.WebException
             MessageBox.Show(wex.Message, "Network Error", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
