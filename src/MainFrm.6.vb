@@ -492,8 +492,8 @@ RunYouTube:
 
                     Dim uTube As New YouTube.Uploader(utubeTitle, utubeDescription, utubeCategory, utubeKeywords, Dest, utubeUsername, Me)
 
-                    ' When not authorized, nothing is uploaded and the row is still marked OK
-                    ' below.
+                    ' When not authorized (e.g. the sign-in server cannot be reached), nothing is
+                    ' uploaded and the row is marked with the error.
                     If uTube.IsAuthorized() Then
                         AddHandler uTube.OnProgress, AddressOf UploadProgress
                         AddHandler uTube.OnUploadDone, AddressOf UploadDone
@@ -507,6 +507,8 @@ RunYouTube:
                         uTube.StartUpload(YouTube.Uploader.StartMode.Synchronous)
                         Dim isAnythingThere As Boolean = Not (IsNothing(jobDir) And IsNothing(ProjectDir))
                         If isAnythingThere Then JobDirCleanUp(jobDir, ProjectDir)
+                    Else
+                        Throw New YouTube.Uploader.UploadException(YouTube.Uploader.msgNG)
                     End If
 
                 End If

@@ -129,6 +129,35 @@ Public Class YouTubeTests
     End Sub
 
     <Fact>
+    Public Sub UploadWhoseSignInCannotBeReachedIsMarkedFailed()
+        OnUi(Sub()
+                 StandIn()
+                 KissData.AddUser("eve@example.com").Password = "pw-eve"
+                 KissDejaVu.My.MySettings.Default("sYouTubeLoginUrl") = "http://127.0.0.1:" & FreePort() & "/youtube/accounts/ClientLogin"
+                 Dim frm = MainWindow()
+                 Dim clip As String = Path.Combine(Folder, "clipE.avi")
+                 File.WriteAllBytes(clip, New Byte(999) {})
+                 Dim sources = frm.grpBox1.Controls.OfType(Of MyListView)().Single()
+                 sources.Items.Clear()
+                 sources.Items.Add(New ListViewItem(New String() {"clipE.avi", clip, clip})).Selected = True
+                 Dim preset As Integer = frm.cmbPresets.SelectedIndex
+                 frm.cmbPresets.SelectedIndex = Mods.frameJobType.M_YouTubeRaw_Up
+                 WhenShown(Function(f) TypeOf f Is frmYouTubeUploder,
+                           Sub(f)
+                               Dim up = CType(f, frmYouTubeUploder)
+                               up.cmbUsers.SelectedItem = "eve@example.com"
+                               up.txtDescription.Text = "desc"
+                               up.txtTags.Text = "tags"
+                               up.btnAddToGrid.PerformClick()
+                               up.Close()
+                           End Sub)
+                 Dim row = Encode(frm, clip, Path.Combine(Folder, "eve"), Sub() frm.cmdAdd.PerformClick())
+                 frm.cmbPresets.SelectedIndex = preset
+                 Assert.Equal(Uploader.msgNG, row.Cells("Comments").Value)
+             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub TokenYoungerThanADayIsReusedAndAnOlderOneRenewed()
         OnUi(Sub()
                  Dim kept As String = StandIn()
