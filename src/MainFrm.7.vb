@@ -516,6 +516,9 @@ Partial Class MainFrm
                     txtCorrectVideoExtension = CStr(Sr.ReadToEnd.Replace(appendStr & LCase(".mp2"), appendStr & ".mpa"))
                     txtCorrectVideoExtension = Replace(txtCorrectVideoExtension, oCurrentFiles, nCurrentFiles, 1, -1, CompareMethod.Text)
                     Sr.Close()
+                Case Else
+                    ' Any other format (wav, or none) keeps the cut list's text as it is.
+                    txtCorrectVideoExtension = File.ReadAllText(txtFileLoad.FullName)
             End Select
 
 

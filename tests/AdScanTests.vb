@@ -73,4 +73,20 @@ Public Class AdScanTests
         Assert.True(File.Exists(Path.Combine(dir, "rec.ac3")))
         Assert.Contains("<CurrentFiles refVideoFiles=""0"">" & vbCrLf & "<currentAudioFiles refAudioFiles=""1"" />", cutList)
     End Sub
+
+    <Fact>
+    Public Sub AdScanOfAClipWithoutSoundKeepsItsCutList()
+        Dim src As String = Directory.CreateDirectory(Path.Combine(Folder, "scan-mute")).FullName
+        Dim clip As String = Path.Combine(src, "mute.mpg")
+        Process.Start(New ProcessStartInfo("ffmpeg", "-v error -y -f lavfi -i testsrc=s=352x240:d=4 -c:v mpeg2video -f dvd " & clip) With {.UseShellExecute = False}).WaitForExit()
+        InstallStubs("Comskip.exe", "ffmpeg.exe")
+        File.Copy(Path.Combine(Root, "stubs", "Comskip.ini"), Path.Combine(Folder, "Engines", "Comskip.ini"), True)
+        Dim out As String = Path.Combine(src, "out")
+        OnUi(Sub()
+                 Dim frm = MainWindow()
+                 frm.cmbPresets.SelectedItem = "Ad scan"
+                 Assert.Contains("Comskip Done!", Encode(frm, clip, out).Cells("Comments").Value.ToString)
+             End Sub)
+        Assert.Contains("mute.M2V"" />", File.ReadAllText(Directory.GetFiles(out, "mute.cpf", SearchOption.AllDirectories).Single()))
+    End Sub
 End Class
