@@ -419,7 +419,7 @@ Partial Friend Class MainFrm
     Private Sub frm_load(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim theForm As Form = CType(sender, Form)
         Dim chkLstBx As CheckedListBox = CType(theForm.Controls("chkLstBx"), CheckedListBox)
-        Dim index As Byte
+        Dim index As Integer
         For index = 0 To postDeleteFiles.Count - 1
             chkLstBx.Items.Add(postDeleteFiles.Item(index), postDeleteFilesChecked.Item(index))
         Next

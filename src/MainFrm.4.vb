@@ -591,8 +591,8 @@ Partial Friend Class MainFrm
     Private Sub SaveFileChecked()
         Dim savedSettings As String = My.Settings.DeleteFileTypes
         Dim cboxChecked As Boolean
-        ' The counter is a Byte, so at most 256 entries are written back.
-        For i As Byte = 0 To postDeleteFilesChecked.Count - 1
+        ' At most 256 entries are loaded, so at most 256 are written back.
+        For i As Integer = 0 To postDeleteFilesChecked.Count - 1
             cboxChecked = getInfo(savedSettings, "Checked" & CStr(i) & ":=", "±")
             ' Swaps the old flag text for the new one, for example "Checked2:=True±" to
             ' "Checked2:=False±". This only matches if the stored text uses the same

@@ -541,7 +541,7 @@ Partial Class MainFrm
     Private Sub DeleteLogFiles(ByVal dirName As String)
         If chkDeleteLgs.Checked = False Then Return
 
-        For i As Byte = 0 To postDeleteFiles.Count - 1
+        For i As Integer = 0 To postDeleteFiles.Count - 1
             If postDeleteFilesChecked(i) = True Then
                 ' Patterns match only the top level of dirName. Matching files are deleted
                 ' permanently, not sent to the recycle bin. FileIO.FileSystem is called itself, as

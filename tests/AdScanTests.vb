@@ -46,6 +46,26 @@ Public Class AdScanTests
     End Sub
 
     <Fact>
+    Public Sub AnEmptyTypeListDeletesNothing()
+        OnUi(Sub()
+                 Dim frm = MainWindow()
+                 ' Empty, as a setting of "Type0:=EndMark±" loads it.
+                 Dim types = CType(Field(frm, "postDeleteFiles").GetValue(frm), List(Of String))
+                 Dim kept = types.ToList()
+                 Dim dir As String = Directory.CreateDirectory(Path.Combine(Folder, "no-types")).FullName
+                 File.WriteAllText(Path.Combine(dir, "c.log"), "")
+                 frm.chkDeleteLgs.Checked = True
+                 types.Clear()
+                 Try
+                     Run(frm, "DeleteLogFiles", dir)
+                 Finally
+                     types.AddRange(kept)
+                 End Try
+                 Assert.True(File.Exists(Path.Combine(dir, "c.log")))
+             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub DemuxRowWithAdsTickedMovesComskipOutputsAndRewritesTheCutList()
         Dim src As String = Directory.CreateDirectory(Path.Combine(Folder, "scan")).FullName
         Dim out As String = Path.Combine(src, "out")
