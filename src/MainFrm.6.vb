@@ -361,15 +361,18 @@ case5:
 
                         Case 2, 3
                             ' appendStr is blanked while comskip runs and restored before the
-                            ' demux, so only the demux sees it; a refused row restores it too.
-                            ' The cut list names the audio format that the demux writes.
+                            ' demux, so only the demux sees it; a refused or failed row restores
+                            ' it too. The cut list names the audio format that the demux writes.
                             Dim s_appendStr As String = appendStr
                             appendStr = ""
 
                             If FileTypeOk(fullpath, ComskipFileTypes) Then
-                                makeDir(Filename, False)
-                                runComSkip(fullpath, streamToDemux)
-                                appendStr = s_appendStr
+                                Try
+                                    makeDir(Filename, False)
+                                    runComSkip(fullpath, streamToDemux)
+                                Finally
+                                    appendStr = s_appendStr
+                                End Try
                                 runDemux(fullpath, streamToDemux, "")
                                 DG1.Invoke(New DG_CommentsOK_Invoker(AddressOf DG_CommentsOK), New Object() {"Comskip", Job})
                             Else

@@ -86,6 +86,19 @@ Public Class EncodeTests
     End Sub
 
     <Fact>
+    Public Sub AFailedAdScanRowLeavesTheSuffixOfLaterEncodes()
+        OnUi(Sub()
+                 ' Without its engine the scan of this .mpg fails.
+                 File.Delete(Path.Combine(Folder, "Engines", "Comskip.exe"))
+                 Dim scan = Encode(Preset("Ad scan"), Clips(1), Path.Combine(Folder, "out", "failed"))
+                 Assert.Equal(Color.Red, scan.DefaultCellStyle.ForeColor)
+                 Dim outDir As String = Path.Combine(Folder, "out", "after-failed")
+                 Encode(Preset("MPEG-2"), Clips(1), outDir)
+                 Assert.Single(Directory.GetFiles(outDir, "*_New.*", SearchOption.AllDirectories))
+             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub TwoPassDurationSizeAndBitrateReachFfmpegAndItsProgress()
         OnUi(Sub()
                  Dim frm = Preset("MPEG-4")
