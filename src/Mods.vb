@@ -75,12 +75,11 @@ Public Module Mods
 
     Friend Function SecsToSpanStr(ByVal SecondsIn As Double) As String
         If SecondsIn <= 0 Then Return "-"
-        ' Whole seconds come from rounding, and the tenths digit is the first character of the
-        ' millisecond count. Example: 75.25 gives "00:01:15" and 250 ms, so the result is
-        ' "00:01:15.2".
-        Dim spanStr As String = TimeSpan.FromSeconds(Math.Round(SecondsIn, 0)).ToString
+        ' Whole seconds are cut off, and the tenths digit is the millisecond count's hundreds.
+        ' Example: 75.65 gives "00:01:15" and 650 ms, so the result is "00:01:15.6".
+        Dim spanStr As String = TimeSpan.FromSeconds(Math.Floor(SecondsIn)).ToString
         Dim TenthSecondStr As String
-        TenthSecondStr = TimeSpan.FromSeconds(SecondsIn).Milliseconds.ToString
+        TenthSecondStr = (TimeSpan.FromSeconds(SecondsIn).Milliseconds \ 100).ToString
         Return spanStr & "." & Left(TenthSecondStr, 1)
     End Function
 

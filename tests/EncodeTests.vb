@@ -104,7 +104,7 @@ Public Class EncodeTests
                  Dim frm = Preset("MPEG-4")
                  frm.chkTwoPass.Checked = True
                  frm.chkDuration.Checked = True
-                 frm.txtClipDuration.Value = 1
+                 frm.txtClipDuration.Value = 1.6D ' a half second or more is not a whole second more
                  frm.txtCustWidth.Text = "176"
                  frm.txtCustHeight.Text = "144"
                  frm.cmbVideoBitrate.Text = "300"
@@ -122,11 +122,11 @@ Public Class EncodeTests
                  Assert.Contains("-pass 2 -passlogfile", console)
                  Assert.Contains("-b 300k", console)
                  Assert.Contains("Lsize=", console)
-                 Assert.Equal(1, seconds, 1)
-                 Assert.InRange(frames, 29, 31)
+                 Assert.Equal(1.6, seconds, 1)
+                 Assert.InRange(frames, 47, 49)
                  Dim found As String = Directory.GetFiles(outDir, "*_New.*", SearchOption.AllDirectories).Single
                  Assert.Contains("mpeg4,176,144", Probe(found))
-                 Assert.Equal(1, Val(Run("ffprobe", "-v error -show_entries format=duration -of csv=p=0 """ & found & """")), 0)
+                 Assert.Equal(1.6, Val(Run("ffprobe", "-v error -show_entries format=duration -of csv=p=0 """ & found & """")), 1)
                  frm.chkTwoPass.Checked = False
                  frm.chkDuration.Checked = False
              End Sub)
