@@ -613,9 +613,9 @@ Public Module Mods
     ''' </remarks>
     Friend Sub ErrorLogger(ByVal ex As Exception, Optional ByVal ExtraInfo As String = "")
         Dim instr As String = ""
-        ' Returns only after the append succeeds; each failed attempt is retried at once with
-        ' "Retry-" in front of the line. ex must have been thrown so that TargetSite is set;
-        ' without it, building the line fails on every attempt.
+        ' A failed append is tried once more, with "Retry-" in front of the line, and then given
+        ' up. ex must have been thrown so that TargetSite is set; without it, building the line
+        ' fails on both attempts.
         Do
             Try
                 My.Computer.FileSystem.WriteAllText(Path.Combine(My.Application.Info.DirectoryPath, "ErrorLog.log"), instr & Now.ToShortDateString & " " & _
@@ -625,6 +625,7 @@ Public Module Mods
                                                     Environment.NewLine, True)
                 Exit Do
             Catch exx As Exception
+                If instr <> "" Then Exit Do
                 instr = "Retry-"
             End Try
         Loop
