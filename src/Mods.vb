@@ -669,7 +669,7 @@ Public Module Mods
     Friend Function ReadFile(ByVal filename As String) As String
         Dim rtnString As String
         Try
-            rtnString = File.OpenText(filename).ReadToEnd
+            rtnString = File.ReadAllText(filename)
             ' The result is trimmed; a failed read and an empty file both give "".
             Return rtnString.Trim
         Catch ex As Exception
