@@ -187,10 +187,14 @@ Public Module ConsoleData
             End If
             logFSW.Dispose()
             ' The comparison is case-sensitive, so paths differing only in case still move. The
-            ' reader is closed first so the log is not held open, and File.Move fails if the
-            ' destination exists.
+            ' reader is closed first so the log is not held open. File.Move fails if the
+            ' destination exists; that is logged, as this runs on a pool thread.
             If Not logOriginalPath = logDestPath Then
-                File.Move(logOriginalPath, logDestPath)
+                Try
+                    File.Move(logOriginalPath, logDestPath)
+                Catch ex As IOException
+                    Mods.ErrorLogger(ex, "")
+                End Try
             End If
         End Sub
     End Class
