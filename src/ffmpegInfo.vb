@@ -82,6 +82,9 @@ err_:
             End If
         ElseIf TypeOf Err.GetException Is AccessViolationException Then
             MsgBox("Error Starting ffmpegInfo " & Err.Description, MsgBoxStyle.Critical, "Error")
+        Else
+            ' Any other error, such as an engine that cannot start, reaches the caller.
+            Throw Err.GetException
         End If
 
     End Sub
