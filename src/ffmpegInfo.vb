@@ -37,10 +37,13 @@ Class ffmpegInfo
         On Error GoTo err_
         ' ffmpeg writes the file report to standard error, so only that stream is read.
         ' ReadToEnd waits until the process closes it.
-        Dim info As String = System.Diagnostics.Process.Start _
+        Dim ffmpeg As Process = System.Diagnostics.Process.Start _
             (New System.Diagnostics.ProcessStartInfo(IO.Path.Combine("Engines", "ffmpeg.exe"), "-i " & addQuotes(fileName)) _
                 With {.WindowStyle = ProcessWindowStyle.Hidden, .UseShellExecute = False, .RedirectStandardError = True, _
-                        .RedirectStandardOutput = True, .CreateNoWindow = True}).StandardError.ReadToEnd
+                        .RedirectStandardOutput = True, .CreateNoWindow = True})
+        Dim info As String = ffmpeg.StandardError.ReadToEnd
+        ffmpeg.WaitForExit()
+        ffmpeg.Dispose()
 
         ' Singleline lets the match span lines from "Input #0" up to, but not including,
         ' "Must". If either marker is absent, info becomes empty and all three fields end up
