@@ -23,9 +23,9 @@ Public Class JobHandler
   ''' here.
   ''' </summary>
   Public Function WriteGridToDisk() As Integer
+    Dim objSr As StreamWriter = Nothing
     Try
       Dim outLine As String = ""
-      Dim objSr As StreamWriter = Nothing
       objSr = File.CreateText(filenameOrStringData)
       Dim bb As String = AppInfo.version.ToString
       Dim head As String = "<FileVersion=" + bb + ">"
@@ -44,6 +44,7 @@ Public Class JobHandler
       objSr.Close()
 
     Catch ex As Exception
+      If objSr IsNot Nothing Then objSr.Close()
       MsgBox(ex.Message)
       Return 0
     End Try
@@ -91,5 +92,6 @@ Public Class JobHandler
     objSr.Close()
     ' Renumbering runs once, after every row is added.
     Mods.renumberRows(MyDataGrid)
+    Return 1
   End Function
 End Class
