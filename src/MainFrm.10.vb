@@ -638,8 +638,9 @@ Partial Friend Class MainFrm
         Dim percentToSeconds As Double
         ' Percent done per second. The remaining time is 100 divided by this rate, minus the
         ' elapsed time: 25% after 60 seconds gives 240 seconds in total, so 180 seconds remain.
+        ' With no position yet there is no rate, and the label waits for one.
         percentToSeconds = PercentDone / span
-        lblTimeLeft.Text = "Remaining:  " & CStr(TimeSpan.FromSeconds(Math.Round(((100 / percentToSeconds) - span), 0)).ToString)
+        If percentToSeconds > 0 Then lblTimeLeft.Text = "Remaining:  " & CStr(TimeSpan.FromSeconds(Math.Round(((100 / percentToSeconds) - span), 0)).ToString)
         Dim percentInt As Integer = CInt(Math.Round(PercentDone, 0))
         ' Values above the bar's maximum are skipped, because ProgressBar.Value rejects them.
         If percentInt <= PGB1.Maximum Then PGB1.Value = percentInt
