@@ -516,6 +516,9 @@ Partial Class MainFrm
                     txtCorrectVideoExtension = CStr(Sr.ReadToEnd.Replace(appendStr & LCase(".mp2"), appendStr & ".mpa"))
                     txtCorrectVideoExtension = Replace(txtCorrectVideoExtension, oCurrentFiles, nCurrentFiles, 1, -1, CompareMethod.Text)
                     Sr.Close()
+                Case Else
+                    ' Any other format (wav, or none) keeps the cut list's text as it is.
+                    txtCorrectVideoExtension = File.ReadAllText(txtFileLoad.FullName)
             End Select
 
 
@@ -538,7 +541,7 @@ Partial Class MainFrm
     Private Sub DeleteLogFiles(ByVal dirName As String)
         If chkDeleteLgs.Checked = False Then Return
 
-        For i As Byte = 0 To postDeleteFiles.Count - 1
+        For i As Integer = 0 To postDeleteFiles.Count - 1
             If postDeleteFilesChecked(i) = True Then
                 ' Patterns match only the top level of dirName. Matching files are deleted
                 ' permanently, not sent to the recycle bin. FileIO.FileSystem is called itself, as

@@ -75,12 +75,11 @@ Public Module Mods
 
     Friend Function SecsToSpanStr(ByVal SecondsIn As Double) As String
         If SecondsIn <= 0 Then Return "-"
-        ' Whole seconds come from rounding, and the tenths digit is the first character of the
-        ' millisecond count. Example: 75.25 gives "00:01:15" and 250 ms, so the result is
-        ' "00:01:15.2".
-        Dim spanStr As String = TimeSpan.FromSeconds(Math.Round(SecondsIn, 0)).ToString
+        ' Whole seconds are cut off, and the tenths digit is the millisecond count's hundreds.
+        ' Example: 75.65 gives "00:01:15" and 650 ms, so the result is "00:01:15.6".
+        Dim spanStr As String = TimeSpan.FromSeconds(Math.Floor(SecondsIn)).ToString
         Dim TenthSecondStr As String
-        TenthSecondStr = TimeSpan.FromSeconds(SecondsIn).Milliseconds.ToString
+        TenthSecondStr = (TimeSpan.FromSeconds(SecondsIn).Milliseconds \ 100).ToString
         Return spanStr & "." & Left(TenthSecondStr, 1)
     End Function
 
@@ -614,9 +613,9 @@ Public Module Mods
     ''' </remarks>
     Friend Sub ErrorLogger(ByVal ex As Exception, Optional ByVal ExtraInfo As String = "")
         Dim instr As String = ""
-        ' Returns only after the append succeeds; each failed attempt is retried at once with
-        ' "Retry-" in front of the line. ex must have been thrown so that TargetSite is set;
-        ' without it, building the line fails on every attempt.
+        ' A failed append is tried once more, with "Retry-" in front of the line, and then given
+        ' up. ex must have been thrown so that TargetSite is set; without it, building the line
+        ' fails on both attempts.
         Do
             Try
                 My.Computer.FileSystem.WriteAllText(Path.Combine(My.Application.Info.DirectoryPath, "ErrorLog.log"), instr & Now.ToShortDateString & " " & _
@@ -626,6 +625,7 @@ Public Module Mods
                                                     Environment.NewLine, True)
                 Exit Do
             Catch exx As Exception
+                If instr <> "" Then Exit Do
                 instr = "Retry-"
             End Try
         Loop
@@ -669,7 +669,7 @@ Public Module Mods
     Friend Function ReadFile(ByVal filename As String) As String
         Dim rtnString As String
         Try
-            rtnString = File.OpenText(filename).ReadToEnd
+            rtnString = File.ReadAllText(filename)
             ' The result is trimmed; a failed read and an empty file both give "".
             Return rtnString.Trim
         Catch ex As Exception

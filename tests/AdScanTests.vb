@@ -46,6 +46,26 @@ Public Class AdScanTests
     End Sub
 
     <Fact>
+    Public Sub AnEmptyTypeListDeletesNothing()
+        OnUi(Sub()
+                 Dim frm = MainWindow()
+                 ' Empty, as a setting of "Type0:=EndMark±" loads it.
+                 Dim types = CType(Field(frm, "postDeleteFiles").GetValue(frm), List(Of String))
+                 Dim kept = types.ToList()
+                 Dim dir As String = Directory.CreateDirectory(Path.Combine(Folder, "no-types")).FullName
+                 File.WriteAllText(Path.Combine(dir, "c.log"), "")
+                 frm.chkDeleteLgs.Checked = True
+                 types.Clear()
+                 Try
+                     Run(frm, "DeleteLogFiles", dir)
+                 Finally
+                     types.AddRange(kept)
+                 End Try
+                 Assert.True(File.Exists(Path.Combine(dir, "c.log")))
+             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub DemuxRowWithAdsTickedMovesComskipOutputsAndRewritesTheCutList()
         Dim src As String = Directory.CreateDirectory(Path.Combine(Folder, "scan")).FullName
         Dim out As String = Path.Combine(src, "out")
@@ -72,5 +92,21 @@ Public Class AdScanTests
         Assert.Contains("rec.ac3"" StartDelay", cutList)
         Assert.True(File.Exists(Path.Combine(dir, "rec.ac3")))
         Assert.Contains("<CurrentFiles refVideoFiles=""0"">" & vbCrLf & "<currentAudioFiles refAudioFiles=""1"" />", cutList)
+    End Sub
+
+    <Fact>
+    Public Sub AdScanOfAClipWithoutSoundKeepsItsCutList()
+        Dim src As String = Directory.CreateDirectory(Path.Combine(Folder, "scan-mute")).FullName
+        Dim clip As String = Path.Combine(src, "mute.mpg")
+        Process.Start(New ProcessStartInfo("ffmpeg", "-v error -y -f lavfi -i testsrc=s=352x240:d=4 -c:v mpeg2video -f dvd " & clip) With {.UseShellExecute = False}).WaitForExit()
+        InstallStubs("Comskip.exe", "ffmpeg.exe")
+        File.Copy(Path.Combine(Root, "stubs", "Comskip.ini"), Path.Combine(Folder, "Engines", "Comskip.ini"), True)
+        Dim out As String = Path.Combine(src, "out")
+        OnUi(Sub()
+                 Dim frm = MainWindow()
+                 frm.cmbPresets.SelectedItem = "Ad scan"
+                 Assert.Contains("Comskip Done!", Encode(frm, clip, out).Cells("Comments").Value.ToString)
+             End Sub)
+        Assert.Contains("mute.M2V"" />", File.ReadAllText(Directory.GetFiles(out, "mute.cpf", SearchOption.AllDirectories).Single()))
     End Sub
 End Class
