@@ -152,7 +152,8 @@ Partial Friend Class MainFrm
 
             End Select
         Next
-        winEdit.Close()
+        ' Closes the modal window as accepted, so the editor can tell OK from a close.
+        winEdit.DialogResult = DialogResult.OK
     End Sub
 
     Private Sub dgMI_Remove_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgMI_Remove.Click

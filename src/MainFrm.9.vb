@@ -234,10 +234,13 @@ Partial Friend Class MainFrm
 
                     Dim cropPadCell As DataGridViewCell = DG1.Item("CropPadSize", rowIndex)
                     Dim newResolutionArray() As String = GetNewValue(editWin, cValue, True)
-                    dgCellClicked.Value = String.Format("{0} x {1}", newResolutionArray(0), newResolutionArray(1))
-                    ' Keeps the -s option in the CropPadSize string equal to the new size, e.g.
-                    ' "-s 720x576" becomes "-s 640x480" after entering 640 and 480.
-                    cropPadCell.Value = Regex.Replace(cropPadCell.Value.ToString, "-s\s\d*x\d*\b", String.Format("-s {0}x{1}", newResolutionArray(0), newResolutionArray(1)))
+                    ' A window closed without OK leaves the cell and its size as they were.
+                    If editWin.DialogResult = DialogResult.OK Then
+                        dgCellClicked.Value = String.Format("{0} x {1}", newResolutionArray(0), newResolutionArray(1))
+                        ' Keeps the -s option in the CropPadSize string equal to the new size, e.g.
+                        ' "-s 720x576" becomes "-s 640x480" after entering 640 and 480.
+                        cropPadCell.Value = Regex.Replace(cropPadCell.Value.ToString, "-s\s\d*x\d*\b", String.Format("-s {0}x{1}", newResolutionArray(0), newResolutionArray(1)))
+                    End If
 
                 Case "BR(v)"
                     showWindow(editWin, cValue, cmbVideoBitrate.Items)
@@ -255,7 +258,8 @@ Partial Friend Class MainFrm
                     End Select
 
                 Case "FPS"
-                    dgCellClicked.Value = GetNewValue(editWin, cValue)(0)
+                    Dim newFps As String = GetNewValue(editWin, cValue)(0)
+                    If editWin.DialogResult = DialogResult.OK Then dgCellClicked.Value = newFps
 
                 Case "KHz"
                     showWindow(editWin, cValue, cmbSamplingFreq.Items)
@@ -303,6 +307,9 @@ Partial Friend Class MainFrm
 
             End Select
         End With
+        ' The shared cmbItem1 is taken out first, so that disposing the window leaves it usable.
+        editWin.Controls.Remove(cmbItem1)
+        editWin.Dispose()
 
     End Sub
 
@@ -433,7 +440,7 @@ Partial Friend Class MainFrm
             RemoveHandler mulTbox.KeyPress, AddressOf textBoxes_KeyPress
             RemoveHandler mulTbox.Validating, AddressOf txtCustWidth_Validating
 
-            ' Returns the box texts as they are once the dialog closes, however it was closed.
+            ' Returns the box texts as they are once the dialog closes; the caller checks how it closed.
             Return New String() {ampTbox.Text, mulTbox.Text}
 
         Else

@@ -124,6 +124,22 @@ Public Class GridTests
     End Sub
 
     <Fact>
+    Public Sub ResolutionEditClosedWithoutOkLeavesTheRow()
+        OnUi(Sub()
+                 Dim frm = MainWindow()
+                 Dim row = NewProjectWith(frm, "a").Rows(0)
+                 Dim before = {CStr(row.Cells("Resolution").Value), CStr(row.Cells("CropPadSize").Value)}
+                 WhenShown(Function(f) TypeOf f Is EditWindow, Sub(f)
+                                                                   f.Controls("widthBox").Text = "320"
+                                                                   f.Close()
+                                                               End Sub)
+                 Raise(row.DataGridView, "OnCellDoubleClick", New DataGridViewCellEventArgs(row.Cells("Resolution").ColumnIndex, 0))
+                 Assert.Equal(before, {CStr(row.Cells("Resolution").Value), CStr(row.Cells("CropPadSize").Value)})
+                 frm.tsBtnRemovePrj.PerformClick()
+             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub MoveAndRemoveKeepTheClipsNumbered()
         OnUi(Sub()
                  Dim frm = MainWindow()
