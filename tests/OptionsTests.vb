@@ -72,6 +72,19 @@ Public Class OptionsTests
     End Sub
 
     <Fact>
+    Public Sub PadBeforeResizeLeavesTheCropChoice()
+        OnUi(Sub()
+                 Dim frm = MainWindow()
+                 frm.tabCtrlSettings.SelectedTab = frm.tpaVideoB
+                 Dim crop As Boolean = frm.chkCrop.Checked
+                 frm.CheckBox1.Checked = Not frm.CheckBox1.Checked
+                 Assert.Equal({crop, crop}, {frm.chkCrop.Checked, KissDejaVu.My.MySettings.Default.cCropFirst})
+                 frm.CheckBox1.Checked = Not frm.CheckBox1.Checked
+                 frm.tabCtrlSettings.SelectedTab = frm.tpVideoA
+             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ChosenThemeIsAppliedAndKept()
         OnUi(Sub()
                  Dim frm = MainWindow()

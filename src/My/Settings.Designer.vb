@@ -255,6 +255,18 @@ Namespace My
         <Global.System.Configuration.UserScopedSettingAttribute(), _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
          Global.System.Configuration.DefaultSettingValueAttribute("True")> _
+        Public Property cPadBeforeResize() As Boolean
+            Get
+                Return CType(Me("cPadBeforeResize"), Boolean)
+            End Get
+            Set(ByVal value As Boolean)
+                Me("cPadBeforeResize") = value
+            End Set
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("True")> _
         Public Property sCopyts() As Boolean
             Get
                 Return CType(Me("sCopyts"), Boolean)
