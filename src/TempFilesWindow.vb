@@ -93,12 +93,13 @@ Public Class TempFilesWindow
         rbUserDefinedTemp.Checked = True
 
         Try
-            Dim fBrowse As New FolderBrowserDialog()
-            fBrowse.Description = "Browse and select desired temporary directory."
-            fBrowse.ShowDialog()
+            Using fBrowse As New FolderBrowserDialog()
+                fBrowse.Description = "Browse and select desired temporary directory."
+                fBrowse.ShowDialog()
 
-            If fBrowse.SelectedPath.Trim = "" Or IsNothing(fBrowse.SelectedPath) Then Exit Sub
-            txtTempPath.Text = rtnAppTmpDir(fBrowse.SelectedPath)
+                If fBrowse.SelectedPath.Trim = "" Or IsNothing(fBrowse.SelectedPath) Then Exit Sub
+                txtTempPath.Text = rtnAppTmpDir(fBrowse.SelectedPath)
+            End Using
             txtTempPath.Focus()
             txtTempPath.Select(0, 0)
         Catch ex As Exception
@@ -128,7 +129,8 @@ Public Class TempFilesWindow
                 ProcessStarter(mytempdir)
             End If
             If sender.Equals(btnClear) Then
-                Mods.ClearDirectory(mytempdir)
+                ' Only the program's ktmp1 folder is cleared, as the box may name any folder.
+                Mods.ClearDirectory(rtnAppTmpDir(mytempdir))
             End If
         Else
             If mytempdir = "" Then

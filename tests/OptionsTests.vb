@@ -30,6 +30,24 @@ Public Class OptionsTests
              End Sub)
     End Sub
 
+    <Fact>
+    Public Sub ClearInATypedFolderEmptiesOnlyItsTempFolder()
+        OnUi(Sub()
+                 Dim typed As String = Directory.CreateDirectory(Path.Combine(Folder, "documents")).FullName
+                 File.WriteAllText(Path.Combine(typed, "letter.txt"), "")
+                 Dim used As String = Directory.CreateDirectory(Path.Combine(typed, "ktmp1")).FullName
+                 File.WriteAllText(Path.Combine(used, "clip"), "")
+                 Dim win As New TempFilesWindow
+                 win.Show()
+                 win.rbUserDefinedTemp.Checked = True
+                 win.txtTempPath.Text = typed
+                 win.btnClear.PerformClick()
+                 win.Close()
+                 Assert.True(File.Exists(Path.Combine(typed, "letter.txt")))
+                 Assert.Empty(Directory.GetFileSystemEntries(used))
+             End Sub)
+    End Sub
+
     ''' <summary>Answers the next folder dialog as a user who picks the folder and presses OK.</summary>
     Private Shared Sub ChooseFolder(ByVal chosen As String)
         WhenShown(Function(f) f.GetType().Name = "DialogForm", Sub(f)
