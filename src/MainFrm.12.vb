@@ -282,7 +282,7 @@ Partial Friend Class MainFrm
         xmlDoc.Load(GetPresetFileNameByPreset(PresetName))
 
         'Select single node value
-        Dim xmlSetting As XmlNodeList = xmlDoc.SelectSingleNode("//Preset[@name='" & PresetName & "']").ChildNodes
+        Dim xmlSetting As XmlNodeList = xmlDoc.SelectNodes("//Preset").Cast(Of XmlElement)().FirstOrDefault(Function(n) n.GetAttribute("name") = PresetName).ChildNodes
         Dim ctr As Control.ControlCollection
 
         For Each node As XmlNode In xmlSetting

@@ -1281,10 +1281,9 @@ Public Module Mods
         rtnStr.Dispose()
 
         Dim parent As XmlNode = xDoc.SelectSingleNode("//Presets")
-        ' The name is placed inside a quoted XPath literal, so a name containing an apostrophe
-        ' breaks the expression. A name that is not found leaves child Nothing, and RemoveChild
-        ' then throws.
-        Dim child As XmlElement = xDoc.SelectSingleNode("//Preset[@name='" & PresetName & "']")
+        ' The name is compared as it is, apostrophes included. A name that is not found leaves
+        ' child Nothing, and RemoveChild then throws.
+        Dim child As XmlElement = xDoc.SelectNodes("//Preset").Cast(Of XmlElement)().FirstOrDefault(Function(n) n.GetAttribute("name") = PresetName)
         delNode = parent.RemoveChild(child)
         SavePreset(xDoc, FileToDelelteFrom)
         Return delNode.Attributes("name").Value
@@ -1316,7 +1315,7 @@ Public Module Mods
         rtnStr.Dispose()
 
         Dim parent As XmlNode = xDoc.SelectSingleNode("//Presets")
-        Dim child As XmlNode = xDoc.SelectSingleNode("//Preset[@name='" & PresetName & "']")
+        Dim child As XmlNode = xDoc.SelectNodes("//Preset").Cast(Of XmlElement)().FirstOrDefault(Function(n) n.GetAttribute("name") = PresetName)
         parent.ReplaceChild(newPresetNode, child)
         SavePreset(xDoc, FileToDelelteFrom)
     End Sub

@@ -29,20 +29,20 @@ Public Class PresetDeviceTests
                  frm.chkTwoPass.Checked = True
                  Using OnDialogs(Sub(dlg)
                                      Dim np = DirectCast(dlg, KissDejaVu.frmNewPreset)
-                                     np.txtPresetName.Text = "Test MP4"
+                                     np.txtPresetName.Text = "Dad's MP4"
                                      np.cmbVideoFormat.SelectedItem = "avi"
                                      np.btnSavePreset.PerformClick()
                                  End Sub)
                      frm.btnAddPreset.PerformClick()
                  End Using
-                 Assert.Equal("Test MP4", frm.cmbPresets.SelectedItem)
+                 Assert.Equal("Dad's MP4", frm.cmbPresets.SelectedItem)
                  frm.cmbPresets.SelectedItem = "MPEG-4"
                  Assert.Equal({"640", "mp4"}, {frm.txtCustWidth.Text, frm.txtVideoFmt.Text})
-                 frm.cmbPresets.SelectedItem = "Test MP4"
+                 frm.cmbPresets.SelectedItem = "Dad's MP4"
                  Assert.Equal({"320", "avi"}, {frm.txtCustWidth.Text, frm.txtVideoFmt.Text})
                  Assert.True(frm.chkTwoPass.Checked AndAlso frm.chkTwoPass.Enabled)
                  frm.cmbPresets.SelectedItem = "NTSC Wide"
-                 frm.cmbPresets.Items.Remove(KissDejaVu.Mods.PresetDeleter("Test MP4"))
+                 frm.cmbPresets.Items.Remove(KissDejaVu.Mods.PresetDeleter("Dad's MP4"))
              End Sub)
     End Sub
 
