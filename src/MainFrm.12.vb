@@ -513,6 +513,7 @@ Partial Friend Class MainFrm
     Private Sub WpdMtpMove(ByVal filename As String, ByVal DeviceID As Integer, ByVal DestDir As String)
 
         Dim WmdmCmd As New Process
+        Dim output As String = ""
 
         Try
             With WmdmCmd.StartInfo
@@ -525,10 +526,12 @@ Partial Friend Class MainFrm
 
             'handles process.Exited to fire EventHandler to method: killProcess()
             AddHandler WmdmCmd.Exited, AddressOf killProcess
+            WmdmCmd.EnableRaisingEvents = True
 
             With WmdmCmd
-                ' For example, "a.mp4", 2 and "Videos" give "copy /O /I a.mp4 2\Videos".
-                .StartInfo.Arguments = String.Format("copy /O /I {0} {1}\{2}", filename, DeviceID, DestDir)
+                ' filename arrives quoted. For example, "a.mp4", 2 and "My Videos" give
+                ' copy /O /I "a.mp4" "2\My Videos".
+                .StartInfo.Arguments = String.Format("copy /O /I {0} ""{1}\{2}""", filename, DeviceID, DestDir)
                 .Start()
             End With
             processesRunning.Add(WmdmCmd.Id)
@@ -536,6 +539,8 @@ Partial Friend Class MainFrm
             ' Passing the id makes wpdCopyWait start the tracer and the progress timer.
             Invoke(New wpdCopyWait_Invoker(AddressOf wpdCopyWait), filename, False, WmdmCmd.Id)
 
+            ' The output is read to its end, so that the tool never waits on a full pipe.
+            output = WmdmCmd.StandardOutput.ReadToEnd
             WmdmCmd.WaitForExit()
 
             ' Id 0 ends the wait without starting a tracer.
@@ -543,7 +548,9 @@ Partial Friend Class MainFrm
             processesRunning.Remove(WmdmCmd.Id)
 
         Catch ex As Exception
-            ErrorLogger(ex, WmdmCmd.StandardOutput.ReadToEnd)
+            ErrorLogger(ex, output)
+            ' The job fails, so the clip is neither reported sent nor removed with its folder.
+            Throw
         End Try
 
     End Sub

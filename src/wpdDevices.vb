@@ -52,7 +52,8 @@ Public Module wpdDevices
             proc.WaitForExit()
             proc.EnableRaisingEvents = True
         Catch ex As Exception
-            ErrorLogger(ex, proc.StandardOutput.ReadToEnd)
+            ' The output is read asynchronously into the list, so the lines read so far are logged.
+            ErrorLogger(ex, ListToString(wpdDataList))
         End Try
     End Sub
 
@@ -89,8 +90,9 @@ Public Module wpdDevices
     Public ReadOnly Property GetDevices() As String()
         Get
             wpdRequest("list")
-            ' The first two lines are skipped. Each remaining line becomes one device entry.
-            wpdDataList.RemoveRange(0, 2)
+            ' The first two lines are skipped. Each remaining line becomes one device entry. A tool
+            ' that did not start leaves no lines, and so no device.
+            wpdDataList.RemoveRange(0, Math.Min(2, wpdDataList.Count))
             Return wpdDataList.ToArray
         End Get
     End Property

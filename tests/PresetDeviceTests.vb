@@ -95,7 +95,8 @@ Public Class PresetDeviceTests
                  End Using
                  Assert.True(Directory.Exists(Path.Combine(device, "Videos")))
                  Assert.Equal("Videos", frm.cmbDevDir.SelectedItem)
-                 ' No device: the list keeps only its placeholder, and the user is told.
+                 ' No device, or a tool that does not start: the list keeps only its placeholder, and
+                 ' the user is told.
                  Environment.SetEnvironmentVariable("WMDMCMD_DEVICE", Path.Combine(Folder, "NoPhone"))
                  Dim told As New List(Of String)
                  Using OnDialogs(Sub(dlg)
@@ -103,8 +104,38 @@ Public Class PresetDeviceTests
                                      dlg.Close()
                                  End Sub)
                      frm.btnMtpSetup.PerformClick()
+                     File.Delete(Path.Combine(Folder, "Engines", "WMDMCMD.exe"))
+                     frm.btnMtpSetup.PerformClick()
                  End Using
-                 Assert.Equal({"Error"}, told)
+                 Assert.Equal({"Error", "Error"}, told)
+                 Assert.Equal({"<Select Device>"}, frm.cmbDeviceList.Items.Cast(Of String)())
+                 frm.tabCtrlSettings.SelectedTab = frm.tpVideoA
+                 frm.cmbPresets.SelectedItem = "NTSC Wide"
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ACopyToolThatDoesNotStartIsLoggedAndTheClipKept()
+        Environment.SetEnvironmentVariable("WMDMCMD_DEVICE", Directory.CreateDirectory(Path.Combine(Folder, "Phone", "Music")).Parent.FullName)
+        Dim clip As String = Path.Combine(Folder, "sent.avi"), outDir As String = Path.Combine(Folder, "sent")
+        Process.Start("ffmpeg", "-v error -y -f lavfi -i testsrc=size=320x240:rate=25 -t 1 " & clip).WaitForExit()
+        OnUi(Sub()
+                 Dim frm = MainWindow()
+                 InstallStubs("WMDMCMD.exe", "ffmpeg.exe")
+                 frm.cmbPresets.SelectedItem = "MPEG-4"
+                 frm.tabCtrlSettings.SelectedTab = frm.tpDevices
+                 frm.chkSendToWpd.Checked = True
+                 frm.rbMtp.Checked = True
+                 frm.btnMtpSetup.PerformClick()
+                 frm.cmbDeviceList.SelectedIndex = 1
+                 Raise(frm.cmbDeviceList, "OnSelectionChangeCommitted", EventArgs.Empty)
+                 frm.cmbDevDir.SelectedIndex = 0
+                 File.Delete(Path.Combine(Folder, "Engines", "WMDMCMD.exe"))
+                 Dim log As String = Path.Combine(Path.GetDirectoryName(GetType(KissDejaVu.MainFrm).Assembly.Location), "ErrorLog.log")
+                 File.Delete(log)
+                 Assert.DoesNotContain("Done", CStr(Encode(frm, clip, outDir).Cells("Comments").Value))
+                 Assert.Contains("Win32Exception", File.ReadAllText(log))
+                 Assert.Single(Directory.GetFiles(outDir, "*_New.*", SearchOption.AllDirectories))
                  frm.tabCtrlSettings.SelectedTab = frm.tpVideoA
                  frm.cmbPresets.SelectedItem = "NTSC Wide"
              End Sub)
