@@ -208,6 +208,7 @@ Partial Friend Class MainFrm
                     tsmiDG1 = CType(cmiDG1.Items(dg1Col.Name), ToolStripMenuItem)
                     tsmiDG1.Checked = True
                 Next
+                SaveHiddenColsMemoryStr(True)
         End Select
     End Sub
 

@@ -237,6 +237,7 @@ Partial Friend Class MainFrm
         SetupForm.featureHeader.Text = ShowFiles.FeatureHeader
         SetupForm.featureStatus.Text = ShowFiles.FeatureStatus
         SetupForm.ShowDialog(Me)
+        SetupForm.Dispose()
     End Sub
 
 #Region "ToolStrip"
@@ -459,15 +460,15 @@ Partial Friend Class MainFrm
 
     ''' <summary>
     ''' The width must be 16–1920 and the height 16–1080, and both must be even: 720 passes, 721 and
-    ''' 8 fail. An empty box fails with the generic message. Focus moves to the box that failed.
+    ''' 8 fail. An empty or non-numeric box fails with the generic message. Focus moves to the box
+    ''' that failed.
     ''' </summary>
     Private Function CustResOk(ByVal value As String, ByVal CheckingWidthDim As Boolean) As Boolean
         Dim sMsg As String = "Please enter a valid integer"
         Dim i As Integer
         Dim j As Integer
-        If value.ToString = "" Then
+        If Not Integer.TryParse(value, i) Then
         Else
-            i = CInt(value)
             If CheckingWidthDim = True Then
                 j = 1920
             Else

@@ -529,6 +529,7 @@ Public Class frmNewPreset
             RemoveHandler boxText.Validating, AddressOf tbox_validating
             RemoveHandler .cmdOk.Click, AddressOf OkClicked
         End With
+        myBox.Dispose()
     End Sub
 
     'Hides Custom input form when ok btn clicked
