@@ -30,6 +30,24 @@ Public Class OptionsTests
              End Sub)
     End Sub
 
+    <Fact>
+    Public Sub ClearInATypedFolderEmptiesOnlyItsTempFolder()
+        OnUi(Sub()
+                 Dim typed As String = Directory.CreateDirectory(Path.Combine(Folder, "documents")).FullName
+                 File.WriteAllText(Path.Combine(typed, "letter.txt"), "")
+                 Dim used As String = Directory.CreateDirectory(Path.Combine(typed, "ktmp1")).FullName
+                 File.WriteAllText(Path.Combine(used, "clip"), "")
+                 Dim win As New TempFilesWindow
+                 win.Show()
+                 win.rbUserDefinedTemp.Checked = True
+                 win.txtTempPath.Text = typed
+                 win.btnClear.PerformClick()
+                 win.Close()
+                 Assert.True(File.Exists(Path.Combine(typed, "letter.txt")))
+                 Assert.Empty(Directory.GetFileSystemEntries(used))
+             End Sub)
+    End Sub
+
     ''' <summary>Answers the next folder dialog as a user who picks the folder and presses OK.</summary>
     Private Shared Sub ChooseFolder(ByVal chosen As String)
         WhenShown(Function(f) f.GetType().Name = "DialogForm", Sub(f)
@@ -68,6 +86,19 @@ Public Class OptionsTests
                  Assert.Equal(KissDejaVu.My.MySettings.Default.sBackColor, frm.BackColor)
                  Assert.NotEqual(Color.Red, frm.BackColor)
                  Assert.Equal(KissDejaVu.My.MySettings.Default.sDuration, frm.chkDuration.Checked)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub PadBeforeResizeLeavesTheCropChoice()
+        OnUi(Sub()
+                 Dim frm = MainWindow()
+                 frm.tabCtrlSettings.SelectedTab = frm.tpaVideoB
+                 Dim crop As Boolean = frm.chkCrop.Checked
+                 frm.CheckBox1.Checked = Not frm.CheckBox1.Checked
+                 Assert.Equal({crop, crop}, {frm.chkCrop.Checked, KissDejaVu.My.MySettings.Default.cCropFirst})
+                 frm.CheckBox1.Checked = Not frm.CheckBox1.Checked
+                 frm.tabCtrlSettings.SelectedTab = frm.tpVideoA
              End Sub)
     End Sub
 
