@@ -345,7 +345,7 @@ Partial Friend Class MainFrm
 
     Private Sub DG_AddUrlItem(ByVal item As List(Of String()))
         Dim MyCurItem() As String
-        If cmbResolution.Text = "Custom" Then
+        If cmbResolution.Text = CustomStr Then
             If Not CustResOk(txtCustWidth.Text, True) Then Exit Sub
             If Not CustResOk(txtCustHeight.Text, False) Then Exit Sub
         End If
@@ -392,7 +392,7 @@ Partial Friend Class MainFrm
         End If
         'If a Custom Resolution was chosen
         'txtBoxes are not empty.
-        If cmbResolution.Text = "Custom" Then
+        If cmbResolution.Text = CustomStr Then
             If Not CustResOk(txtCustWidth.Text, True) Then Exit Sub
             If Not CustResOk(txtCustHeight.Text, False) Then Exit Sub
         End If

@@ -140,6 +140,26 @@ Public Class GridTests
     End Sub
 
     <Fact>
+    Public Sub ACustomSizeThatIsNoNumberIsRefusedOnAdd()
+        OnUi(Sub()
+                 Dim frm = MainWindow()
+                 Dim grid = NewProjectWith(frm, "a")
+                 Dim resolution As Integer = frm.cmbResolution.SelectedIndex, width As String = frm.txtCustWidth.Text
+                 frm.cmbResolution.SelectedItem = "Custom Resolution"
+                 frm.txtCustWidth.Text = "abc"
+                 Dim seen As New List(Of String)
+                 Answer("Invalid Entry", DialogResult.OK, seen)
+                 frm.cmdSelAll.PerformClick()
+                 frm.cmdAdd.PerformClick()
+                 frm.cmbResolution.SelectedIndex = resolution
+                 frm.txtCustWidth.Text = width
+                 Assert.Equal({"Invalid Entry"}, seen)
+                 Assert.Equal(1, grid.Rows.Count)
+                 frm.tsBtnRemovePrj.PerformClick()
+             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub MoveAndRemoveKeepTheClipsNumbered()
         OnUi(Sub()
                  Dim frm = MainWindow()
