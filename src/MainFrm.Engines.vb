@@ -110,8 +110,8 @@ Partial Class MainFrm
         lblFileName.Text = "File Name:"
         Dim totalProcessingTime As String = Timespan.FromSeconds(Math.Round(TotalTimeSw.Elapsed.TotalSeconds, 0)).ToString()
         TotalTimeSw.Stop()
-        durationProgresslTimer.Stop()
-        durationProgresslTimer.Close()
+        durationProgressTimer.Stop()
+        durationProgressTimer.Close()
         cmdGo.Enabled = True
         tsBtnGo.Enabled = True
         tsBtnGoAll.Enabled = True

@@ -629,7 +629,7 @@ Partial Friend Class MainFrm
         End Try
     End Sub
 
-    Private Sub TimeElapsed_Tick(ByVal sender As System.Object, ByVal e As System.Timers.ElapsedEventArgs) Handles durationProgresslTimer.Elapsed
+    Private Sub TimeElapsed_Tick(ByVal sender As System.Object, ByVal e As System.Timers.ElapsedEventArgs) Handles durationProgressTimer.Elapsed
 
         ' Rounded to whole seconds so the label shows no fractions.
         Dim ts As TimeSpan = TimeSpan.FromSeconds(Math.Round(TotalTimeSw.Elapsed.TotalSeconds, 0))
@@ -647,7 +647,7 @@ Partial Friend Class MainFrm
         If percentInt <= PGB1.Maximum Then PGB1.Value = percentInt
     End Sub
     Private Sub StopAllTimers()
-        Dim timerArray() As System.Timers.Timer = {durationProgresslTimer, demuxProgressTimer, comskipProgressTimer, encodeProgressTimer}
+        Dim timerArray() As System.Timers.Timer = {durationProgressTimer, demuxProgressTimer, comskipProgressTimer, encodeProgressTimer}
         For Each currentTimer As Timers.Timer In timerArray
             ' Timers that were never created are skipped. Each stopped timer is also disposed.
             If currentTimer IsNot Nothing Then currentTimer.Stop() : currentTimer.Dispose()

@@ -203,7 +203,7 @@ Partial Friend Class MainFrm
     ''' System.Timers.Timer raises Elapsed on a thread-pool thread unless SynchronizingObject is
     ''' set. Handlers that touch controls must marshal to the UI thread.
     ''' </summary>
-    Private WithEvents durationProgresslTimer As System.Timers.Timer
+    Private WithEvents durationProgressTimer As System.Timers.Timer
     Private WithEvents demuxProgressTimer As System.Timers.Timer
     Private WithEvents encodeProgressTimer As System.Timers.Timer
 End Class

@@ -574,9 +574,9 @@ Partial Class MainFrm
             TotalTimeSw = Stopwatch.StartNew()
 
             'Refresh Duration display
-            durationProgresslTimer = New System.Timers.Timer(1000)
+            durationProgressTimer = New System.Timers.Timer(1000)
 
-            With durationProgresslTimer
+            With durationProgressTimer
                 ' With SynchronizingObject set to the form, the one-second Elapsed events are
                 ' raised on the UI thread and can update controls directly.
                 .SynchronizingObject = Me
