@@ -60,7 +60,7 @@ Partial Class MainFrm
         Me.ClearAllSettingsToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.saveTempFilesTsmi = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripSeparator10 = New System.Windows.Forms.ToolStripSeparator
-        Me.tsmiEditCoomskip = New System.Windows.Forms.ToolStripMenuItem
+        Me.tsmiEditComskip = New System.Windows.Forms.ToolStripMenuItem
         Me.GUIForDvdauthorToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.tsmiAddNewUser = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripSeparator9 = New System.Windows.Forms.ToolStripSeparator
@@ -680,7 +680,7 @@ Partial Class MainFrm
         '
         'mnuSettings
         '
-        Me.mnuSettings.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsmi_Appearance, Me.mnuDefaultMediaPlayer, Me.mnuDefaultScriptEditor, Me.ClearAllSettingsToolStripMenuItem, Me.saveTempFilesTsmi, Me.ToolStripSeparator10, Me.tsmiEditCoomskip, Me.GUIForDvdauthorToolStripMenuItem, Me.tsmiAddNewUser, Me.ToolStripSeparator9, Me.tsMI_ProcessPriority, Me.tsmiDelete})
+        Me.mnuSettings.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsmi_Appearance, Me.mnuDefaultMediaPlayer, Me.mnuDefaultScriptEditor, Me.ClearAllSettingsToolStripMenuItem, Me.saveTempFilesTsmi, Me.ToolStripSeparator10, Me.tsmiEditComskip, Me.GUIForDvdauthorToolStripMenuItem, Me.tsmiAddNewUser, Me.ToolStripSeparator9, Me.tsMI_ProcessPriority, Me.tsmiDelete})
         Me.mnuSettings.Name = "mnuSettings"
         Me.mnuSettings.Size = New System.Drawing.Size(56, 20)
         Me.mnuSettings.Text = "Options"
@@ -742,11 +742,11 @@ Partial Class MainFrm
         Me.ToolStripSeparator10.Name = "ToolStripSeparator10"
         Me.ToolStripSeparator10.Size = New System.Drawing.Size(192, 6)
         '
-        'tsmiEditCoomskip
+        'tsmiEditComskip
         '
-        Me.tsmiEditCoomskip.Name = "tsmiEditCoomskip"
-        Me.tsmiEditCoomskip.Size = New System.Drawing.Size(195, 22)
-        Me.tsmiEditCoomskip.Text = "Edit Comskip.ini"
+        Me.tsmiEditComskip.Name = "tsmiEditComskip"
+        Me.tsmiEditComskip.Size = New System.Drawing.Size(195, 22)
+        Me.tsmiEditComskip.Text = "Edit Comskip.ini"
         '
         'GUIForDvdauthorToolStripMenuItem
         '

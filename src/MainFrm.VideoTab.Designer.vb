@@ -58,7 +58,7 @@ Partial Class MainFrm
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents txtAsync As System.Windows.Forms.TextBox
     Friend WithEvents ToolTipText As System.Windows.Forms.TextBox
-    Friend WithEvents tsmiEditCoomskip As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiEditComskip As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents txtOffset As System.Windows.Forms.TextBox
     Friend WithEvents Label3 As System.Windows.Forms.Label
     Friend WithEvents btnAddPreset As System.Windows.Forms.Button
