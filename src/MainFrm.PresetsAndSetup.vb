@@ -457,11 +457,11 @@ Partial Friend Class MainFrm
         My.Computer.FileSystem.WriteAllText(SaveAs, String.Format("[InternetShortcut]{0}URL={1}", vbCrLf, address), False, System.Text.Encoding.ASCII)
     End Sub
 
-    Private Sub CreateFileShortCut(ByVal LinkPath As String, ByVal SourcPath As String, ByVal Args As String)
+    Private Sub CreateFileShortCut(ByVal LinkPath As String, ByVal SourcePath As String, ByVal Args As String)
         Dim shortcut As New ShellShortcut(LinkPath)
         With shortcut
-            .Path = SourcPath
-            .WorkingDirectory = System.IO.Path.GetDirectoryName(SourcPath)
+            .Path = SourcePath
+            .WorkingDirectory = System.IO.Path.GetDirectoryName(SourcePath)
             .Arguments = Args
             .Description = AppInfo.Name & " Uninstaller"
             .WindowStyle = ProcessWindowStyle.Normal
@@ -475,7 +475,7 @@ Partial Friend Class MainFrm
 
 #Region "Project Handle"
 
-    Private Sub AddNewProject(ByVal NewProjectType As ProjectType, Optional ByVal CommanLineArgs As String = "")
+    Private Sub AddNewProject(ByVal NewProjectType As ProjectType, Optional ByVal projectFile As String = "")
         Select Case NewProjectType
             Case ProjectType.UserAddNew
                 Dim newProject As New KissProject
@@ -496,7 +496,7 @@ Partial Friend Class MainFrm
                     If tsmiProjects.DropDownItems.Count = 0 Then Dim newProject As New KissProject
                 End If
             Case ProjectType.AddNewMultiInstance_DragDrop
-                Dim newProject As New KissProject(CommanLineArgs)
+                Dim newProject As New KissProject(projectFile)
         End Select
     End Sub
 #End Region
