@@ -7,8 +7,7 @@ Partial Friend Class MainFrm
 
 #Region "State's Methods"
     Private Function hdYouTubeResolutions() As String()
-        Dim array() As String = {"No Change", "480 x 360", "Custom Resolution"}
-        Return array
+        Return {"No Change", "480 x 360", "Custom Resolution"}
     End Function
 
     Private Sub sethdYouTube_AV_ComboBoxItems()
@@ -22,25 +21,21 @@ Partial Friend Class MainFrm
     End Sub
 
     Private Function SamsungSamplingFreqs() As String()
-        Dim str() As String = {"16000", "22050", "24000", "32000", "44100", "48000"}
-        Return str
+        Return {"16000", "22050", "24000", "32000", "44100", "48000"}
     End Function
 
     Private Function SamsungAudioBitrates() As String()
         ' The first entry, "1:1 Copy", is not a number, so code reading this list cannot parse
         ' every item as a bitrate.
-        Dim str() As String = {"1:1 Copy", "48", "56", "64", "96", "112", "128", "160", "256", "384"}
-        Return str
+        Return {"1:1 Copy", "48", "56", "64", "96", "112", "128", "160", "256", "384"}
     End Function
 
     Private Function SamsungAudioCodec() As String()
-        Dim str() As String = {"MP3"}
-        Return str
+        Return {"MP3"}
     End Function
 
     Private Function SamsungCHs() As String()
-        Dim str() As String = {"1", "2"}
-        Return str
+        Return {"1", "2"}
     End Function
 
     Private Sub setSamsung_AV_ComboBoxItems()
@@ -54,23 +49,19 @@ Partial Friend Class MainFrm
     End Sub
 
     Private Function MPEG2_SamplingFreqs() As String()
-        Dim str() As String = {"16000", "22050", "24000", "32000", "44100", "48000"}
-        Return str
+        Return {"16000", "22050", "24000", "32000", "44100", "48000"}
     End Function
 
     Private Function MPEG2_AudioBitrates() As String()
-        Dim str() As String = {"1:1 Copy", "48", "56", "64", "96", "112", "128", "160", "256", "384"}
-        Return str
+        Return {"1:1 Copy", "48", "56", "64", "96", "112", "128", "160", "256", "384"}
     End Function
 
     Private Function MPEG2_AudioCodec() As String()
-        Dim str() As String = {"AC3", "MP2", "MP3"}
-        Return str
+        Return {"AC3", "MP2", "MP3"}
     End Function
 
     Private Function MPEG2_CHs() As String()
-        Dim str() As String = {"1", "2"}
-        Return str
+        Return {"1", "2"}
     End Function
 
     Private Sub SetMPEG2_AV_ComboBoxItems()
@@ -84,23 +75,19 @@ Partial Friend Class MainFrm
     End Sub
 
     Private Function MPEG4_SamplingFreqs() As String()
-        Dim str() As String = {"16000", "22050", "24000", "32000", "44100", "48000"}
-        Return str
+        Return {"16000", "22050", "24000", "32000", "44100", "48000"}
     End Function
 
     Private Function MPEG4_AudioBitrates() As String()
-        Dim str() As String = {"1:1 Copy", "48", "56", "64", "96", "112", "128", "160", "256", "384"}
-        Return str
+        Return {"1:1 Copy", "48", "56", "64", "96", "112", "128", "160", "256", "384"}
     End Function
 
     Private Function MPEG4_AudioCodec() As String()
-        Dim str() As String = {"AC3", "MP2", "MP3", "AAC"}
-        Return str
+        Return {"AC3", "MP2", "MP3", "AAC"}
     End Function
 
     Private Function MPEG4_CHs() As String()
-        Dim str() As String = {"1", "2"}
-        Return str
+        Return {"1", "2"}
     End Function
 
     Private Sub SetMPEG4_AV_ComboBoxItems()
@@ -114,23 +101,19 @@ Partial Friend Class MainFrm
     End Sub
 
     Private Function MP3_SamplingFreqs() As String()
-        Dim str() As String = {"11025", "12000", "16000", "22050", "24000", "32000", "44100", "48000"}
-        Return str
+        Return {"11025", "12000", "16000", "22050", "24000", "32000", "44100", "48000"}
     End Function
 
     Private Function MP3_AudioBitrates() As String()
-        Dim str() As String = {"1:1 Copy", "32", "48", "56", "64", "96", "112", "128", "160", "192", "224", "256", "320"}
-        Return str
+        Return {"1:1 Copy", "32", "48", "56", "64", "96", "112", "128", "160", "192", "224", "256", "320"}
     End Function
 
     Private Function MP3_AudioCodec() As String()
-        Dim str() As String = {"MP3"}
-        Return str
+        Return {"MP3"}
     End Function
 
     Private Function MP3_CHs() As String()
-        Dim str() As String = {"1", "2"}
-        Return str
+        Return {"1", "2"}
     End Function
 
     Private Sub SetMP3_ComboBoxItems()
@@ -144,23 +127,19 @@ Partial Friend Class MainFrm
     End Sub
 
     Private Function aac_SamplingFreqs() As String()
-        Dim str() As String = {"11025", "12000", "16000", "22050", "24000", "32000", "44100", "48000"}
-        Return str
+        Return {"11025", "12000", "16000", "22050", "24000", "32000", "44100", "48000"}
     End Function
 
     Private Function aac_AudioBitrates() As String()
-        Dim str() As String = {"1:1 Copy", "24", "32", "48", "56", "64", "96", "112", "128", "160", "192", "224", "256"}
-        Return str
+        Return {"1:1 Copy", "24", "32", "48", "56", "64", "96", "112", "128", "160", "192", "224", "256"}
     End Function
 
     Private Function aac_AudioCodec() As String()
-        Dim str() As String = {"AAC"}
-        Return str
+        Return {"AAC"}
     End Function
 
     Private Function AAC_CHs() As String()
-        Dim str() As String = {"1", "2"}
-        Return str
+        Return {"1", "2"}
     End Function
 
     Private Sub SetAAC_ComboBoxItems()
