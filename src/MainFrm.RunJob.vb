@@ -3,7 +3,7 @@ Imports System.IO
 Partial Friend Class MainFrm
     Inherits Form
 
-    Private Sub A_RunJob(ByVal arguments As String)
+    Private Sub RunJob(ByVal arguments As String)
 
         For Each Job As DataGridViewRow In DG1.Rows
 

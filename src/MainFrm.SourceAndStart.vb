@@ -697,15 +697,15 @@ Partial Class MainFrm
         Select Case runMode
             Case "RunOne"
                 ' RunOne runs the current grid once, using whatever settings are active.
-                A_RunJob(outputDir)
+                RunJob(outputDir)
             Case "RunAll"
                 ' Each project is applied on the UI thread through Invoke, which blocks until it
-                ' finishes. Because of this, A_RunJob always runs with that project already
+                ' finishes. Because of this, RunJob always runs with that project already
                 ' selected.
                 For Each projectItem In tsmiProjects.DropDownItems
                     DG1.Invoke(New projectSelector_Invoker(AddressOf projectSelector), _
                                New Object() {projectItem})
-                    A_RunJob(outputDir)
+                    RunJob(outputDir)
                 Next
         End Select
     End Sub
