@@ -3,7 +3,7 @@ Imports System.IO
 Partial Friend Class MainFrm
     Inherits Form
 
-    Private Sub RunJob(ByVal arguments As String)
+    Private Sub RunJob(ByVal outputDir As String)
 
         For Each Job As DataGridViewRow In DG1.Rows
 
@@ -14,11 +14,10 @@ Partial Friend Class MainFrm
             End If
 
             'intialize
-            Dim fullpath, Filename, arg, strOption As String
+            Dim fullpath, Filename, strOption As String
 
             fullpath = Job.Cells("FullPath").Value.ToString
             Filename = Job.Cells("Filename").Value.ToString
-            arg = arguments
             strOption = Job.Cells("Options").Value.ToString
 
             ActiveClipNum = CInt(Job.Cells("Clip").Value)
@@ -26,9 +25,9 @@ Partial Friend Class MainFrm
             ActiveJobType = CType(Job.Cells("JobType").Value.ToString, frameJobType)
             PassVideoInfo = Nothing
 
-            ' The output folder is <arguments>\<project>\<Filename>. For example, "D:\Out", "Proj"
+            ' The output folder is <outputDir>\<project>\<Filename>. For example, "D:\Out", "Proj"
             ' and "clip1" give D:\Out\Proj\clip1.
-            MovieOutputDir = Path.GetFullPath(Path.Combine(arg, ActiveProjectName, Filename))
+            MovieOutputDir = Path.GetFullPath(Path.Combine(outputDir, ActiveProjectName, Filename))
 
             Try
 
