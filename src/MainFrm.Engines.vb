@@ -505,7 +505,7 @@ Partial Class MainFrm
                 Case "ac3"
 
                     Dim Sr As StreamReader = txtFileLoad.OpenText
-                    txtCorrectVideoExtension = CStr(Sr.ReadToEnd.Replace(appendStr & LCase(".mp2"), appendStr & ".ac3"))
+                    txtCorrectVideoExtension = Sr.ReadToEnd.Replace(appendStr & LCase(".mp2"), appendStr & ".ac3")
                     ' The comparison ignores case. Every occurrence of the empty CurrentFiles
                     ' element is expanded.
                     txtCorrectVideoExtension = Replace(txtCorrectVideoExtension, oCurrentFiles, nCurrentFiles, 1, -1, CompareMethod.Text)
@@ -513,7 +513,7 @@ Partial Class MainFrm
                 Case "mp2"
 
                     Dim Sr As StreamReader = txtFileLoad.OpenText
-                    txtCorrectVideoExtension = CStr(Sr.ReadToEnd.Replace(appendStr & LCase(".mp2"), appendStr & ".mpa"))
+                    txtCorrectVideoExtension = Sr.ReadToEnd.Replace(appendStr & LCase(".mp2"), appendStr & ".mpa")
                     txtCorrectVideoExtension = Replace(txtCorrectVideoExtension, oCurrentFiles, nCurrentFiles, 1, -1, CompareMethod.Text)
                     Sr.Close()
                 Case Else
@@ -588,7 +588,7 @@ Partial Class MainFrm
         ' This reads the binary string from its right end, so demux is worth 1, ads 2 and encode
         ' 4. For example "101" gives 1 + 4 = 5. The result is always 0 to 7.
         For i As Byte = 1 To Len(strVal)
-            byteVal = byteVal + CDbl((Mid(strVal, Len(strVal) - i + 1, 1)) * 2 ^ (i - 1))
+            byteVal = byteVal + (Mid(strVal, Len(strVal) - i + 1, 1)) * 2 ^ (i - 1)
         Next
 
         Return CByte(Math.Abs(CShort(byteVal)))

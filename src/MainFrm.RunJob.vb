@@ -551,7 +551,7 @@ RunYouTube:
     ''' </summary>
     Private Sub JobDirCleanUp(ByVal JobDir As DirectoryInfo, ByVal ProjectDir As DirectoryInfo)
         JobDir.Delete(True)
-        If ProjectDir.GetDirectories.Length <= CShort(0) Then ProjectDir.Delete(True)
+        If ProjectDir.GetDirectories.Length <= 0 Then ProjectDir.Delete(True)
     End Sub
 
     Private Sub GetUrl()
@@ -566,7 +566,7 @@ RunYouTube:
                 PGB1.Value = CInt(e.PercentDone)
                 ' Bytes are divided by 1000, so 2,500,000 shows as 2500 KBs.
                 Me.lblProgramData.Text = String.Format("Uploading file:  {0} KBs of {1} KBs", e.TotalBytesSent / 1000, e.TotalBytesToSend / 1000)
-                Me.lblTimeLeft.Text = "Remaining:  " & TimeSpan.FromSeconds(CDbl(e.SecsRemaining)).ToString
+                Me.lblTimeLeft.Text = "Remaining:  " & TimeSpan.FromSeconds(e.SecsRemaining).ToString
             End If
         Else
             ' A stop during an upload cancels it from inside its own progress event.
