@@ -394,29 +394,29 @@ Partial Class MainFrm
     Private Sub FillList(Optional ByVal SelectedText As String = "")
         lstFileNames.Items.Clear()
 
-        Dim strFromCmbSrfPath As String
+        Dim strFromCmbSrcPath As String
 
         If SelectedText = "" Then
-            strFromCmbSrfPath = cmbSrcPath.Text
+            strFromCmbSrcPath = cmbSrcPath.Text
         Else
-            strFromCmbSrfPath = SelectedText
+            strFromCmbSrcPath = SelectedText
         End If
 
-        If strFromCmbSrfPath = "" Then
+        If strFromCmbSrcPath = "" Then
             Exit Sub
         End If
 
         Try
             'Verify Path Exists
-            If strFromCmbSrfPath.Length >= 1 AndAlso strFromCmbSrfPath.Length <= 255 AndAlso _
-               Directory.Exists(strFromCmbSrfPath) = True Then
+            If strFromCmbSrcPath.Length >= 1 AndAlso strFromCmbSrcPath.Length <= 255 AndAlso _
+               Directory.Exists(strFromCmbSrcPath) = True Then
                 Dim ext, file As String
                 Dim i As Integer
-                StartWait("Searching for: " & strFromCmbSrfPath)
+                StartWait("Searching for: " & strFromCmbSrcPath)
                 listFiles = Directory.GetFiles(CurDir, "XYZ123.2S57", SearchOption.TopDirectoryOnly) '<--empty string
                 For i = 0 To srcFileTypes.GetUpperBound(0)
                     ext = "*" & srcFileTypes(i)
-                    listFiles = Directory.GetFiles(strFromCmbSrfPath, ext, SearchOption.TopDirectoryOnly)
+                    listFiles = Directory.GetFiles(strFromCmbSrcPath, ext, SearchOption.TopDirectoryOnly)
                     For a As Integer = 0 To listFiles.GetUpperBound(0)
                         file = listFiles(a)
                         ' Subitems are the name, the full path and the full path again, following
@@ -426,10 +426,10 @@ Partial Class MainFrm
                     Next
                 Next
                 ' The path is added to the recent list only after it has been listed.
-                AddOutSrcItem(cmbSrcPath, strFromCmbSrfPath)
+                AddOutSrcItem(cmbSrcPath, strFromCmbSrcPath)
                 EndWait()
             Else
-                StartWait("Searching for: " & strFromCmbSrfPath)
+                StartWait("Searching for: " & strFromCmbSrcPath)
                 Dim al As New ArrayList
                 ' The link lookup runs on its own thread to keep the form responsive. The wait
                 ' state is ended later by dnldUpdate or errorThrown through Invoke, or right here
@@ -438,9 +438,9 @@ Partial Class MainFrm
                 t.Name = "Download"
                 ' The argument list is position-based: index 0 is the link, index 1 the LinkType.
                 ' SetDownloadInfo reads both back by index.
-                al.Add(strFromCmbSrfPath)
+                al.Add(strFromCmbSrcPath)
 
-                Select Case WhereIsThisFile(strFromCmbSrfPath)
+                Select Case WhereIsThisFile(strFromCmbSrcPath)
                     Case LinkType.A_YouTube
                         al.Add(LinkType.A_YouTube)
                         t.Start(al)
