@@ -221,9 +221,9 @@ Partial Class MainFrm
             cmbOutputPath.Focus()
             Return True
         ElseIf strUserOutputPath.Length >= 3 Then
-            Dim ThreeChars As String = Path.GetPathRoot(strUserOutputPath)
-            Dim getDrives As ArrayList = New ArrayList(Directory.GetLogicalDrives())
-            Dim DriveExists As Boolean = IsInArrayLst(ThreeChars, getDrives)
+            Dim PathRoot As String = Path.GetPathRoot(strUserOutputPath)
+            Dim Drives As ArrayList = New ArrayList(Directory.GetLogicalDrives())
+            Dim DriveExists As Boolean = IsInArrayLst(PathRoot, Drives)
 
             If DriveExists Then
                 strMsg = strDoesNotExistsMsg
