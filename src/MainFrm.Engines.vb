@@ -600,7 +600,7 @@ Partial Class MainFrm
             ' The total timer is paused while the user may be answering the prompt, so that time
             ' is not counted. It is restarted only when makeDir ends normally.
             TotalTimeSw.Stop()
-            Dim msgboxTitle As String = "Directory " & addQuotes(dirName) & "already exists. Delete it?"
+            Dim msgboxText As String = "Directory " & addQuotes(dirName) & "already exists. Delete it?"
 
             'This will happen only if the user wants to overwrite files
             If chkOverWriteOn.Checked = True OrElse IsWpdJob Then
@@ -617,7 +617,7 @@ Partial Class MainFrm
                         'If directory doesn't exist just create it
                         Directory.CreateDirectory(MovieOutputDir)
                     Case Is = True
-                        Select Case CType(Me.Invoke(New DeleteMessageBox_Invoker(AddressOf DeleteMessageBox), msgboxTitle), Windows.Forms.DialogResult)
+                        Select Case CType(Me.Invoke(New DeleteMessageBox_Invoker(AddressOf DeleteMessageBox), msgboxText), Windows.Forms.DialogResult)
                             Case Is = Windows.Forms.DialogResult.Yes
                                 My.Computer.FileSystem.DeleteDirectory(MovieOutputDir, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently, Microsoft.VisualBasic.FileIO.UICancelOption.DoNothing)
                                 Directory.CreateDirectory(MovieOutputDir)
