@@ -595,11 +595,11 @@ Partial Class MainFrm
                 ' Index 0 holds the output folder and index 1 the run mode, matching what DoWork
                 ' reads. The folder text is taken here on the UI thread so the worker never reads
                 ' the combo box.
-                Dim aarg As String() = {cmbOutputPath.Text, "RunOne"}
-                runJobsBGW.RunWorkerAsync(aarg)
+                Dim args As String() = {cmbOutputPath.Text, "RunOne"}
+                runJobsBGW.RunWorkerAsync(args)
             ElseIf sender Is tsBtnGoAll Then
-                Dim aarg As String() = {cmbOutputPath.Text, "RunAll"}
-                runJobsBGW.RunWorkerAsync(aarg)
+                Dim args As String() = {cmbOutputPath.Text, "RunAll"}
+                runJobsBGW.RunWorkerAsync(args)
             End If
         Else
             Dim msg As String = "No files in encode list!  Please add at least one file from source list."
