@@ -506,9 +506,9 @@ Partial Friend Class MainFrm
 
         Dim SrcArray_AppType() As String = {".kdp"}
 
-        Dim Cycle2 As New ArrayList(SrcArray_allSupported)
-        Cycle2.AddRange(SrcArray_AppType)
-        Dim outputArray() As String = DirectCast(Cycle2.ToArray(GetType(String)), String())
+        Dim SrcArray_AllTypes As New ArrayList(SrcArray_allSupported)
+        SrcArray_AllTypes.AddRange(SrcArray_AppType)
+        Dim outputArray() As String = DirectCast(SrcArray_AllTypes.ToArray(GetType(String)), String())
         For Each DraggedItem In SrcArray
             ' Each project file opens as its own new project instead of being added as a source.
             If FileTypeOk(DraggedItem, SrcArray_AppType) Then
@@ -626,11 +626,11 @@ Partial Friend Class MainFrm
         End If
         ' Keeps at most five recent items, newest at the top. With A B C D E present, adding F
         ' removes E and gives F A B C D. An item already present just moves to the top.
-        Dim ff As Integer = cmbControl.Items.Count - 1 'gets the count and subtracts 1
+        Dim lastIndex As Integer = cmbControl.Items.Count - 1 'gets the count and subtracts 1
         Dim Result As Boolean
         Result = IsInArrayLst(NewItemSelected, New ArrayList(cmbControl.Items)) 'creates array from combobox items and checks if the text is in the array
         If Result = False Then
-            Select Case ff
+            Select Case lastIndex
                 Case Is <= -1 'zero minus 1
                     cmbControl.Items.Add(NewItemSelected)
                 Case 0 To 3 ', nothing should be selected b4 this triggers.
