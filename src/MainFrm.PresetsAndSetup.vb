@@ -332,7 +332,7 @@ Partial Friend Class MainFrm
     End Property
 #End Region
 
-#Region " Get App Directries "
+#Region " Get App Directories "
     Private ReadOnly Property GetOutputDir() As String
         Get
             ' Only builds the path; the folder is not created here.
@@ -480,7 +480,7 @@ Partial Friend Class MainFrm
     End Sub
 #End Region
 
-#Region "Drap&Drop"
+#Region "Drag&Drop"
     'do it this way so multifile can be dropped in at once
     Private Sub MainFrm_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles Me.DragEnter
         ' Only the first dropped file decides the drag effect. A mixed drop is accepted if that

@@ -57,7 +57,7 @@ Partial Friend Class MainFrm
     Friend WithEvents tsmiPresetDefault As System.Windows.Forms.ToolStripMenuItem
 #End Region
 
-#Region "Timers"
+#Region "Fields"
     ''' <summary>
     ''' Declared without WithEvents, so no Handles clause can attach to it. Its events need
     ''' AddHandler, and it is Nothing until assigned.
