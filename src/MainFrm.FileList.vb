@@ -133,22 +133,22 @@ Partial Friend Class MainFrm
             If e.IsSelected Then
                 If lstFileNames.SelectedItems.Count > 1 Then
                     InfoEnabled = False
-                    setSeletcedItemBold(Nothing)
+                    setSelectedItemBold(Nothing)
                 Else
                     ClearInfo()
                     InfoEnabled = True
-                    setSeletcedItemBold(e.Item)
+                    setSelectedItemBold(e.Item)
                 End If
             End If
             If e.IsSelected = False Then
                 InfoEnabled = False
                 ' The bold marker is dropped only if no media info is currently shown.
-                If lblVideoFormat.Text = "" Then setSeletcedItemBold(Nothing)
+                If lblVideoFormat.Text = "" Then setSelectedItemBold(Nothing)
             End If
         End If
     End Sub
 
-    Private Sub setSeletcedItemBold(ByVal ItemToKeepBold As ListViewItem)
+    Private Sub setSelectedItemBold(ByVal ItemToKeepBold As ListViewItem)
         For Each lstItem As ListViewItem In lstFileNames.Items
             If Not ItemToKeepBold Is lstItem Then
                 lstItem.Font = New Font(lstFileNames.Font, FontStyle.Regular)
