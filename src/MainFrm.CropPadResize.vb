@@ -679,9 +679,9 @@ Partial Friend Class MainFrm
         End Select
         ' Enabling the page also enables grpCrop and grpPad whatever their check boxes say, so
         ' they are reset from chkCrop and chkPad. This also rebuilds txtSequence.
-        updateCropPabGrps()
+        updateCropPadGrps()
     End Sub
-    Private Sub updateCropPabGrps()
+    Private Sub updateCropPadGrps()
         chkCrop_CheckedChanged(Me.chkCrop, Nothing)
         chkCrop_CheckedChanged(Me.chkPad, Nothing)
     End Sub
