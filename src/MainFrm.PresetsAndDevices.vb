@@ -79,7 +79,7 @@ Partial Friend Class MainFrm
 #End Region
 
 #Region "Project Add_Remove, Events"
-    Private Sub grpOutput_Conrol_Project_Removed(ByVal sender As Object, ByVal e As System.Windows.Forms.ControlEventArgs) Handles grpOutput.ControlRemoved
+    Private Sub grpOutput_Control_Project_Removed(ByVal sender As Object, ByVal e As System.Windows.Forms.ControlEventArgs) Handles grpOutput.ControlRemoved
         If TypeOf (e.Control) Is DataGridView Then
             ' DG1 is pointed at the removed grid so handlers are detached from that grid rather
             ' than from the active one.
@@ -88,7 +88,7 @@ Partial Friend Class MainFrm
         End If
     End Sub
 
-    Private Sub grpOutput_Conrol_Project_Added(ByVal sender As Object, ByVal e As System.Windows.Forms.ControlEventArgs) Handles grpOutput.ControlAdded
+    Private Sub grpOutput_Control_Project_Added(ByVal sender As Object, ByVal e As System.Windows.Forms.ControlEventArgs) Handles grpOutput.ControlAdded
         If TypeOf (e.Control) Is DataGridView Then
             UpdateTitle(MyConst.ActiveProjectName)
             DG1 = CType(e.Control, DataGridView)
