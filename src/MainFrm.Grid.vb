@@ -292,7 +292,7 @@ Partial Friend Class MainFrm
                     Dim ThisRow As DataGridViewRow = DG1.Rows(rowIndex)
                     ' The crop/pad window is placed one row height above the point used for the
                     ' edit window.
-                    CropPadWindow_(ThisRow.Cells("CropPadSize").Value.ToString, cValue, Point.Subtract(.Location, New Size(0, ThisRow.Height)))
+                    OpenCropPadWindow(ThisRow.Cells("CropPadSize").Value.ToString, cValue, Point.Subtract(.Location, New Size(0, ThisRow.Height)))
 
                 Case "- Ad(s)", "Encode", "Demux"
                     dgCellClicked.Value = (Not CBool(cValue)).ToString
@@ -342,7 +342,7 @@ Partial Friend Class MainFrm
     End Sub
 
 
-    Private Sub CropPadWindow_(ByVal CellValue As String, ByVal OnOffState As String, ByVal winLocation As Point)
+    Private Sub OpenCropPadWindow(ByVal CellValue As String, ByVal OnOffState As String, ByVal winLocation As Point)
         ' -----------------------------------------------------------------
         ' --------------------- changing a cell text value which 
         ' --------------------- updates checkboxes and numericupdown states
