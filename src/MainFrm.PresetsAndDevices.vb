@@ -590,14 +590,14 @@ Partial Friend Class MainFrm
 
                 wpdInsertTimer = New Timers.Timer(1000)
                 ' With Me as synchronizing object, Elapsed is raised on the UI thread, so
-                ' tWpdInsert can set controls directly.
+                ' wpdInsertTimer_Elapsed can set controls directly.
                 wpdInsertTimer.SynchronizingObject = Me
                 wpdInsertTimer.Start()
             End If
         End If
     End Sub
 
-    Private Sub tWpdInsert(ByVal sender As System.Object, ByVal e As ElapsedEventArgs) Handles wpdInsertTimer.Elapsed
+    Private Sub wpdInsertTimer_Elapsed(ByVal sender As System.Object, ByVal e As ElapsedEventArgs) Handles wpdInsertTimer.Elapsed
         With ptrace
             ' Skips updates until a rate is measured or once the copy is done, which also keeps
             ' the time estimate from dividing by zero.
