@@ -176,7 +176,7 @@ Partial Friend Class MainFrm
     ''' </summary>
     Private Sub buildContextMenuForDG1()
 
-        Dim tsmiSaveAll As ToolStripMenuItem
+        Dim tsmiShowAll As ToolStripMenuItem
         For Each colName As String In MyConst.dgColumns
             If DiagnosticColsLst.Contains(colName) Then Continue For
             tsmiDG1 = CType(cmiDG1.Items.Add(colName, Nothing, AddressOf DG1_tsmiChkChanged), ToolStripMenuItem)
@@ -184,8 +184,8 @@ Partial Friend Class MainFrm
             tsmiDG1.Name = colName
             tsmiDG1.Checked = DG1.Columns(colName).Visible
         Next
-        tsmiSaveAll = CType(cmiDG1.Items.Add("Show All", Nothing, AddressOf dg1ContextMenuSaveAll_Clicked), ToolStripMenuItem)
-        tsmiSaveAll.Name = "tsmiShowAll" 'used to handle the click event
+        tsmiShowAll = CType(cmiDG1.Items.Add("Show All", Nothing, AddressOf dg1ContextMenuShowAll_Clicked), ToolStripMenuItem)
+        tsmiShowAll.Name = "tsmiShowAll" 'used to handle the click event
     End Sub
 
     Private Sub DG1_tsmiChkChanged(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -194,11 +194,11 @@ Partial Friend Class MainFrm
         SaveHiddenColsMemoryStr(True)
     End Sub
 
-    Private Sub dg1ContextMenuSaveAll_Clicked(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim tsmiSaveAll As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
+    Private Sub dg1ContextMenuShowAll_Clicked(ByVal sender As Object, ByVal e As System.EventArgs)
+        Dim tsmiShowAll As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
         Dim tsmiDG1 As ToolStripMenuItem
         Dim dg1Col As DataGridViewColumn
-        Select Case tsmiSaveAll.Name
+        Select Case tsmiShowAll.Name
             Case "tsmiShowAll"
                 For Each dg1Col In DG1.Columns
                     ' Diagnostic columns have no menu item, so cmiDG1.Items(name) would return

@@ -27,7 +27,7 @@ Partial Friend Class MainFrm
         ' it behave like the Show All menu entry.
         Dim tsmMyShowAll As New ToolStripMenuItem
         tsmMyShowAll.Name = "tsmiShowAll"
-        dg1ContextMenuSaveAll_Clicked(tsmMyShowAll, Nothing)
+        dg1ContextMenuShowAll_Clicked(tsmMyShowAll, Nothing)
     End Sub
 
     Private Sub RestoreSourceOutputPaths()
