@@ -313,12 +313,12 @@ Partial Friend Class MainFrm
     ''' [OLD.EXE]" and "C:\x\player.exe" give "Player [PLAYER.EXE]". The text must contain "[".
     ''' </summary>
     Private Function changeMenuText(ByVal currentMenuText As String, ByVal newMenuText As String) As String
-        Dim helper As String
+        Dim bracketedName As String
         Dim charLocation As Integer = currentMenuText.IndexOf("[")
 
         ' Mid is 1-based, hence the +1. A length past the end just takes the rest of the string.
-        helper = Mid(currentMenuText, charLocation + 1, currentMenuText.Length + 1 - charLocation)
-        Return currentMenuText.Replace(helper, "[" & UCase(Path.GetFileName(newMenuText)) & "]")
+        bracketedName = Mid(currentMenuText, charLocation + 1, currentMenuText.Length + 1 - charLocation)
+        Return currentMenuText.Replace(bracketedName, "[" & UCase(Path.GetFileName(newMenuText)) & "]")
     End Function
     Private Sub chkDnrlce_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) _
     Handles chkDnrlce.EnabledChanged, chkDnrlce.CheckedChanged
