@@ -29,10 +29,10 @@ Partial Friend Class MainFrm
         ' Draws a 2-pixel border around lblStatus. lblStatus_Resize refreshes grpStats so the
         ' border follows the label's size.
         Dim lblRec As New Rectangle(lblStatus.Location, lblStatus.Size)
-        Dim penBlack As New Pen(Color.White, 2)
-        e.Graphics.DrawRectangle(penBlack, lblRec)
+        Dim penWhite As New Pen(Color.White, 2)
+        e.Graphics.DrawRectangle(penWhite, lblRec)
         e.Dispose()
-        penBlack.Dispose()
+        penWhite.Dispose()
     End Sub
 
     Private Sub lblStatus_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblStatus.Resize
