@@ -516,36 +516,36 @@ Partial Friend Class MainFrm
     Private Function GetExtraOptions(Optional ByVal e As YouTubeClipAddedEventArgs = Nothing) As String
         ' Each option is written as key:=value and ended with "±". The YouTube fields use the
         ' longer "~±Ç" terminator.
-        Dim sExtaOptions As String = _
+        Dim sExtraOptions As String = _
             "vFormat:=" & txtVideoFmt.Text & "±" & _
         "vCodec:=" & txtVideoCodec.Text & "±"
-        If chkCopyTs.Checked Then sExtaOptions &= "-copyts:=-copyts±"
+        If chkCopyTs.Checked Then sExtraOptions &= "-copyts:=-copyts±"
         ' txtAsync must hold an integer, or CInt throws. The option is added only for values of 1
         ' or more.
-        If CInt(txtAsync.Text) >= 1 Then sExtaOptions &= "-async:=" & txtAsync.Text & "±"
+        If CInt(txtAsync.Text) >= 1 Then sExtraOptions &= "-async:=" & txtAsync.Text & "±"
         If Not e Is Nothing Then
-            sExtaOptions &= String.Format("uTubeTitle:={0}{1}", e.Title, "~±Ç")
-            sExtaOptions &= String.Format("uTubeDescription:={0}{1}", e.Description, "~±Ç")
-            sExtaOptions &= String.Format("uTubeCategory:={0}{1}", e.Category, "~±Ç")
-            sExtaOptions &= String.Format("uTubeKeywords:={0}{1}", e.Keywords, "~±Ç")
-            sExtaOptions &= String.Format("uTubeUsername:={0}{1}", e.Username, "~±Ç")
+            sExtraOptions &= String.Format("uTubeTitle:={0}{1}", e.Title, "~±Ç")
+            sExtraOptions &= String.Format("uTubeDescription:={0}{1}", e.Description, "~±Ç")
+            sExtraOptions &= String.Format("uTubeCategory:={0}{1}", e.Category, "~±Ç")
+            sExtraOptions &= String.Format("uTubeKeywords:={0}{1}", e.Keywords, "~±Ç")
+            sExtraOptions &= String.Format("uTubeUsername:={0}{1}", e.Username, "~±Ç")
         End If
         Select Case chkSendToWpd.Checked
             Case False
-                Return sExtaOptions
+                Return sExtraOptions
             Case True
                 If rbMsc.Checked Then
-                    sExtaOptions &= "MscDestPath:=" & txtMscPath.Text & "±"
+                    sExtraOptions &= "MscDestPath:=" & txtMscPath.Text & "±"
                 ElseIf rbMtp.Checked Then
                     ' The list text is split on ":" into ID and name. A "±" is added at the open
                     ' end so getInfoS has a delimiter on both sides, e.g. "abc:Phone" gives "abc"
                     ' and "Phone".
-                    sExtaOptions &= "MtpDeviceID:=" & getInfoS("±" & cmbDeviceList.SelectedItem.ToString, "±", ":") & "±"
-                    sExtaOptions &= "MtpDeviceName:=" & getInfoS(cmbDeviceList.SelectedItem.ToString & "±", ":", "±") & "±"
-                    sExtaOptions &= "MtpDestPath:=" & cmbDevDir.SelectedItem.ToString.Trim & "±"
+                    sExtraOptions &= "MtpDeviceID:=" & getInfoS("±" & cmbDeviceList.SelectedItem.ToString, "±", ":") & "±"
+                    sExtraOptions &= "MtpDeviceName:=" & getInfoS(cmbDeviceList.SelectedItem.ToString & "±", ":", "±") & "±"
+                    sExtraOptions &= "MtpDestPath:=" & cmbDevDir.SelectedItem.ToString.Trim & "±"
                 End If
         End Select
-        Return sExtaOptions
+        Return sExtraOptions
     End Function
 
     ''' <summary>
