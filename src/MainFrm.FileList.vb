@@ -612,14 +612,14 @@ Partial Friend Class MainFrm
                 mySelFixes = getCropPadResize(True, AspectRatioStrToDbl(myvar), origAspectRatio, myDupType)
                 myKar = Space(1) & "Off" & " | " & "Off"
             Else
-                Dim myLbl1 As String = "Off" 'cropping
-                Dim myLbl2 As String = "Off" 'Padding
+                Dim myCropState As String = "Off" 'cropping
+                Dim myPadState As String = "Off" 'Padding
                 mySelFixes = getCropPadResize(False, 0, 0, Mods.frameJobType.S_None)
                 ' The crop/pad labels reflect what the built string actually contains, e.g. " On |
                 ' Off".
-                If mySelFixes.Contains("-crop") Then myLbl1 = "On"
-                If mySelFixes.Contains("-pad") Then myLbl2 = "On"
-                myKar = Space(1) & myLbl1 & " | " & myLbl2
+                If mySelFixes.Contains("-crop") Then myCropState = "On"
+                If mySelFixes.Contains("-pad") Then myPadState = "On"
+                myKar = Space(1) & myCropState & " | " & myPadState
             End If
             'call additional function for extra Text Box Items
             myExtraOptions = GetExtraOptions(YouTubeInfo)
