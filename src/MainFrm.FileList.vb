@@ -634,10 +634,10 @@ Partial Friend Class MainFrm
 
             myFieldOrderNumb = ""
             myDurationStr = "-"
-            Dim checkDiff As Double = 0
+            Dim clipDurInSecs As Double = 0
             If chkDuration.Checked And txtClipDuration.Value > 0 Then
                 ' If the user declines a duration longer than the source, the source length is
-                ' shown but checkDiff is 0, meaning the whole clip.
+                ' shown but clipDurInSecs is 0, meaning the whole clip.
                 If myClipDuration > mySourceDuration Then
                     Dim sMessage As String = "Entered duration may be more than source file duration.  Keep entered duration?"
                     Dim result As DialogResult = _
@@ -645,14 +645,14 @@ Partial Friend Class MainFrm
                                                 MessageBoxIcon.Question)
                     If result = Windows.Forms.DialogResult.Yes Then
                         myDurationStr = SecsToSpanStr(myClipDuration)
-                        checkDiff = myClipDuration
+                        clipDurInSecs = myClipDuration
                     Else
                         myDurationStr = SecsToSpanStr(mySourceDuration)
-                        checkDiff = 0
+                        clipDurInSecs = 0
                     End If
                 Else
                     myDurationStr = SecsToSpanStr(myClipDuration)
-                    checkDiff = myClipDuration
+                    clipDurInSecs = myClipDuration
                 End If
             End If
 
@@ -665,7 +665,7 @@ Partial Friend Class MainFrm
             ' The order here must match the DG1 column order. Byte.Parse needs the preset index in
             ' 0–255, otherwise it throws and the catch below handles it.
             mainObj = New String() {(DG1.Rows.Count + 1), fullPath, _
-                checkDiff.ToString, _
+                clipDurInSecs.ToString, _
                 Byte.Parse(myDupType), _
                 fileName, _
                 myDurationStr, _
