@@ -567,7 +567,7 @@ Partial Friend Class MainFrm
         Dim myDurationStr As String 'Selected time stamp
         Dim myKar As String 'Keep Aspect Ratio
         Dim myFieldOrderNumb As String 'field order
-        Dim myDupType As Mods.frameJobType 'Preset Index
+        Dim myJobType As Mods.frameJobType 'Preset Index
         Dim myReCode As Boolean 'Re-Code
         Dim myRemoveAd As Boolean 'Remove Advertisement
         Dim myDemux As Boolean 'Demux
@@ -607,9 +607,9 @@ Partial Friend Class MainFrm
             myvFrameRate = txtFrameRate.Text
             myvar = getText(cmbAspectRatio)
 
-            myDupType = ActivePresetIndex
+            myJobType = ActivePresetIndex
             If chkKeepDAR.Checked And chkKeepDAR.Enabled Then
-                mySelFixes = getCropPadResize(True, AspectRatioStrToDbl(myvar), origAspectRatio, myDupType)
+                mySelFixes = getCropPadResize(True, AspectRatioStrToDbl(myvar), origAspectRatio, myJobType)
                 myKar = Space(1) & "Off" & " | " & "Off"
             Else
                 Dim myCropState As String = "Off" 'cropping
@@ -666,7 +666,7 @@ Partial Friend Class MainFrm
             ' 0–255, otherwise it throws and the catch below handles it.
             mainObj = New String() {(DG1.Rows.Count + 1), fullPath, _
                 clipDurInSecs.ToString, _
-                Byte.Parse(myDupType), _
+                Byte.Parse(myJobType), _
                 fileName, _
                 myDurationStr, _
                 mySelFixes, _
