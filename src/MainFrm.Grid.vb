@@ -396,15 +396,15 @@ Partial Friend Class MainFrm
 
     Private Function GetNewValue(ByVal frm As Form, ByVal cValue As String, Optional ByVal CustResType As Boolean = False) As String()
 
-        Dim ampTbox As TextBox = New TextBox()
-        Dim mulTbox As TextBox = New TextBox()
+        Dim widthBox As TextBox = New TextBox()
+        Dim heightBox As TextBox = New TextBox()
         Dim lbl As New Label
-        Dim cntrls() As Control = New Control() {ampTbox, mulTbox, lbl}
+        Dim cntrls() As Control = New Control() {widthBox, heightBox, lbl}
 
         If CustResType Then
             ' ----- used for reszie width and height. -------
 
-            With ampTbox
+            With widthBox
                 .Name = "widthBox"
                 .Size = New Size(frm.Width / 3, 40)
                 .Location = New Point(10, 10)
@@ -417,16 +417,16 @@ Partial Friend Class MainFrm
 
 
             With lbl
-                .Location = New Point(ampTbox.Right, ampTbox.Top)
+                .Location = New Point(widthBox.Right, widthBox.Top)
                 .Name = "label1"
                 .Size = New Size(frm.Width / 10, 40)
                 .Text = " x "
             End With
 
-            With mulTbox
+            With heightBox
                 .Name = "heightBox"
                 .Size = New Size(frm.Width / 3, 40)
-                .Location = New Point(lbl.Right, ampTbox.Top)
+                .Location = New Point(lbl.Right, widthBox.Top)
                 .Text = getInfo(cValue & "±", "x", "±")
                 AddHandler .KeyPress, AddressOf textBoxes_KeyPress
                 AddHandler .Validating, AddressOf txtCustWidth_Validating
@@ -435,21 +435,21 @@ Partial Friend Class MainFrm
             frm.Controls.AddRange(cntrls)
             frm.ShowDialog(DG1)
 
-            RemoveHandler ampTbox.KeyPress, AddressOf textBoxes_KeyPress
-            RemoveHandler ampTbox.Validating, AddressOf txtCustWidth_Validating
-            RemoveHandler mulTbox.KeyPress, AddressOf textBoxes_KeyPress
-            RemoveHandler mulTbox.Validating, AddressOf txtCustWidth_Validating
+            RemoveHandler widthBox.KeyPress, AddressOf textBoxes_KeyPress
+            RemoveHandler widthBox.Validating, AddressOf txtCustWidth_Validating
+            RemoveHandler heightBox.KeyPress, AddressOf textBoxes_KeyPress
+            RemoveHandler heightBox.Validating, AddressOf txtCustWidth_Validating
 
             ' Returns the box texts as they are once the dialog closes; the caller checks how it closed.
-            Return New String() {ampTbox.Text, mulTbox.Text}
+            Return New String() {widthBox.Text, heightBox.Text}
 
         Else
             ' ------ used for resize frame rate text box. -----
-            Dim ampBox As TextBox = New TextBox()
-            With ampBox
+            Dim frameRateBox As TextBox = New TextBox()
+            With frameRateBox
                 .Name = "Textbox1"
                 .Size = New Size(frm.Width - 45, 40)
-                frm.Controls.Add(ampBox)
+                frm.Controls.Add(frameRateBox)
                 .Location = New Point((frm.Width / 2) - (.Width / 2) - .Margin.Left, 10)
                 .Text = cValue
 
@@ -462,7 +462,7 @@ Partial Friend Class MainFrm
                 RemoveHandler .Validating, AddressOf txtFrameRate_Validating
             End With
 
-            Return New String() {ampBox.Text}
+            Return New String() {frameRateBox.Text}
         End If
 
     End Function
