@@ -24,8 +24,8 @@ Partial Friend Class MainFrm
                 ' On the first row the index is -1, which raises ArgumentOutOfRangeException; the
                 ' empty catch below turns that into doing nothing.
                 Dim TheRowAboveIt = DG1.Rows(TheSelectedRow.Index - 1)
-                Dim temp_string As String = CType(TheSelectedRow.Cells(0).Value, String)
-                Dim temp_string2 As String = CType(TheRowAboveIt.Cells(0).Value, String)
+                Dim selectedNumber As String = CType(TheSelectedRow.Cells(0).Value, String)
+                Dim neighbourNumber As String = CType(TheRowAboveIt.Cells(0).Value, String)
 
                 ' The Tag makes DG1_RowsRemoved return early, so this remove and reinsert do not
                 ' renumber the grid. The two numbers in column 0 are swapped by hand afterwards
@@ -38,8 +38,8 @@ Partial Friend Class MainFrm
                 ' The row that moved down takes the larger number and the selected row the smaller
                 ' one, so column 0 stays in order: rows numbered 3 and 4 still read 3, 4 after the
                 ' swap.
-                TheRowAboveIt.Cells(0).Value = temp_string
-                TheSelectedRow.Cells(0).Value = temp_string2
+                TheRowAboveIt.Cells(0).Value = selectedNumber
+                TheSelectedRow.Cells(0).Value = neighbourNumber
                 DG1.FirstDisplayedCell = TheSelectedRow.Cells(0)
 
             ElseIf sender Is cmdMoveDn Then
@@ -47,8 +47,8 @@ Partial Friend Class MainFrm
                 ' On the last row Index + 1 is past the end, and the same catch makes the click a
                 ' no-op.
                 Dim TheRowBelowIt = DG1.Rows(TheSelectedRow.Index + 1)
-                Dim temp_string As String = CType(TheSelectedRow.Cells(0).Value, String)
-                Dim temp_string2 As String = CType(TheRowBelowIt.Cells(0).Value, String)
+                Dim selectedNumber As String = CType(TheSelectedRow.Cells(0).Value, String)
+                Dim neighbourNumber As String = CType(TheRowBelowIt.Cells(0).Value, String)
 
                 DG1.Tag = "CancelEvent"
                 ' Here the selected row itself is taken out and put back after the row below,
@@ -59,8 +59,8 @@ Partial Friend Class MainFrm
 
 
                 DG1.CurrentCell = TheSelectedRow.Cells(0) ' this line may be of no use
-                TheRowBelowIt.Cells(0).Value = temp_string
-                TheSelectedRow.Cells(0).Value = temp_string2
+                TheRowBelowIt.Cells(0).Value = selectedNumber
+                TheSelectedRow.Cells(0).Value = neighbourNumber
                 DG1.FirstDisplayedCell = TheSelectedRow.Cells(0)
 
             End If
