@@ -356,14 +356,14 @@ Partial Friend Class MainFrm
 
             chkSyncCrop.Checked = False
             chkCrop.Checked = True
-            Dim s() As String = New String() {"-cropleft", "-cropright", "-croptop", "-cropbottom"}
-            Dim numericUpDowns() As NumericUpDown = New NumericUpDown() {upDnCropLeft, upDnCropRight, upDnCropTop, upDnCropBtm}
+            Dim cropOptions() As String = New String() {"-cropleft", "-cropright", "-croptop", "-cropbottom"}
+            Dim cropUpDowns() As NumericUpDown = New NumericUpDown() {upDnCropLeft, upDnCropRight, upDnCropTop, upDnCropBtm}
 
             For w = 0 To 3
                 ' A trailing "-" is appended so getInfo finds an end marker after the last option
                 ' in CellValue; each parsed value goes through ReplaceWithZero before reaching the
                 ' up-down control.
-                numericUpDowns(w).Value = ReplaceWithZero(getInfo(CellValue & "-", s(w), "-"))
+                cropUpDowns(w).Value = ReplaceWithZero(getInfo(CellValue & "-", cropOptions(w), "-"))
 
             Next w
             doneOnce = True
@@ -376,12 +376,12 @@ Partial Friend Class MainFrm
 
             chkSyncPad.Checked = False
             chkPad.Checked = True
-            Dim s2() As String = New String() {"-padleft", "-padright", "-padtop", "-padbottom"}
-            Dim numericUpDowns2() As NumericUpDown = New NumericUpDown() {UpDnPadLeft, upDnPadRight, UpDnPadTop, upDnPadBtm}
+            Dim padOptions() As String = New String() {"-padleft", "-padright", "-padtop", "-padbottom"}
+            Dim padUpDowns() As NumericUpDown = New NumericUpDown() {UpDnPadLeft, upDnPadRight, UpDnPadTop, upDnPadBtm}
 
 
             For w = 0 To 3
-                numericUpDowns2(w).Value = ReplaceWithZero(getInfo(CellValue & "-", s2(w), "-"))
+                padUpDowns(w).Value = ReplaceWithZero(getInfo(CellValue & "-", padOptions(w), "-"))
             Next w
             doneOnce = True
         Else
