@@ -502,7 +502,7 @@ Partial Friend Class MainFrm
 
 
     Private Sub showWindow(ByVal frm As Form, ByVal cValue As String, _
-                           Optional ByVal ctrls As ComboBox.ObjectCollection = Nothing, _
+                           Optional ByVal listItems As ComboBox.ObjectCollection = Nothing, _
                            Optional ByVal resArray() As String = Nothing, Optional ByVal CreateTextBox As Boolean = False)
 
         Dim tmpBox As TextBox = New TextBox()
@@ -524,14 +524,14 @@ Partial Friend Class MainFrm
                 cmbItem1.Items.Clear()
             End With
 
-            ' Exactly one of ctrls or resArray is expected; with both set the list stays empty,
-            ' and with both Nothing the loop over resArray throws.
-            If IsNothing(ctrls) Then
+            ' Exactly one of listItems or resArray is expected; with both set the list stays
+            ' empty, and with both Nothing the loop over resArray throws.
+            If IsNothing(listItems) Then
                 For Each s As String In resArray
                     cmbItem1.Items.Add(s)
                 Next
             ElseIf IsNothing(resArray) Then
-                For Each cbi As String In ctrls
+                For Each cbi As String In listItems
                     cmbItem1.Items.Add(cbi)
                 Next
             End If
