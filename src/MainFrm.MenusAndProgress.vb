@@ -228,8 +228,7 @@ Partial Friend Class MainFrm
     End Sub
 
     Private Sub DG_Error(ByVal inMsg As String, ByVal dgvRow As System.Windows.Forms.DataGridViewRow)
-        Dim errorMsg As String = inMsg
-        dgvRow.Cells("Comments").Value = errorMsg
+        dgvRow.Cells("Comments").Value = inMsg
         dgvRow.DefaultCellStyle.ForeColor = Color.Red
         EP1.SetIconAlignment(DG1, ErrorIconAlignment.TopRight)
         EP1.SetError(DG1, "See comments!")
@@ -240,8 +239,7 @@ Partial Friend Class MainFrm
     End Sub
     Private Sub DG_CommentsNG(ByVal process As String, ByVal dgvRow As System.Windows.Forms.DataGridViewRow)
         ' The current time is added so that repeated failures can be told apart.
-        Dim FailedMsg As String = "Incorrect file type - " & Now
-        dgvRow.Cells("Comments").Value = FailedMsg
+        dgvRow.Cells("Comments").Value = "Incorrect file type - " & Now
         dgvRow.DefaultCellStyle.ForeColor = Color.Red
         EP1.SetIconAlignment(DG1, ErrorIconAlignment.TopRight)
         EP1.SetError(DG1, process & " failed. See comments for error description")
@@ -249,8 +247,7 @@ Partial Friend Class MainFrm
         PGB1.Visible = False
     End Sub
     Private Sub DG_CommentsOK(ByVal process As String, ByVal dgvRow As System.Windows.Forms.DataGridViewRow)
-        Dim SuccessMsg As String = process & " Done! " & Now
-        dgvRow.Cells("Comments").Value = SuccessMsg
+        dgvRow.Cells("Comments").Value = process & " Done! " & Now
         dgvRow.DefaultCellStyle.ForeColor = Color.Black
         JobsCompleted += 1
         PGB1.Visible = False
