@@ -579,13 +579,13 @@ Partial Friend Class MainFrm
                 lblVideoData.Text = _
                         String.Format("Video Data:  {0} @ {1} kb/s", _
                                       fmtByteToKiloBytes(videoDataLen), _
-                                      Math.Round(CDbl(CDbl(videoDataLen) / CDbl(strToSecondsInt) / 1000), 3).ToString("#.##0"))
+                                      Math.Round(CDbl(videoDataLen) / CDbl(strToSecondsInt) / 1000, 3).ToString("#.##0"))
 
 
                 lblAudioData.Text = _
                         String.Format("Audio Data:  {0} @ {1} kb/s", _
                                       fmtByteToKiloBytes(audioDataLen), _
-                                      Math.Round(CDbl(CDbl(audioDataLen) / CDbl(strToSecondsInt) / 1000), 3).ToString("#.##0"))
+                                      Math.Round(CDbl(audioDataLen) / CDbl(strToSecondsInt) / 1000, 3).ToString("#.##0"))
                 'Show time remaining
 
                 ShowProgress(demuxSw.Elapsed.TotalSeconds)
@@ -638,7 +638,7 @@ Partial Friend Class MainFrm
         ' elapsed time: 25% after 60 seconds gives 240 seconds in total, so 180 seconds remain.
         ' With no position yet there is no rate, and the label waits for one.
         percentToSeconds = PercentDone / span
-        If percentToSeconds > 0 Then lblTimeLeft.Text = "Remaining:  " & CStr(TimeSpan.FromSeconds(Math.Round(((100 / percentToSeconds) - span), 0)).ToString)
+        If percentToSeconds > 0 Then lblTimeLeft.Text = "Remaining:  " & TimeSpan.FromSeconds(Math.Round(((100 / percentToSeconds) - span), 0)).ToString
         Dim percentInt As Integer = CInt(Math.Round(PercentDone, 0))
         ' Values above the bar's maximum are skipped, because ProgressBar.Value rejects them.
         If percentInt <= PGB1.Maximum Then PGB1.Value = percentInt
