@@ -551,7 +551,7 @@ Partial Friend Class MainFrm
     ''' </summary>
     Function getNewFrameSize(ByVal OutputDAR As Double, ByVal SourceDAR As Double, Optional ByVal TypeOfJob As frameJobType = frameJobType.S_None) As String
 
-        Dim BackUpSize As String = " -padtop " & CInt(0) & " -padbottom " & CInt(0)
+        Dim BackUpSize As String = " -padtop 0 -padbottom 0"
         Try
             ' A Double parameter left at Nothing arrives as 0, so an explicit 0 also falls back to
             ' the ratio of the current Resolution.
