@@ -584,7 +584,6 @@ Partial Friend Class MainFrm
                 differenceDivide2 = difference / 2
             Loop
             Dim rtrdString As String = String.Format("-s {0}x{1}", niFrmWidth, NearestHeight)
-            Dim padCrop As String = ""
 
             Dim croptop As String = ""
             Dim cropbtm As String = ""
@@ -606,8 +605,7 @@ Partial Friend Class MainFrm
             ' crop's negative half into a positive argument.
             strConcat = "{0} {2} {1} {3} {1}"
             strConcat = String.Format(strConcat, rtrdString, Math.Abs(CInt(differenceDivide2)), croptop, cropbtm)
-            padCrop = strConcat
-            Return padCrop
+            Return strConcat
         Catch ex As Exception
             ErrorLogger(ex, "")
             Return BackUpSize
