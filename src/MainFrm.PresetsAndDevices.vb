@@ -239,7 +239,7 @@ Partial Friend Class MainFrm
         Dim frmPre As New frmNewPreset
         frmPre.SelectedIndex = ActivePresetIndex
         frmPre.tpSettings = grpProcessing
-        frmPre.PreSetList = New ArrayList(DirectCast(cmbPresets.Items, ICollection))
+        frmPre.PreSetList = New ArrayList(cmbPresets.Items)
         ' These controls are taken off their pages while the preset dialog uses the pages, and are
         ' put back once it closes.
         tpAudio.Controls.Remove(ToolTipText)
@@ -290,7 +290,7 @@ Partial Friend Class MainFrm
             ctr = Nothing
             'Get the name of the control from the Node in order to manipulate contents later on
 
-            Select Case CType(node, XmlNode).Name
+            Select Case node.Name
 
                 ' Each group names the tab whose controls it sets. A group must be one of these
                 ' four, since otherwise ctr stays Nothing.
