@@ -168,9 +168,8 @@ Partial Friend Class MainFrm
         End With
 
         Dim Tbc As New TabControl
-        Dim u As Size = tabCtrlSettings.Size
         With Tbc
-            .Size = u
+            .Size = tabCtrlSettings.Size
             ' A control has one parent, so adding tpaVideoB here takes it out of tabCtrlSettings
             ' until it is inserted again below.
             .Controls.Add(tpaVideoB)
