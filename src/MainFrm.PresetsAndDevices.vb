@@ -152,9 +152,9 @@ Partial Friend Class MainFrm
         Dim CropOn As Boolean = chkCrop.Checked
         Dim PadOn As Boolean = chkPad.Checked
         Dim frmSZ As Size = Size.Add(tabCtrlSettings.Size, New Size(0, 20))
-        Dim CgfF As New Form
+        Dim cropPadForm As New Form
 
-        With CgfF
+        With cropPadForm
             .Text = "Edit Crop/Pad Settings"
             .FormBorderStyle = FormBorderStyle.FixedToolWindow
             .Size = frmSZ
@@ -176,11 +176,11 @@ Partial Friend Class MainFrm
             ' Mono leaves a page hidden when it leaves a tab control, here and on its way back.
             tpaVideoB.Show()
         End With
-        CgfF.Controls.Add(Tbc)
+        cropPadForm.Controls.Add(Tbc)
 
         ' ShowDialog blocks until the dialog closes. Edits made there reach the grid only through
         ' btnShowCropPad, because the values captured above are written back afterwards.
-        CgfF.ShowDialog(Me)
+        cropPadForm.ShowDialog(Me)
 
         ' Index 1 puts the page back in second position.
         tabCtrlSettings.TabPages.Insert(1, tpaVideoB)
