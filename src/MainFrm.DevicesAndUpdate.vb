@@ -179,8 +179,8 @@ Partial Friend Class MainFrm
 
     Private Sub tsmiDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmiDelete.Click
         Dim tmpdir As String = GetAppTempDir(tempDirType.SavedToMySettings)
-        Dim Title As String = String.Format("Delete all files in '{0}'", tmpdir)
-        Dim dr As Windows.Forms.DialogResult = MessageBox.Show(Title, "Clear Temporary Directory", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+        Dim Msg As String = String.Format("Delete all files in '{0}'", tmpdir)
+        Dim dr As Windows.Forms.DialogResult = MessageBox.Show(Msg, "Clear Temporary Directory", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
         If dr = Windows.Forms.DialogResult.Yes Then
             ClearDirectory(tmpdir)
         End If
