@@ -323,7 +323,7 @@ Partial Friend Class MainFrm
         ' it is 0.
         cmbFieldOrder.Enabled = CBool(chkDnrlce.Enabled * chkDnrlce.Checked)
     End Sub
-    Private Sub Configure_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub MainFrm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
         Try
             ' The confirmation is asked only when the user closes the form while a job runs. Other
