@@ -58,7 +58,7 @@ Partial Friend Class MainFrm
 
     End Sub
 
-    Private Sub saveScriptsTsmi_Click(ByVal sender As Object, ByVal e As EventArgs) Handles saveTempFilesTsmi.Click
+    Private Sub saveTempFilesTsmi_Click(ByVal sender As Object, ByVal e As EventArgs) Handles saveTempFilesTsmi.Click
 
         Dim tfForm As New TempFilesWindow
         tfForm.StartPosition = FormStartPosition.CenterParent
@@ -114,7 +114,7 @@ Partial Friend Class MainFrm
         End If
     End Sub
 
-    Private Sub txtAsync_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtAsync.MouseHover, txtOffset.MouseHover, chkCopyTs.MouseHover
+    Private Sub txtAsync_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtAsync.MouseHover, txtOffset.MouseHover, chkCopyTs.MouseHover
         ' Tooltip text comes from the control's Tag, which must be set on each of these controls.
         ToolTipText.Text = CType(sender, Control).Tag.ToString()
     End Sub
