@@ -625,13 +625,13 @@ Partial Friend Class MainFrm
     End Sub
 
     Private Sub btnAdd2Grid_Clicked(ByVal sender As Object, ByVal e As EventArgs)
-        Dim msgForm = CType(DirectCast(sender, System.Windows.Forms.Button).Parent, Form)
-        If Not msgForm.Tag Is Nothing Then
+        Dim urlListForm = CType(DirectCast(sender, System.Windows.Forms.Button).Parent, Form)
+        If Not urlListForm.Tag Is Nothing Then
             ' Mono disables this window while the list is shown modally, and ItemsAdder reads
             ' disabled settings as "-", so the window is enabled for the adding.
             Dim wasEnabled As Boolean = Enabled
             Enabled = True
-            DG_AddUrlItem(CType(msgForm.Tag, List(Of String())))
+            DG_AddUrlItem(CType(urlListForm.Tag, List(Of String())))
             Enabled = wasEnabled
         End If
     End Sub
