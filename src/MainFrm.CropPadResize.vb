@@ -29,10 +29,10 @@ Partial Friend Class MainFrm
         ' Draws a 2-pixel border around lblStatus. lblStatus_Resize refreshes grpStats so the
         ' border follows the label's size.
         Dim lblRec As New Rectangle(lblStatus.Location, lblStatus.Size)
-        Dim penBlack As New Pen(Color.White, 2)
-        e.Graphics.DrawRectangle(penBlack, lblRec)
+        Dim penWhite As New Pen(Color.White, 2)
+        e.Graphics.DrawRectangle(penWhite, lblRec)
         e.Dispose()
-        penBlack.Dispose()
+        penWhite.Dispose()
     End Sub
 
     Private Sub lblStatus_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblStatus.Resize
@@ -176,7 +176,7 @@ Partial Friend Class MainFrm
     ''' </summary>
     Private Sub buildContextMenuForDG1()
 
-        Dim tsmiSaveAll As ToolStripMenuItem
+        Dim tsmiShowAll As ToolStripMenuItem
         For Each colName As String In MyConst.dgColumns
             If DiagnosticColsLst.Contains(colName) Then Continue For
             tsmiDG1 = CType(cmiDG1.Items.Add(colName, Nothing, AddressOf DG1_tsmiChkChanged), ToolStripMenuItem)
@@ -184,8 +184,8 @@ Partial Friend Class MainFrm
             tsmiDG1.Name = colName
             tsmiDG1.Checked = DG1.Columns(colName).Visible
         Next
-        tsmiSaveAll = CType(cmiDG1.Items.Add("Show All", Nothing, AddressOf dg1ContextMenuSaveAll_Clicked), ToolStripMenuItem)
-        tsmiSaveAll.Name = "tsmiShowAll" 'used to handle the click event
+        tsmiShowAll = CType(cmiDG1.Items.Add("Show All", Nothing, AddressOf dg1ContextMenuShowAll_Clicked), ToolStripMenuItem)
+        tsmiShowAll.Name = "tsmiShowAll" 'used to handle the click event
     End Sub
 
     Private Sub DG1_tsmiChkChanged(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -194,11 +194,11 @@ Partial Friend Class MainFrm
         SaveHiddenColsMemoryStr(True)
     End Sub
 
-    Private Sub dg1ContextMenuSaveAll_Clicked(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim tsmiSaveAll As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
+    Private Sub dg1ContextMenuShowAll_Clicked(ByVal sender As Object, ByVal e As System.EventArgs)
+        Dim tsmiShowAll As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
         Dim tsmiDG1 As ToolStripMenuItem
         Dim dg1Col As DataGridViewColumn
-        Select Case tsmiSaveAll.Name
+        Select Case tsmiShowAll.Name
             Case "tsmiShowAll"
                 For Each dg1Col In DG1.Columns
                     ' Diagnostic columns have no menu item, so cmiDG1.Items(name) would return
@@ -551,7 +551,7 @@ Partial Friend Class MainFrm
     ''' </summary>
     Function getNewFrameSize(ByVal OutputDAR As Double, ByVal SourceDAR As Double, Optional ByVal TypeOfJob As frameJobType = frameJobType.S_None) As String
 
-        Dim BackUpSize As String = " -padtop " & CInt(0) & " -padbottom " & CInt(0)
+        Dim BackUpSize As String = " -padtop 0 -padbottom 0"
         Try
             ' A Double parameter left at Nothing arrives as 0, so an explicit 0 also falls back to
             ' the ratio of the current Resolution.
@@ -584,7 +584,6 @@ Partial Friend Class MainFrm
                 differenceDivide2 = difference / 2
             Loop
             Dim rtrdString As String = String.Format("-s {0}x{1}", niFrmWidth, NearestHeight)
-            Dim padCrop As String = ""
 
             Dim croptop As String = ""
             Dim cropbtm As String = ""
@@ -606,8 +605,7 @@ Partial Friend Class MainFrm
             ' crop's negative half into a positive argument.
             strConcat = "{0} {2} {1} {3} {1}"
             strConcat = String.Format(strConcat, rtrdString, Math.Abs(CInt(differenceDivide2)), croptop, cropbtm)
-            padCrop = strConcat
-            Return padCrop
+            Return strConcat
         Catch ex As Exception
             ErrorLogger(ex, "")
             Return BackUpSize
@@ -679,9 +677,9 @@ Partial Friend Class MainFrm
         End Select
         ' Enabling the page also enables grpCrop and grpPad whatever their check boxes say, so
         ' they are reset from chkCrop and chkPad. This also rebuilds txtSequence.
-        updateCropPabGrps()
+        updateCropPadGrps()
     End Sub
-    Private Sub updateCropPabGrps()
+    Private Sub updateCropPadGrps()
         chkCrop_CheckedChanged(Me.chkCrop, Nothing)
         chkCrop_CheckedChanged(Me.chkPad, Nothing)
     End Sub

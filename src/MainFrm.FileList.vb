@@ -27,7 +27,7 @@ Partial Friend Class MainFrm
         ' it behave like the Show All menu entry.
         Dim tsmMyShowAll As New ToolStripMenuItem
         tsmMyShowAll.Name = "tsmiShowAll"
-        dg1ContextMenuSaveAll_Clicked(tsmMyShowAll, Nothing)
+        dg1ContextMenuShowAll_Clicked(tsmMyShowAll, Nothing)
     End Sub
 
     Private Sub RestoreSourceOutputPaths()
@@ -133,22 +133,22 @@ Partial Friend Class MainFrm
             If e.IsSelected Then
                 If lstFileNames.SelectedItems.Count > 1 Then
                     InfoEnabled = False
-                    setSeletcedItemBold(Nothing)
+                    setSelectedItemBold(Nothing)
                 Else
                     ClearInfo()
                     InfoEnabled = True
-                    setSeletcedItemBold(e.Item)
+                    setSelectedItemBold(e.Item)
                 End If
             End If
             If e.IsSelected = False Then
                 InfoEnabled = False
                 ' The bold marker is dropped only if no media info is currently shown.
-                If lblVideoFormat.Text = "" Then setSeletcedItemBold(Nothing)
+                If lblVideoFormat.Text = "" Then setSelectedItemBold(Nothing)
             End If
         End If
     End Sub
 
-    Private Sub setSeletcedItemBold(ByVal ItemToKeepBold As ListViewItem)
+    Private Sub setSelectedItemBold(ByVal ItemToKeepBold As ListViewItem)
         For Each lstItem As ListViewItem In lstFileNames.Items
             If Not ItemToKeepBold Is lstItem Then
                 lstItem.Font = New Font(lstFileNames.Font, FontStyle.Regular)
@@ -356,8 +356,8 @@ Partial Friend Class MainFrm
     End Sub
 #Region "cmdAdd"
     ''' <summary>
-    ''' Added "cmdAdd_GetFocus" and "cmdAdd_LoseFocus"
-    ''' so ListBoxControl is more Multi-Platform friendly.
+    ''' "cmdAdd_GetFocus" and "cmdAdd_LoseFocus"
+    ''' make ListBoxControl more Multi-Platform friendly.
     ''' Enables "ClearAllSelections" when focus to "cmdAdd"
     ''' is enabled, "Enter" key is pressed and ListBoxControl
     ''' has focus.
@@ -516,36 +516,36 @@ Partial Friend Class MainFrm
     Private Function GetExtraOptions(Optional ByVal e As YouTubeClipAddedEventArgs = Nothing) As String
         ' Each option is written as key:=value and ended with "±". The YouTube fields use the
         ' longer "~±Ç" terminator.
-        Dim sExtaOptions As String = _
+        Dim sExtraOptions As String = _
             "vFormat:=" & txtVideoFmt.Text & "±" & _
         "vCodec:=" & txtVideoCodec.Text & "±"
-        If chkCopyTs.Checked Then sExtaOptions &= "-copyts:=-copyts±"
+        If chkCopyTs.Checked Then sExtraOptions &= "-copyts:=-copyts±"
         ' txtAsync must hold an integer, or CInt throws. The option is added only for values of 1
         ' or more.
-        If CInt(txtAsync.Text) >= 1 Then sExtaOptions &= "-async:=" & txtAsync.Text & "±"
+        If CInt(txtAsync.Text) >= 1 Then sExtraOptions &= "-async:=" & txtAsync.Text & "±"
         If Not e Is Nothing Then
-            sExtaOptions &= String.Format("uTubeTitle:={0}{1}", e.Title, "~±Ç")
-            sExtaOptions &= String.Format("uTubeDescription:={0}{1}", e.Description, "~±Ç")
-            sExtaOptions &= String.Format("uTubeCategory:={0}{1}", e.Category, "~±Ç")
-            sExtaOptions &= String.Format("uTubeKeywords:={0}{1}", e.Keywords, "~±Ç")
-            sExtaOptions &= String.Format("uTubeUsername:={0}{1}", e.Username, "~±Ç")
+            sExtraOptions &= String.Format("uTubeTitle:={0}{1}", e.Title, "~±Ç")
+            sExtraOptions &= String.Format("uTubeDescription:={0}{1}", e.Description, "~±Ç")
+            sExtraOptions &= String.Format("uTubeCategory:={0}{1}", e.Category, "~±Ç")
+            sExtraOptions &= String.Format("uTubeKeywords:={0}{1}", e.Keywords, "~±Ç")
+            sExtraOptions &= String.Format("uTubeUsername:={0}{1}", e.Username, "~±Ç")
         End If
         Select Case chkSendToWpd.Checked
             Case False
-                Return sExtaOptions
+                Return sExtraOptions
             Case True
                 If rbMsc.Checked Then
-                    sExtaOptions &= "MscDestPath:=" & txtMscPath.Text & "±"
+                    sExtraOptions &= "MscDestPath:=" & txtMscPath.Text & "±"
                 ElseIf rbMtp.Checked Then
                     ' The list text is split on ":" into ID and name. A "±" is added at the open
                     ' end so getInfoS has a delimiter on both sides, e.g. "abc:Phone" gives "abc"
                     ' and "Phone".
-                    sExtaOptions &= "MtpDeviceID:=" & getInfoS("±" & cmbDeviceList.SelectedItem.ToString, "±", ":") & "±"
-                    sExtaOptions &= "MtpDeviceName:=" & getInfoS(cmbDeviceList.SelectedItem.ToString & "±", ":", "±") & "±"
-                    sExtaOptions &= "MtpDestPath:=" & cmbDevDir.SelectedItem.ToString.Trim & "±"
+                    sExtraOptions &= "MtpDeviceID:=" & getInfoS("±" & cmbDeviceList.SelectedItem.ToString, "±", ":") & "±"
+                    sExtraOptions &= "MtpDeviceName:=" & getInfoS(cmbDeviceList.SelectedItem.ToString & "±", ":", "±") & "±"
+                    sExtraOptions &= "MtpDestPath:=" & cmbDevDir.SelectedItem.ToString.Trim & "±"
                 End If
         End Select
-        Return sExtaOptions
+        Return sExtraOptions
     End Function
 
     ''' <summary>
@@ -567,7 +567,7 @@ Partial Friend Class MainFrm
         Dim myDurationStr As String 'Selected time stamp
         Dim myKar As String 'Keep Aspect Ratio
         Dim myFieldOrderNumb As String 'field order
-        Dim myDupType As Mods.frameJobType 'Preset Index
+        Dim myJobType As Mods.frameJobType 'Preset Index
         Dim myReCode As Boolean 'Re-Code
         Dim myRemoveAd As Boolean 'Remove Advertisement
         Dim myDemux As Boolean 'Demux
@@ -607,19 +607,19 @@ Partial Friend Class MainFrm
             myvFrameRate = txtFrameRate.Text
             myvar = getText(cmbAspectRatio)
 
-            myDupType = ActivePresetIndex
+            myJobType = ActivePresetIndex
             If chkKeepDAR.Checked And chkKeepDAR.Enabled Then
-                mySelFixes = getCropPadResize(True, AspectRatioStrToDbl(myvar), origAspectRatio, myDupType)
+                mySelFixes = getCropPadResize(True, AspectRatioStrToDbl(myvar), origAspectRatio, myJobType)
                 myKar = Space(1) & "Off" & " | " & "Off"
             Else
-                Dim myLbl1 As String = "Off" 'cropping
-                Dim myLbl2 As String = "Off" 'Padding
+                Dim myCropState As String = "Off" 'cropping
+                Dim myPadState As String = "Off" 'Padding
                 mySelFixes = getCropPadResize(False, 0, 0, Mods.frameJobType.S_None)
                 ' The crop/pad labels reflect what the built string actually contains, e.g. " On |
                 ' Off".
-                If mySelFixes.Contains("-crop") Then myLbl1 = "On"
-                If mySelFixes.Contains("-pad") Then myLbl2 = "On"
-                myKar = Space(1) & myLbl1 & " | " & myLbl2
+                If mySelFixes.Contains("-crop") Then myCropState = "On"
+                If mySelFixes.Contains("-pad") Then myPadState = "On"
+                myKar = Space(1) & myCropState & " | " & myPadState
             End If
             'call additional function for extra Text Box Items
             myExtraOptions = GetExtraOptions(YouTubeInfo)
@@ -634,10 +634,10 @@ Partial Friend Class MainFrm
 
             myFieldOrderNumb = ""
             myDurationStr = "-"
-            Dim checkDiff As Double = 0
+            Dim clipDurInSecs As Double = 0
             If chkDuration.Checked And txtClipDuration.Value > 0 Then
                 ' If the user declines a duration longer than the source, the source length is
-                ' shown but checkDiff is 0, meaning the whole clip.
+                ' shown but clipDurInSecs is 0, meaning the whole clip.
                 If myClipDuration > mySourceDuration Then
                     Dim sMessage As String = "Entered duration may be more than source file duration.  Keep entered duration?"
                     Dim result As DialogResult = _
@@ -645,14 +645,14 @@ Partial Friend Class MainFrm
                                                 MessageBoxIcon.Question)
                     If result = Windows.Forms.DialogResult.Yes Then
                         myDurationStr = SecsToSpanStr(myClipDuration)
-                        checkDiff = myClipDuration
+                        clipDurInSecs = myClipDuration
                     Else
                         myDurationStr = SecsToSpanStr(mySourceDuration)
-                        checkDiff = 0
+                        clipDurInSecs = 0
                     End If
                 Else
                     myDurationStr = SecsToSpanStr(myClipDuration)
-                    checkDiff = myClipDuration
+                    clipDurInSecs = myClipDuration
                 End If
             End If
 
@@ -665,8 +665,8 @@ Partial Friend Class MainFrm
             ' The order here must match the DG1 column order. Byte.Parse needs the preset index in
             ' 0–255, otherwise it throws and the catch below handles it.
             mainObj = New String() {(DG1.Rows.Count + 1), fullPath, _
-                checkDiff.ToString, _
-                Byte.Parse(myDupType), _
+                clipDurInSecs.ToString, _
+                Byte.Parse(myJobType), _
                 fileName, _
                 myDurationStr, _
                 mySelFixes, _

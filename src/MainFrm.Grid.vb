@@ -24,8 +24,8 @@ Partial Friend Class MainFrm
                 ' On the first row the index is -1, which raises ArgumentOutOfRangeException; the
                 ' empty catch below turns that into doing nothing.
                 Dim TheRowAboveIt = DG1.Rows(TheSelectedRow.Index - 1)
-                Dim temp_string As String = CType(TheSelectedRow.Cells(0).Value, String)
-                Dim temp_string2 As String = CType(TheRowAboveIt.Cells(0).Value, String)
+                Dim selectedNumber As String = CType(TheSelectedRow.Cells(0).Value, String)
+                Dim neighbourNumber As String = CType(TheRowAboveIt.Cells(0).Value, String)
 
                 ' The Tag makes DG1_RowsRemoved return early, so this remove and reinsert do not
                 ' renumber the grid. The two numbers in column 0 are swapped by hand afterwards
@@ -38,8 +38,8 @@ Partial Friend Class MainFrm
                 ' The row that moved down takes the larger number and the selected row the smaller
                 ' one, so column 0 stays in order: rows numbered 3 and 4 still read 3, 4 after the
                 ' swap.
-                TheRowAboveIt.Cells(0).Value = temp_string
-                TheSelectedRow.Cells(0).Value = temp_string2
+                TheRowAboveIt.Cells(0).Value = selectedNumber
+                TheSelectedRow.Cells(0).Value = neighbourNumber
                 DG1.FirstDisplayedCell = TheSelectedRow.Cells(0)
 
             ElseIf sender Is cmdMoveDn Then
@@ -47,8 +47,8 @@ Partial Friend Class MainFrm
                 ' On the last row Index + 1 is past the end, and the same catch makes the click a
                 ' no-op.
                 Dim TheRowBelowIt = DG1.Rows(TheSelectedRow.Index + 1)
-                Dim temp_string As String = CType(TheSelectedRow.Cells(0).Value, String)
-                Dim temp_string2 As String = CType(TheRowBelowIt.Cells(0).Value, String)
+                Dim selectedNumber As String = CType(TheSelectedRow.Cells(0).Value, String)
+                Dim neighbourNumber As String = CType(TheRowBelowIt.Cells(0).Value, String)
 
                 DG1.Tag = "CancelEvent"
                 ' Here the selected row itself is taken out and put back after the row below,
@@ -59,8 +59,8 @@ Partial Friend Class MainFrm
 
 
                 DG1.CurrentCell = TheSelectedRow.Cells(0) ' this line may be of no use
-                TheRowBelowIt.Cells(0).Value = temp_string
-                TheSelectedRow.Cells(0).Value = temp_string2
+                TheRowBelowIt.Cells(0).Value = selectedNumber
+                TheSelectedRow.Cells(0).Value = neighbourNumber
                 DG1.FirstDisplayedCell = TheSelectedRow.Cells(0)
 
             End If
@@ -292,7 +292,7 @@ Partial Friend Class MainFrm
                     Dim ThisRow As DataGridViewRow = DG1.Rows(rowIndex)
                     ' The crop/pad window is placed one row height above the point used for the
                     ' edit window.
-                    CropPadWindow_(ThisRow.Cells("CropPadSize").Value.ToString, cValue, Point.Subtract(.Location, New Size(0, ThisRow.Height)))
+                    OpenCropPadWindow(ThisRow.Cells("CropPadSize").Value.ToString, cValue, Point.Subtract(.Location, New Size(0, ThisRow.Height)))
 
                 Case "- Ad(s)", "Encode", "Demux"
                     dgCellClicked.Value = (Not CBool(cValue)).ToString
@@ -342,7 +342,7 @@ Partial Friend Class MainFrm
     End Sub
 
 
-    Private Sub CropPadWindow_(ByVal CellValue As String, ByVal OnOffState As String, ByVal winLocation As Point)
+    Private Sub OpenCropPadWindow(ByVal CellValue As String, ByVal OnOffState As String, ByVal winLocation As Point)
         ' -----------------------------------------------------------------
         ' --------------------- changing a cell text value which 
         ' --------------------- updates checkboxes and numericupdown states
@@ -356,14 +356,14 @@ Partial Friend Class MainFrm
 
             chkSyncCrop.Checked = False
             chkCrop.Checked = True
-            Dim s() As String = New String() {"-cropleft", "-cropright", "-croptop", "-cropbottom"}
-            Dim numericUpDowns() As NumericUpDown = New NumericUpDown() {upDnCropLeft, upDnCropRight, upDnCropTop, upDnCropBtm}
+            Dim cropOptions() As String = New String() {"-cropleft", "-cropright", "-croptop", "-cropbottom"}
+            Dim cropUpDowns() As NumericUpDown = New NumericUpDown() {upDnCropLeft, upDnCropRight, upDnCropTop, upDnCropBtm}
 
             For w = 0 To 3
                 ' A trailing "-" is appended so getInfo finds an end marker after the last option
                 ' in CellValue; each parsed value goes through ReplaceWithZero before reaching the
                 ' up-down control.
-                numericUpDowns(w).Value = ReplaceWithZero(getInfo(CellValue & "-", s(w), "-"))
+                cropUpDowns(w).Value = ReplaceWithZero(getInfo(CellValue & "-", cropOptions(w), "-"))
 
             Next w
             doneOnce = True
@@ -376,12 +376,12 @@ Partial Friend Class MainFrm
 
             chkSyncPad.Checked = False
             chkPad.Checked = True
-            Dim s2() As String = New String() {"-padleft", "-padright", "-padtop", "-padbottom"}
-            Dim numericUpDowns2() As NumericUpDown = New NumericUpDown() {UpDnPadLeft, upDnPadRight, UpDnPadTop, upDnPadBtm}
+            Dim padOptions() As String = New String() {"-padleft", "-padright", "-padtop", "-padbottom"}
+            Dim padUpDowns() As NumericUpDown = New NumericUpDown() {UpDnPadLeft, upDnPadRight, UpDnPadTop, upDnPadBtm}
 
 
             For w = 0 To 3
-                numericUpDowns2(w).Value = ReplaceWithZero(getInfo(CellValue & "-", s2(w), "-"))
+                padUpDowns(w).Value = ReplaceWithZero(getInfo(CellValue & "-", padOptions(w), "-"))
             Next w
             doneOnce = True
         Else
@@ -396,15 +396,15 @@ Partial Friend Class MainFrm
 
     Private Function GetNewValue(ByVal frm As Form, ByVal cValue As String, Optional ByVal CustResType As Boolean = False) As String()
 
-        Dim ampTbox As TextBox = New TextBox()
-        Dim mulTbox As TextBox = New TextBox()
+        Dim widthBox As TextBox = New TextBox()
+        Dim heightBox As TextBox = New TextBox()
         Dim lbl As New Label
-        Dim cntrls() As Control = New Control() {ampTbox, mulTbox, lbl}
+        Dim cntrls() As Control = New Control() {widthBox, heightBox, lbl}
 
         If CustResType Then
             ' ----- used for reszie width and height. -------
 
-            With ampTbox
+            With widthBox
                 .Name = "widthBox"
                 .Size = New Size(frm.Width / 3, 40)
                 .Location = New Point(10, 10)
@@ -417,16 +417,16 @@ Partial Friend Class MainFrm
 
 
             With lbl
-                .Location = New Point(ampTbox.Right, ampTbox.Top)
+                .Location = New Point(widthBox.Right, widthBox.Top)
                 .Name = "label1"
                 .Size = New Size(frm.Width / 10, 40)
                 .Text = " x "
             End With
 
-            With mulTbox
+            With heightBox
                 .Name = "heightBox"
                 .Size = New Size(frm.Width / 3, 40)
-                .Location = New Point(lbl.Right, ampTbox.Top)
+                .Location = New Point(lbl.Right, widthBox.Top)
                 .Text = getInfo(cValue & "±", "x", "±")
                 AddHandler .KeyPress, AddressOf textBoxes_KeyPress
                 AddHandler .Validating, AddressOf txtCustWidth_Validating
@@ -435,21 +435,21 @@ Partial Friend Class MainFrm
             frm.Controls.AddRange(cntrls)
             frm.ShowDialog(DG1)
 
-            RemoveHandler ampTbox.KeyPress, AddressOf textBoxes_KeyPress
-            RemoveHandler ampTbox.Validating, AddressOf txtCustWidth_Validating
-            RemoveHandler mulTbox.KeyPress, AddressOf textBoxes_KeyPress
-            RemoveHandler mulTbox.Validating, AddressOf txtCustWidth_Validating
+            RemoveHandler widthBox.KeyPress, AddressOf textBoxes_KeyPress
+            RemoveHandler widthBox.Validating, AddressOf txtCustWidth_Validating
+            RemoveHandler heightBox.KeyPress, AddressOf textBoxes_KeyPress
+            RemoveHandler heightBox.Validating, AddressOf txtCustWidth_Validating
 
             ' Returns the box texts as they are once the dialog closes; the caller checks how it closed.
-            Return New String() {ampTbox.Text, mulTbox.Text}
+            Return New String() {widthBox.Text, heightBox.Text}
 
         Else
             ' ------ used for resize frame rate text box. -----
-            Dim ampBox As TextBox = New TextBox()
-            With ampBox
+            Dim frameRateBox As TextBox = New TextBox()
+            With frameRateBox
                 .Name = "Textbox1"
                 .Size = New Size(frm.Width - 45, 40)
-                frm.Controls.Add(ampBox)
+                frm.Controls.Add(frameRateBox)
                 .Location = New Point((frm.Width / 2) - (.Width / 2) - .Margin.Left, 10)
                 .Text = cValue
 
@@ -462,7 +462,7 @@ Partial Friend Class MainFrm
                 RemoveHandler .Validating, AddressOf txtFrameRate_Validating
             End With
 
-            Return New String() {ampBox.Text}
+            Return New String() {frameRateBox.Text}
         End If
 
     End Function
@@ -502,7 +502,7 @@ Partial Friend Class MainFrm
 
 
     Private Sub showWindow(ByVal frm As Form, ByVal cValue As String, _
-                           Optional ByVal ctrls As ComboBox.ObjectCollection = Nothing, _
+                           Optional ByVal listItems As ComboBox.ObjectCollection = Nothing, _
                            Optional ByVal resArray() As String = Nothing, Optional ByVal CreateTextBox As Boolean = False)
 
         Dim tmpBox As TextBox = New TextBox()
@@ -524,14 +524,14 @@ Partial Friend Class MainFrm
                 cmbItem1.Items.Clear()
             End With
 
-            ' Exactly one of ctrls or resArray is expected; with both set the list stays empty,
-            ' and with both Nothing the loop over resArray throws.
-            If IsNothing(ctrls) Then
+            ' Exactly one of listItems or resArray is expected; with both set the list stays
+            ' empty, and with both Nothing the loop over resArray throws.
+            If IsNothing(listItems) Then
                 For Each s As String In resArray
                     cmbItem1.Items.Add(s)
                 Next
             ElseIf IsNothing(resArray) Then
-                For Each cbi As String In ctrls
+                For Each cbi As String In listItems
                     cmbItem1.Items.Add(cbi)
                 Next
             End If

@@ -228,8 +228,7 @@ Partial Friend Class MainFrm
     End Sub
 
     Private Sub DG_Error(ByVal inMsg As String, ByVal dgvRow As System.Windows.Forms.DataGridViewRow)
-        Dim errorMsg As String = inMsg
-        dgvRow.Cells("Comments").Value = errorMsg
+        dgvRow.Cells("Comments").Value = inMsg
         dgvRow.DefaultCellStyle.ForeColor = Color.Red
         EP1.SetIconAlignment(DG1, ErrorIconAlignment.TopRight)
         EP1.SetError(DG1, "See comments!")
@@ -240,8 +239,7 @@ Partial Friend Class MainFrm
     End Sub
     Private Sub DG_CommentsNG(ByVal process As String, ByVal dgvRow As System.Windows.Forms.DataGridViewRow)
         ' The current time is added so that repeated failures can be told apart.
-        Dim FailedMsg As String = "Incorrect file type - " & Now
-        dgvRow.Cells("Comments").Value = FailedMsg
+        dgvRow.Cells("Comments").Value = "Incorrect file type - " & Now
         dgvRow.DefaultCellStyle.ForeColor = Color.Red
         EP1.SetIconAlignment(DG1, ErrorIconAlignment.TopRight)
         EP1.SetError(DG1, process & " failed. See comments for error description")
@@ -249,8 +247,7 @@ Partial Friend Class MainFrm
         PGB1.Visible = False
     End Sub
     Private Sub DG_CommentsOK(ByVal process As String, ByVal dgvRow As System.Windows.Forms.DataGridViewRow)
-        Dim SuccessMsg As String = process & " Done! " & Now
-        dgvRow.Cells("Comments").Value = SuccessMsg
+        dgvRow.Cells("Comments").Value = process & " Done! " & Now
         dgvRow.DefaultCellStyle.ForeColor = Color.Black
         JobsCompleted += 1
         PGB1.Visible = False
@@ -313,12 +310,12 @@ Partial Friend Class MainFrm
     ''' [OLD.EXE]" and "C:\x\player.exe" give "Player [PLAYER.EXE]". The text must contain "[".
     ''' </summary>
     Private Function changeMenuText(ByVal currentMenuText As String, ByVal newMenuText As String) As String
-        Dim helper As String
+        Dim bracketedName As String
         Dim charLocation As Integer = currentMenuText.IndexOf("[")
 
         ' Mid is 1-based, hence the +1. A length past the end just takes the rest of the string.
-        helper = Mid(currentMenuText, charLocation + 1, currentMenuText.Length + 1 - charLocation)
-        Return currentMenuText.Replace(helper, "[" & UCase(Path.GetFileName(newMenuText)) & "]")
+        bracketedName = Mid(currentMenuText, charLocation + 1, currentMenuText.Length + 1 - charLocation)
+        Return currentMenuText.Replace(bracketedName, "[" & UCase(Path.GetFileName(newMenuText)) & "]")
     End Function
     Private Sub chkDnrlce_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) _
     Handles chkDnrlce.EnabledChanged, chkDnrlce.CheckedChanged
@@ -326,7 +323,7 @@ Partial Friend Class MainFrm
         ' it is 0.
         cmbFieldOrder.Enabled = CBool(chkDnrlce.Enabled * chkDnrlce.Checked)
     End Sub
-    Private Sub Configure_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub MainFrm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
         Try
             ' The confirmation is asked only when the user closes the form while a job runs. Other
@@ -582,13 +579,13 @@ Partial Friend Class MainFrm
                 lblVideoData.Text = _
                         String.Format("Video Data:  {0} @ {1} kb/s", _
                                       fmtByteToKiloBytes(videoDataLen), _
-                                      Math.Round(CDbl(CDbl(videoDataLen) / CDbl(strToSecondsInt) / 1000), 3).ToString("#.##0"))
+                                      Math.Round(CDbl(videoDataLen) / CDbl(strToSecondsInt) / 1000, 3).ToString("#.##0"))
 
 
                 lblAudioData.Text = _
                         String.Format("Audio Data:  {0} @ {1} kb/s", _
                                       fmtByteToKiloBytes(audioDataLen), _
-                                      Math.Round(CDbl(CDbl(audioDataLen) / CDbl(strToSecondsInt) / 1000), 3).ToString("#.##0"))
+                                      Math.Round(CDbl(audioDataLen) / CDbl(strToSecondsInt) / 1000, 3).ToString("#.##0"))
                 'Show time remaining
 
                 ShowProgress(demuxSw.Elapsed.TotalSeconds)
@@ -641,7 +638,7 @@ Partial Friend Class MainFrm
         ' elapsed time: 25% after 60 seconds gives 240 seconds in total, so 180 seconds remain.
         ' With no position yet there is no rate, and the label waits for one.
         percentToSeconds = PercentDone / span
-        If percentToSeconds > 0 Then lblTimeLeft.Text = "Remaining:  " & CStr(TimeSpan.FromSeconds(Math.Round(((100 / percentToSeconds) - span), 0)).ToString)
+        If percentToSeconds > 0 Then lblTimeLeft.Text = "Remaining:  " & TimeSpan.FromSeconds(Math.Round(((100 / percentToSeconds) - span), 0)).ToString
         Dim percentInt As Integer = CInt(Math.Round(PercentDone, 0))
         ' Values above the bar's maximum are skipped, because ProgressBar.Value rejects them.
         If percentInt <= PGB1.Maximum Then PGB1.Value = percentInt

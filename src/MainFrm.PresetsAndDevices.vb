@@ -58,7 +58,7 @@ Partial Friend Class MainFrm
 
     End Sub
 
-    Private Sub saveScriptsTsmi_Click(ByVal sender As Object, ByVal e As EventArgs) Handles saveTempFilesTsmi.Click
+    Private Sub saveTempFilesTsmi_Click(ByVal sender As Object, ByVal e As EventArgs) Handles saveTempFilesTsmi.Click
 
         Dim tfForm As New TempFilesWindow
         tfForm.StartPosition = FormStartPosition.CenterParent
@@ -79,7 +79,7 @@ Partial Friend Class MainFrm
 #End Region
 
 #Region "Project Add_Remove, Events"
-    Private Sub grpOutput_Conrol_Project_Removed(ByVal sender As Object, ByVal e As System.Windows.Forms.ControlEventArgs) Handles grpOutput.ControlRemoved
+    Private Sub grpOutput_Control_Project_Removed(ByVal sender As Object, ByVal e As System.Windows.Forms.ControlEventArgs) Handles grpOutput.ControlRemoved
         If TypeOf (e.Control) Is DataGridView Then
             ' DG1 is pointed at the removed grid so handlers are detached from that grid rather
             ' than from the active one.
@@ -88,7 +88,7 @@ Partial Friend Class MainFrm
         End If
     End Sub
 
-    Private Sub grpOutput_Conrol_Project_Added(ByVal sender As Object, ByVal e As System.Windows.Forms.ControlEventArgs) Handles grpOutput.ControlAdded
+    Private Sub grpOutput_Control_Project_Added(ByVal sender As Object, ByVal e As System.Windows.Forms.ControlEventArgs) Handles grpOutput.ControlAdded
         If TypeOf (e.Control) Is DataGridView Then
             UpdateTitle(MyConst.ActiveProjectName)
             DG1 = CType(e.Control, DataGridView)
@@ -114,7 +114,7 @@ Partial Friend Class MainFrm
         End If
     End Sub
 
-    Private Sub txtAsync_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtAsync.MouseHover, txtOffset.MouseHover, chkCopyTs.MouseHover
+    Private Sub txtAsync_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtAsync.MouseHover, txtOffset.MouseHover, chkCopyTs.MouseHover
         ' Tooltip text comes from the control's Tag, which must be set on each of these controls.
         ToolTipText.Text = CType(sender, Control).Tag.ToString()
     End Sub
@@ -152,9 +152,9 @@ Partial Friend Class MainFrm
         Dim CropOn As Boolean = chkCrop.Checked
         Dim PadOn As Boolean = chkPad.Checked
         Dim frmSZ As Size = Size.Add(tabCtrlSettings.Size, New Size(0, 20))
-        Dim CgfF As New Form
+        Dim cropPadForm As New Form
 
-        With CgfF
+        With cropPadForm
             .Text = "Edit Crop/Pad Settings"
             .FormBorderStyle = FormBorderStyle.FixedToolWindow
             .Size = frmSZ
@@ -168,20 +168,19 @@ Partial Friend Class MainFrm
         End With
 
         Dim Tbc As New TabControl
-        Dim u As Size = tabCtrlSettings.Size
         With Tbc
-            .Size = u
+            .Size = tabCtrlSettings.Size
             ' A control has one parent, so adding tpaVideoB here takes it out of tabCtrlSettings
             ' until it is inserted again below.
             .Controls.Add(tpaVideoB)
             ' Mono leaves a page hidden when it leaves a tab control, here and on its way back.
             tpaVideoB.Show()
         End With
-        CgfF.Controls.Add(Tbc)
+        cropPadForm.Controls.Add(Tbc)
 
         ' ShowDialog blocks until the dialog closes. Edits made there reach the grid only through
         ' btnShowCropPad, because the values captured above are written back afterwards.
-        CgfF.ShowDialog(Me)
+        cropPadForm.ShowDialog(Me)
 
         ' Index 1 puts the page back in second position.
         tabCtrlSettings.TabPages.Insert(1, tpaVideoB)
@@ -239,7 +238,7 @@ Partial Friend Class MainFrm
         Dim frmPre As New frmNewPreset
         frmPre.SelectedIndex = ActivePresetIndex
         frmPre.tpSettings = grpProcessing
-        frmPre.PreSetList = New ArrayList(DirectCast(cmbPresets.Items, ICollection))
+        frmPre.PreSetList = New ArrayList(cmbPresets.Items)
         ' These controls are taken off their pages while the preset dialog uses the pages, and are
         ' put back once it closes.
         tpAudio.Controls.Remove(ToolTipText)
@@ -290,7 +289,7 @@ Partial Friend Class MainFrm
             ctr = Nothing
             'Get the name of the control from the Node in order to manipulate contents later on
 
-            Select Case CType(node, XmlNode).Name
+            Select Case node.Name
 
                 ' Each group names the tab whose controls it sets. A group must be one of these
                 ' four, since otherwise ctr stays Nothing.
@@ -590,14 +589,14 @@ Partial Friend Class MainFrm
 
                 wpdInsertTimer = New Timers.Timer(1000)
                 ' With Me as synchronizing object, Elapsed is raised on the UI thread, so
-                ' tWpdInsert can set controls directly.
+                ' wpdInsertTimer_Elapsed can set controls directly.
                 wpdInsertTimer.SynchronizingObject = Me
                 wpdInsertTimer.Start()
             End If
         End If
     End Sub
 
-    Private Sub tWpdInsert(ByVal sender As System.Object, ByVal e As ElapsedEventArgs) Handles wpdInsertTimer.Elapsed
+    Private Sub wpdInsertTimer_Elapsed(ByVal sender As System.Object, ByVal e As ElapsedEventArgs) Handles wpdInsertTimer.Elapsed
         With ptrace
             ' Skips updates until a rate is measured or once the copy is done, which also keeps
             ' the time estimate from dividing by zero.
@@ -626,13 +625,13 @@ Partial Friend Class MainFrm
     End Sub
 
     Private Sub btnAdd2Grid_Clicked(ByVal sender As Object, ByVal e As EventArgs)
-        Dim msgForm = CType(DirectCast(sender, System.Windows.Forms.Button).Parent, Form)
-        If Not msgForm.Tag Is Nothing Then
+        Dim urlListForm = CType(DirectCast(sender, System.Windows.Forms.Button).Parent, Form)
+        If Not urlListForm.Tag Is Nothing Then
             ' Mono disables this window while the list is shown modally, and ItemsAdder reads
             ' disabled settings as "-", so the window is enabled for the adding.
             Dim wasEnabled As Boolean = Enabled
             Enabled = True
-            DG_AddUrlItem(CType(msgForm.Tag, List(Of String())))
+            DG_AddUrlItem(CType(urlListForm.Tag, List(Of String())))
             Enabled = wasEnabled
         End If
     End Sub
