@@ -120,7 +120,7 @@ Partial Friend Class MainFrm
     End Sub
 #End Region
 
-    Private Sub tsmiEditCoomskip_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmiEditComskip.Click
+    Private Sub tsmiEditComskip_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmiEditComskip.Click
 
         ProcessStarter(EngFolder & "Comskip.ini")
 
