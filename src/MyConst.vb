@@ -57,10 +57,10 @@ Module MyConst
   Friend hiddenColsStr As String = String.Empty
   Public Property ActivePrjTsmi As ToolStripMenuItem
     Get
-      Return getTsmi
+      Return _ActivePrjTsmi
     End Get
     Set(ByVal value As ToolStripMenuItem)
-      getTsmi = value
+      _ActivePrjTsmi = value
     End Set
   End Property
 
@@ -69,41 +69,41 @@ Module MyConst
   ''' </summary>
   Public Property ActiveProjectName As String
     Get
-      Return getActiveProjectName
+      Return _ActiveProjectName
     End Get
     Set(ByVal value As String)
-      getActiveProjectName = value
+      _ActiveProjectName = value
     End Set
   End Property
   Public Property ActiveClipName As String
     Get
-      Return getActiveClipName
+      Return _ActiveClipName
     End Get
     Set(ByVal value As String)
-      getActiveClipName = value
+      _ActiveClipName = value
     End Set
   End Property
   Public Property ActiveJobType As Mods.frameJobType
     Get
-      Return getAciveJobType
+      Return _ActiveJobType
     End Get
     Set(ByVal value As Mods.frameJobType)
-      getAciveJobType = value
+      _ActiveJobType = value
     End Set
   End Property
   Public Property ActiveClipNum() As Integer
     Get
-      Return getActiveClipNum
+      Return _ActiveClipNum
     End Get
     Set(ByVal value As Integer)
-      getActiveClipNum = value
+      _ActiveClipNum = value
     End Set
   End Property
-  Private getActiveProjectName As String
-  Private getActiveClipNum As Integer
-  Private getActiveClipName As String
-  Private getAciveJobType As Mods.frameJobType
-  Private getTsmi As ToolStripMenuItem
+  Private _ActiveProjectName As String
+  Private _ActiveClipNum As Integer
+  Private _ActiveClipName As String
+  Private _ActiveJobType As Mods.frameJobType
+  Private _ActivePrjTsmi As ToolStripMenuItem
 
 #Region "enum for dataGridView"
 
