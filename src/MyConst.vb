@@ -105,7 +105,7 @@ Module MyConst
   Private _ActiveJobType As Mods.frameJobType
   Private _ActivePrjTsmi As ToolStripMenuItem
 
-#Region "enum for dataGridView"
+#Region "dataGridView columns"
 
   ' columns of data grid
   Friend Const dgClipNum As String = "Clip"
