@@ -11,14 +11,14 @@ Public Module Info
     ''' <summary>
     ''' Example: "App" with 2012.0.5.3 gives "App2012r053".
     ''' </summary>
-    Function VersionFilnameStr(ByVal name As String, ByVal version As Version) As String
+    Function VersionFilenameStr(ByVal name As String, ByVal version As Version) As String
         Return name & GetVersionStr(version).Replace(".", "").ToLower
     End Function
     ''' <summary>
-    ''' Reverses VersionFilnameStr: "2012r053" becomes year 2012, two build digits 05, and revision
+    ''' Reverses VersionFilenameStr: "2012r053" becomes year 2012, two build digits 05, and revision
     ''' 3, giving 2012.0.5.3. With no match, CInt of the empty text throws.
     ''' </summary>
-    Private Function VersionFilnameStrToVersion(ByVal filename As String) As Version
+    Private Function VersionFilenameStrToVersion(ByVal filename As String) As Version
         Dim rOpt As RegexOptions = RegexOptions.IgnoreCase
         Dim matchName As String = Regex.Match(filename, "\d{4}r\d{2}\d\d*", rOpt).Value
         Dim matchMajor As String = Regex.Match(matchName, "\d{4}(?=r)", rOpt).Value
