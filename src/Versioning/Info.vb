@@ -22,12 +22,12 @@ Public Module Info
         Dim rOpt As RegexOptions = RegexOptions.IgnoreCase
         Dim matchName As String = Regex.Match(filename, "\d{4}r\d{2}\d\d*", rOpt).Value
         Dim matchMajor As String = Regex.Match(matchName, "\d{4}(?=r)", rOpt).Value
-        Dim matchMinor As String = Regex.Match(matchName, "(?<=\d{4}r)\d{2}", rOpt).Value
-        Dim matchBuild As String = Regex.Match(matchName, "(?<=\d{4}r\d{2})\d*", rOpt).Value
-        Dim minor As Integer = CInt(matchMajor)
-        Dim build As Integer = CInt(matchMinor)
-        Dim Revision As Integer = CInt(matchBuild)
-        Return New Version(minor, 0, build, Revision)
+        Dim matchBuild As String = Regex.Match(matchName, "(?<=\d{4}r)\d{2}", rOpt).Value
+        Dim matchRevision As String = Regex.Match(matchName, "(?<=\d{4}r\d{2})\d*", rOpt).Value
+        Dim major As Integer = CInt(matchMajor)
+        Dim build As Integer = CInt(matchBuild)
+        Dim Revision As Integer = CInt(matchRevision)
+        Return New Version(major, 0, build, Revision)
     End Function
 
     ''' <summary>
