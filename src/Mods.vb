@@ -462,7 +462,7 @@ Public Module Mods
         Return rtnPt
     End Function
 
-    Friend Function GetMyRectange(ByVal vLocation As Point, ByVal rSize As Size) As Rectangle
+    Friend Function GetMyRectangle(ByVal vLocation As Point, ByVal rSize As Size) As Rectangle
         Dim newPt As Point = vLocation
         ' Width shrinks by 3; height and location are unchanged.
         Dim newSz As New Size(rSize.Width - 3, rSize.Height)

@@ -217,7 +217,7 @@ Public Class TextRectangle
     ' A proposed size of 0,0 gives no width limit, so text wraps only at its own line breaks.
     sz = TextRenderer.MeasureText(s, f, p, vFlags)
 
-    vRectangle = Mods.GetMyRectange(vLocation, sz)
+    vRectangle = Mods.GetMyRectangle(vLocation, sz)
   End Sub
 End Class
 #End Region
