@@ -264,25 +264,25 @@ Public Module Mods
     Friend Function GetScaledFontDlg(ByVal DefaultFont As System.Drawing.Font) As System.Drawing.Font
         'used when user selects a font, then needs to be converted to scaled ensure
         'arial 8 font instead of full size arial 16 font is selected
-        Dim currenScale As Byte = ImageScaleHolder.ImageScale
+        Dim currentScale As Byte = ImageScaleHolder.ImageScale
         Dim fDialog As New FontDialog
         fDialog.Font = DefaultFont
         fDialog.ShowDialog()
         ' The dialog result is not checked; on Cancel, fDialog.Font is still DefaultFont, so that
         ' font comes back divided by the scale. Size is rounded before dividing: with scale 2,
         ' 16.5 rounds to 16 and gives 8. ImageScale must not be 0.
-        Dim myFont As New System.Drawing.Font(fDialog.Font.Name, CSng(Math.Round(fDialog.Font.Size, 0) / currenScale), fDialog.Font.Style, Drawing.GraphicsUnit.Point)
+        Dim myFont As New System.Drawing.Font(fDialog.Font.Name, CSng(Math.Round(fDialog.Font.Size, 0) / currentScale), fDialog.Font.Style, Drawing.GraphicsUnit.Point)
         Return myFont
     End Function
 
     Friend Function GetFullSizeFont(ByVal ScaledFont As Drawing.Font) As Drawing.Font
         'Used when converting a font text size to full size font is needed such as when displaying 
         'state of encoding process in Status Screen.  Makes scaled font into full size font
-        Dim currenScale As Byte = ImageScaleHolder.ImageScale
+        Dim currentScale As Byte = ImageScaleHolder.ImageScale
         ' Inverse of GetScaledDnFont: with scale 2 an 8 point font becomes 16. Rounding comes
         ' before scaling, so 8.4 becomes 16, not 16.8.
         Dim myFont As New System.Drawing.Font(ScaledFont.Name, _
-                                              CSng(Math.Round(ScaledFont.Size, 0)) * currenScale, _
+                                              CSng(Math.Round(ScaledFont.Size, 0)) * currentScale, _
                                               ScaledFont.Style, Drawing.GraphicsUnit.Point)
         Return myFont
     End Function
@@ -290,9 +290,9 @@ Public Module Mods
     Friend Function GetScaledDnFont(ByVal FullSizeFont As Drawing.Font) As Drawing.Font
         'Used to convert a full size font to a scaled (Dn) font.
         'Returns 'scaled" font.  ie Arial 16 font input will be converted to Arial 8 font.
-        Dim currenScale As Byte = ImageScaleHolder.ImageScale
+        Dim currentScale As Byte = ImageScaleHolder.ImageScale
         Dim myDownScaledFont As Font = New System.Drawing.Font(FullSizeFont.Name, _
-                                                               CSng(Math.Round(FullSizeFont.Size, 0)) / currenScale, _
+                                                               CSng(Math.Round(FullSizeFont.Size, 0)) / currentScale, _
                                                                FullSizeFont.Style, Drawing.GraphicsUnit.Point)
         Return myDownScaledFont
     End Function
