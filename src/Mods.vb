@@ -1270,11 +1270,11 @@ Public Module Mods
     ''' <returns>the PresetName passed to it</returns>
     Public Function PresetDeleter(ByVal PresetName As String) As String
         Dim xDoc As New XmlDocument
-        Dim FileToDelelteFrom As String
+        Dim FileToDeleteFrom As String
         Dim delNode As XmlNode
 
-        FileToDelelteFrom = MyConst.GetPresetFileName(MyConst.PresetTypes.xmlUserPresets)
-        Dim fInfo As New FileInfo(FileToDelelteFrom)
+        FileToDeleteFrom = MyConst.GetPresetFileName(MyConst.PresetTypes.xmlUserPresets)
+        Dim fInfo As New FileInfo(FileToDeleteFrom)
         Dim rtnStr As StreamReader = fInfo.OpenText
         xDoc.LoadXml(rtnStr.ReadToEnd)
         rtnStr.Close()
@@ -1285,7 +1285,7 @@ Public Module Mods
         ' child Nothing, and RemoveChild then throws.
         Dim child As XmlElement = xDoc.SelectNodes("//Preset").Cast(Of XmlElement)().FirstOrDefault(Function(n) n.GetAttribute("name") = PresetName)
         delNode = parent.RemoveChild(child)
-        SavePreset(xDoc, FileToDelelteFrom)
+        SavePreset(xDoc, FileToDeleteFrom)
         Return delNode.Attributes("name").Value
     End Function
 
@@ -1297,7 +1297,7 @@ Public Module Mods
     ''' <remarks>The presets file containing the PresetName will be updated to save on disk</remarks>
     Public Sub ReplacePreset(ByVal PresetName As String, _
                              ByVal newPresetNode As XmlNode)
-        Dim FileToDelelteFrom As String
+        Dim FileToUpdate As String
         Dim xDoc As New XmlDocument
         Dim delNode As XmlNode
 
@@ -1307,8 +1307,8 @@ Public Module Mods
         newPresetNode = xDoc.ImportNode(newPresetNode, True)
         ' The preset must exist in one of the files. For an unknown name this returns "", and
         ' FileInfo("") throws.
-        FileToDelelteFrom = GetPresetFileNameByPreset(PresetName)
-        Dim fInfo As New FileInfo(FileToDelelteFrom)
+        FileToUpdate = GetPresetFileNameByPreset(PresetName)
+        Dim fInfo As New FileInfo(FileToUpdate)
         Dim rtnStr As StreamReader = fInfo.OpenText
         xDoc.LoadXml(rtnStr.ReadToEnd)
         rtnStr.Close()
@@ -1317,7 +1317,7 @@ Public Module Mods
         Dim parent As XmlNode = xDoc.SelectSingleNode("//Presets")
         Dim child As XmlNode = xDoc.SelectNodes("//Preset").Cast(Of XmlElement)().FirstOrDefault(Function(n) n.GetAttribute("name") = PresetName)
         parent.ReplaceChild(newPresetNode, child)
-        SavePreset(xDoc, FileToDelelteFrom)
+        SavePreset(xDoc, FileToUpdate)
     End Sub
 
     Private Sub SavePreset(ByVal Xdoc As XmlDocument, ByVal filename As String)
