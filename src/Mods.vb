@@ -1275,10 +1275,10 @@ Public Module Mods
 
         FileToDeleteFrom = MyConst.GetPresetFileName(MyConst.PresetTypes.xmlUserPresets)
         Dim fInfo As New FileInfo(FileToDeleteFrom)
-        Dim rtnStr As StreamReader = fInfo.OpenText
-        xDoc.LoadXml(rtnStr.ReadToEnd)
-        rtnStr.Close()
-        rtnStr.Dispose()
+        Dim reader As StreamReader = fInfo.OpenText
+        xDoc.LoadXml(reader.ReadToEnd)
+        reader.Close()
+        reader.Dispose()
 
         Dim parent As XmlNode = xDoc.SelectSingleNode("//Presets")
         ' The name is compared as it is, apostrophes included. A name that is not found leaves
@@ -1309,10 +1309,10 @@ Public Module Mods
         ' FileInfo("") throws.
         FileToUpdate = GetPresetFileNameByPreset(PresetName)
         Dim fInfo As New FileInfo(FileToUpdate)
-        Dim rtnStr As StreamReader = fInfo.OpenText
-        xDoc.LoadXml(rtnStr.ReadToEnd)
-        rtnStr.Close()
-        rtnStr.Dispose()
+        Dim reader As StreamReader = fInfo.OpenText
+        xDoc.LoadXml(reader.ReadToEnd)
+        reader.Close()
+        reader.Dispose()
 
         Dim parent As XmlNode = xDoc.SelectSingleNode("//Presets")
         Dim child As XmlNode = xDoc.SelectNodes("//Preset").Cast(Of XmlElement)().FirstOrDefault(Function(n) n.GetAttribute("name") = PresetName)
@@ -1357,7 +1357,7 @@ Public Module Mods
         Dim fromUserDefined As Boolean = False
         Dim isNew As Boolean = False
         Dim xDoc As New XmlDocument
-        Dim rtnStr As StreamReader
+        Dim reader As StreamReader
         FileToUpdate = GetPresetFileNameByPreset(PresetName)
         If FileToUpdate <> "" Then
             Select Case FileToUpdate
@@ -1372,10 +1372,10 @@ Public Module Mods
             FileToUpdate = MyConst.GetPresetFileName(MyConst.PresetTypes.xmlUserPresets)
         End If
         Dim fInfo As New FileInfo(FileToUpdate)
-        rtnStr = fInfo.OpenText
-        xDoc.LoadXml(rtnStr.ReadToEnd)
-        rtnStr.Close()
-        rtnStr.Dispose()
+        reader = fInfo.OpenText
+        xDoc.LoadXml(reader.ReadToEnd)
+        reader.Close()
+        reader.Dispose()
 
         Dim ParentNode As XmlElement
         ParentNode = xDoc.SelectSingleNode("//Presets")
