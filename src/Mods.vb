@@ -1384,16 +1384,16 @@ Public Module Mods
         Dim PresetNode As XmlElement = ParentNode.AppendChild(xDoc.CreateElement("Preset"))
         PresetNode.SetAttribute("name", PresetName)
         ' Child element order in the saved preset follows this array.
-        Dim CrtlTypes() As String = {"Video", "Audio", "WPD", "Settings"}
+        Dim CtrlTypes() As String = {"Video", "Audio", "WPD", "Settings"}
         ' Mono disables the open forms while a dialog is shown; each control's own state is stored.
         Dim ownerForm As Form = tpAudioCtrls.FindForm(), ownerOn As Boolean = ownerForm.Enabled
         ownerForm.Enabled = True
         Dim cN As XmlElement
-        For Each CrtlType As String In CrtlTypes
-            cN = PresetNode.AppendChild(xDoc.CreateElement(CrtlType))
+        For Each CtrlType As String In CtrlTypes
+            cN = PresetNode.AppendChild(xDoc.CreateElement(CtrlType))
             'does controls
             Dim CtlLst As New ArrayList
-            Select Case CrtlType
+            Select Case CtrlType
                 Case "Audio"
                     ' Controls lists direct children only, so controls inside a GroupBox or Panel
                     ' on the tab page are not saved.
