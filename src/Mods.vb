@@ -1069,8 +1069,8 @@ Public Module Mods
         ThisDataGridView("Comments", newRowIndex).Tag = "CancelEvent"
         ' The JobType cell must hold the frameJobType number as text, e.g. "4" for E_MPEG2. A
         ' member name such as "E_MPEG2", or a value above 255, makes this conversion throw.
-        Dim colIndex As Byte = CType(ThisDataGridView("JobType", newRowIndex).Value.ToString, Byte)
-        Select Case CType(colIndex, frameJobType) 'Add by Selecting Combobox
+        Dim jobTypeNum As Byte = CType(ThisDataGridView("JobType", newRowIndex).Value.ToString, Byte)
+        Select Case CType(jobTypeNum, frameJobType) 'Add by Selecting Combobox
             Case frameJobType.A_NTSC_Wide, frameJobType.B_NTSC_Full, _
                  frameJobType.C_PAL_Wide, frameJobType.D_PAL_Full
                 For Each item As String In {"Resolution", "AR", "FPS", "DUR"}
