@@ -860,7 +860,7 @@ Public Module Mods
     Friend Function SavedHiddenColsLst(Optional ByVal GetFromMemory As Boolean = False) As List(Of String)
         Dim rtnLst As New List(Of String)
         Dim hColsStr As String
-        Dim tmp As String
+        Dim colName As String
         If GetFromMemory Then
             hColsStr = MyConst.hiddenColsStr
         Else
@@ -869,14 +869,14 @@ Public Module Mods
         For i = 1 To 255
             ' The ":=" after the number keeps "HiddenCol1" from matching inside "HiddenCol10".
             ' Example: "HiddenCol1:=AR±HiddenCol2:=FPS±" gives {AR, FPS}.
-            tmp = getInfo(hColsStr, "HiddenCol" & i & ":=", "±")
+            colName = getInfo(hColsStr, "HiddenCol" & i & ":=", "±")
             ' Reading stops at the first number that is missing or names an unknown column (a miss
             ' returns "N\A"), so entries must run from 1 with no gaps.
-            If Array.IndexOf(MyConst.dgColumns, tmp) >= 0 Then
+            If Array.IndexOf(MyConst.dgColumns, colName) >= 0 Then
             Else
                 Exit For
             End If
-            rtnLst.Add(tmp)
+            rtnLst.Add(colName)
         Next
         Return rtnLst
 
