@@ -612,21 +612,21 @@ Public Module Mods
     ''' Messaged are logged in the default directory of the executing applicaiton.
     ''' </remarks>
     Friend Sub ErrorLogger(ByVal ex As Exception, Optional ByVal ExtraInfo As String = "")
-        Dim instr As String = ""
+        Dim retryPrefix As String = ""
         ' A failed append is tried once more, with "Retry-" in front of the line, and then given
         ' up. ex must have been thrown so that TargetSite is set; without it, building the line
         ' fails on both attempts.
         Do
             Try
-                My.Computer.FileSystem.WriteAllText(Path.Combine(My.Application.Info.DirectoryPath, "ErrorLog.log"), instr & Now.ToShortDateString & " " & _
+                My.Computer.FileSystem.WriteAllText(Path.Combine(My.Application.Info.DirectoryPath, "ErrorLog.log"), retryPrefix & Now.ToShortDateString & " " & _
                                                     Now.ToLongTimeString & " - " & "@" & _
                                                     ex.TargetSite.Name & " - " & ex.GetType.FullName & " - " & _
                                                     ex.Message & " - " & ExtraInfo & _
                                                     Environment.NewLine, True)
                 Exit Do
             Catch exx As Exception
-                If instr <> "" Then Exit Do
-                instr = "Retry-"
+                If retryPrefix <> "" Then Exit Do
+                retryPrefix = "Retry-"
             End Try
         Loop
     End Sub
