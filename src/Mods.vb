@@ -895,10 +895,10 @@ Public Module Mods
         'load a list of columns that are NOT necessary for diag form from above string array
         Dim VisibleCols As New List(Of String)(exceptions4Diagnostic)
         ' MyConst.claLst must hold at least six entries, because indices 2 to 5 are read.
-        Dim CAllRows As String = MyConst.claLst(2)
-        Dim CPartRows As String = MyConst.claLst(3)
-        Dim COpt As String = MyConst.claLst(4)
-        Dim CJobType As String = MyConst.claLst(5)
+        Dim CAllRows As String = MyConst.claLst(CLAs.claShowAllCols)
+        Dim CPartRows As String = MyConst.claLst(CLAs.claShowCPR)
+        Dim COpt As String = MyConst.claLst(CLAs.claShowExOptions)
+        Dim CJobType As String = MyConst.claLst(CLAs.claShowJobType)
 
         ' The all-rows argument takes precedence over the others and returns at once.
         If claLst.Contains(CAllRows) Then
