@@ -187,7 +187,7 @@ Public Module Mods
     End Function
 
     Friend Function addLine(ByVal lCount As Byte) As String
-        If lCount = CInt(0) Then Return ""
+        If lCount = 0 Then Return ""
         Dim rtnStr As String = ""
         ' The loop runs lCount + 1 times, so addLine(2) returns three newlines; only 0 returns "".
         For i As Integer = 0 To lCount
@@ -1025,7 +1025,7 @@ Public Module Mods
 
         'If Only one project defined, you can not remove a project.
         '   so disablle the closeprojectbutton
-        Select Case CType(CType(thisItem, ToolStripMenuItem).OwnerItem, ToolStripMenuItem).DropDownItems.Count
+        Select Case CType(thisItem.OwnerItem, ToolStripMenuItem).DropDownItems.Count
             Case Is <= 1
                 openRemovePrjBtn.Enabled = False
             Case Is >= 2
