@@ -271,8 +271,7 @@ Public Module Mods
         ' The dialog result is not checked; on Cancel, fDialog.Font is still DefaultFont, so that
         ' font comes back divided by the scale. Size is rounded before dividing: with scale 2,
         ' 16.5 rounds to 16 and gives 8. ImageScale must not be 0.
-        Dim myFont As New System.Drawing.Font(fDialog.Font.Name, CSng(Math.Round(fDialog.Font.Size, 0) / currentScale), fDialog.Font.Style, Drawing.GraphicsUnit.Point)
-        Return myFont
+        Return New System.Drawing.Font(fDialog.Font.Name, CSng(Math.Round(fDialog.Font.Size, 0) / currentScale), fDialog.Font.Style, Drawing.GraphicsUnit.Point)
     End Function
 
     Friend Function GetFullSizeFont(ByVal ScaledFont As Drawing.Font) As Drawing.Font
@@ -281,20 +280,18 @@ Public Module Mods
         Dim currentScale As Byte = ImageScaleHolder.ImageScale
         ' Inverse of GetScaledDnFont: with scale 2 an 8 point font becomes 16. Rounding comes
         ' before scaling, so 8.4 becomes 16, not 16.8.
-        Dim myFont As New System.Drawing.Font(ScaledFont.Name, _
-                                              CSng(Math.Round(ScaledFont.Size, 0)) * currentScale, _
-                                              ScaledFont.Style, Drawing.GraphicsUnit.Point)
-        Return myFont
+        Return New System.Drawing.Font(ScaledFont.Name, _
+                                       CSng(Math.Round(ScaledFont.Size, 0)) * currentScale, _
+                                       ScaledFont.Style, Drawing.GraphicsUnit.Point)
     End Function
 
     Friend Function GetScaledDnFont(ByVal FullSizeFont As Drawing.Font) As Drawing.Font
         'Used to convert a full size font to a scaled (Dn) font.
         'Returns 'scaled" font.  ie Arial 16 font input will be converted to Arial 8 font.
         Dim currentScale As Byte = ImageScaleHolder.ImageScale
-        Dim myDownScaledFont As Font = New System.Drawing.Font(FullSizeFont.Name, _
-                                                               CSng(Math.Round(FullSizeFont.Size, 0)) / currentScale, _
-                                                               FullSizeFont.Style, Drawing.GraphicsUnit.Point)
-        Return myDownScaledFont
+        Return New System.Drawing.Font(FullSizeFont.Name, _
+                                       CSng(Math.Round(FullSizeFont.Size, 0)) / currentScale, _
+                                       FullSizeFont.Style, Drawing.GraphicsUnit.Point)
     End Function
 
     Friend Function addQuotes(ByVal strIn As String) As String
@@ -334,8 +331,7 @@ Public Module Mods
             PositionStart += startStr.Length
             Dim PositionEnd As Integer = searchStr.IndexOf(endStr, PositionStart)
             If PositionEnd < 0 Then Return "N\A"
-            Dim rtnStr As String = searchStr.Substring(PositionStart, PositionEnd - PositionStart).Trim
-            Return rtnStr
+            Return searchStr.Substring(PositionStart, PositionEnd - PositionStart).Trim
         Catch ex As ArgumentOutOfRangeException
             Return "N\A"
         Catch ex As NullReferenceException
@@ -355,8 +351,7 @@ Public Module Mods
             PositionStart += startStr.Length
             Dim PositionEnd As Integer = searchStr.IndexOf(endStr, PositionStart)
             If PositionEnd < 0 Then Return ""
-            Dim rtnStr As String = searchStr.Substring(PositionStart, PositionEnd - PositionStart).Trim
-            Return rtnStr
+            Return searchStr.Substring(PositionStart, PositionEnd - PositionStart).Trim
         Catch ex As ArgumentOutOfRangeException
             Return ""
         Catch ex As NullReferenceException
@@ -395,8 +390,7 @@ Public Module Mods
         If Not uri.Contains("/") Then Return String.Empty
         Dim startPos As Integer = uri.LastIndexOf("/") + 1
         Dim endPos As Integer = uri.Length - startPos
-        Dim rtnItem As String = uri.Substring(startPos, endPos)
-        Return rtnItem
+        Return uri.Substring(startPos, endPos)
     End Function
 
 
@@ -406,14 +400,12 @@ Public Module Mods
     ''' </summary>
     Friend Function GetTop(ByVal Rect_N_Cont As Rectangle()) As Integer
         'Description: Gets Top of Form[1] | Control[1] Rectangle
-        Dim ctrlRect As Rectangle = Rect_N_Cont(1)
-        Return ctrlRect.Top + 1
+        Return Rect_N_Cont(1).Top + 1
     End Function
 
     Friend Function GetLeft(ByVal Rect_N_Cont As Rectangle()) As Integer
         'Description: Gets Left of Form[1] Rectangle
-        Dim ctrlRect As Rectangle = Rect_N_Cont(1)
-        Return ctrlRect.Left + 1
+        Return Rect_N_Cont(1).Left + 1
     End Function
 
     Friend Function GetCenter(ByVal Rect_N_Cont As Rectangle()) As Integer
@@ -458,16 +450,13 @@ Public Module Mods
 
 
     Friend Function UpScalePoint(ByVal pt As Point) As Point
-        Dim rtnPt As New Point(pt.X * ImageScaleHolder.ImageScale, pt.Y * ImageScaleHolder.ImageScale)
-        Return rtnPt
+        Return New Point(pt.X * ImageScaleHolder.ImageScale, pt.Y * ImageScaleHolder.ImageScale)
     End Function
 
     Friend Function GetMyRectangle(ByVal vLocation As Point, ByVal rSize As Size) As Rectangle
-        Dim newPt As Point = vLocation
         ' Width shrinks by 3; height and location are unchanged.
         Dim newSz As New Size(rSize.Width - 3, rSize.Height)
-        Dim rtnItem As New Rectangle(newPt, newSz)
-        Return rtnItem
+        Return New Rectangle(vLocation, newSz)
     End Function
 
     ''' <summary>
@@ -595,8 +584,7 @@ Public Module Mods
             ' comes back after a handled failure and also when Process.Start starts no new
             ' process. Mono opens nothing through the shell itself: there the desktop's xdg-open does.
             If Environment.OSVersion.Platform = PlatformID.Unix Then Return Process.Start("xdg-open", addQuotes(filename))
-            Dim p As Process = System.Diagnostics.Process.Start(filename)
-            Return p
+            Return System.Diagnostics.Process.Start(filename)
         Catch ex As System.ComponentModel.Win32Exception
             MsgBox(ex.Message)
             ErrorLogger(ex)
@@ -738,8 +726,7 @@ Public Module Mods
         ' "12".
         Dim start As Integer = rowData.IndexOf(colName) + colName.Length
         Dim stopat As Integer = rowData.IndexOf(">", start)
-        Dim rtnstr As String = rowData.Substring(start, stopat - start)
-        Return rtnstr
+        Return rowData.Substring(start, stopat - start)
     End Function
 
     Friend Function GetAppTempDir(ByVal DirectoryType As tempDirType) As String
