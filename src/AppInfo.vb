@@ -5,8 +5,7 @@ Public Module AppInfo
     Get
       Dim attributes As Object() = Assembly.GetExecutingAssembly() _
          .GetCustomAttributes(GetType(GuidAttribute), False)
-      Dim a As String = CType(attributes(0), GuidAttribute).Value
-      Return a
+      Return CType(attributes(0), GuidAttribute).Value
     End Get
   End Property
   Public ReadOnly Property Name() As String

@@ -61,8 +61,7 @@ Public Module wpdDevices
         If Not e.Data = "" Then
             ' For example "a:b" becomes "a: b". Every colon adds one character, which shifts the
             ' fixed cut made in EditList.
-            Dim temp As String = e.Data.Replace(":", ": ")
-            wpdDataList.Add(temp)
+            wpdDataList.Add(e.Data.Replace(":", ": "))
         End If
     End Sub
 
@@ -99,9 +98,8 @@ Public Module wpdDevices
 
     Private ReadOnly Property DeviceFound(ByVal cmbDeviceList As ComboBox) As Boolean
         Get
-            Dim cts As Integer = cmbDeviceList.Items.Count
             ' Item 0 is the "<Select Device>" placeholder, so a device makes at least two.
-            If cts >= 2 Then Return True
+            If cmbDeviceList.Items.Count >= 2 Then Return True
             Return False
         End Get
     End Property
@@ -156,7 +154,6 @@ Public Module wpdDevices
     End Sub
 
     Public Sub ShowDeviceInfo(ByVal DeviceID As Integer)
-        Dim info As String = devInfo(DeviceID)
-        MessageBox.Show(info, "WPD Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        MessageBox.Show(devInfo(DeviceID), "WPD Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
     End Sub
 End Module
