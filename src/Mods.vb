@@ -920,8 +920,7 @@ Public Module Mods
     End Function
 
     Friend Sub UpdateTitle(ByVal CommandLineArguement As String)
-        Dim frmMain As Form = My.Forms.MainFrm
-        frmMain.Text = My.Application.Info.ProductName & Space(1) & "-" & Space(1) & CommandLineArguement
+        My.Forms.MainFrm.Text = My.Application.Info.ProductName & Space(1) & "-" & Space(1) & CommandLineArguement
     End Sub
 
     Friend Sub HideDiagnosticCols(ByVal dgCols As DataGridViewColumnCollection)
@@ -989,8 +988,7 @@ Public Module Mods
 
     Friend Sub SetDgvSize(ByVal DGV As DataGridView)
         Dim grpSize As Size = My.Forms.MainFrm.grpOutput.Size
-        Dim cSize As New Size(grpSize.Width - 39, grpSize.Height - 68)
-        DGV.Size = cSize
+        DGV.Size = New Size(grpSize.Width - 39, grpSize.Height - 68)
     End Sub
 
     Friend Sub projectItemClicked(ByVal sender As Object, ByVal e As EventArgs)
@@ -1177,11 +1175,9 @@ Public Module Mods
     Friend Function IsLocalFile(ByVal linkOrFileName As String) As Boolean
         'tests to see if file is local.  Fails if linkOrFileName is improperly formed. ie "file\image.jpg"
         'should be "file:\\image.jpg"
-        Dim rtnBool As Boolean
         Try
             ' File.Exists returns False for directories and malformed paths rather than throwing.
-            rtnBool = File.Exists(linkOrFileName)
-            Return rtnBool
+            Return File.Exists(linkOrFileName)
         Catch ex As Exception
             Return False
         End Try

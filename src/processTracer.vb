@@ -37,8 +37,7 @@ Class processTracer
         "WHERE TargetInstance ISA  'Win32_Process' " & _
         "And  TargetInstance.ProcessID= " & CStr(PID) & ""
 
-        Dim query As New WqlEventQuery(sQuery)
-        Return New ManagementEventWatcher(query)
+        Return New ManagementEventWatcher(New WqlEventQuery(sQuery))
     End Function
 
     Private Sub Win32ProcArrived(ByVal sender As Object, ByVal e As EventArrivedEventArgs)
