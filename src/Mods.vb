@@ -187,7 +187,7 @@ Public Module Mods
     End Function
 
     Friend Function addLine(ByVal lCount As Byte) As String
-        If lCount = CInt(0) Then Return ""
+        If lCount = 0 Then Return ""
         Dim rtnStr As String = ""
         ' The loop runs lCount + 1 times, so addLine(2) returns three newlines; only 0 returns "".
         For i As Integer = 0 To lCount
@@ -264,37 +264,34 @@ Public Module Mods
     Friend Function GetScaledFontDlg(ByVal DefaultFont As System.Drawing.Font) As System.Drawing.Font
         'used when user selects a font, then needs to be converted to scaled ensure
         'arial 8 font instead of full size arial 16 font is selected
-        Dim currenScale As Byte = ImageScaleHolder.ImageScale
+        Dim currentScale As Byte = ImageScaleHolder.ImageScale
         Dim fDialog As New FontDialog
         fDialog.Font = DefaultFont
         fDialog.ShowDialog()
         ' The dialog result is not checked; on Cancel, fDialog.Font is still DefaultFont, so that
         ' font comes back divided by the scale. Size is rounded before dividing: with scale 2,
         ' 16.5 rounds to 16 and gives 8. ImageScale must not be 0.
-        Dim myFont As New System.Drawing.Font(fDialog.Font.Name, CSng(Math.Round(fDialog.Font.Size, 0) / currenScale), fDialog.Font.Style, Drawing.GraphicsUnit.Point)
-        Return myFont
+        Return New System.Drawing.Font(fDialog.Font.Name, CSng(Math.Round(fDialog.Font.Size, 0) / currentScale), fDialog.Font.Style, Drawing.GraphicsUnit.Point)
     End Function
 
     Friend Function GetFullSizeFont(ByVal ScaledFont As Drawing.Font) As Drawing.Font
         'Used when converting a font text size to full size font is needed such as when displaying 
         'state of encoding process in Status Screen.  Makes scaled font into full size font
-        Dim currenScale As Byte = ImageScaleHolder.ImageScale
+        Dim currentScale As Byte = ImageScaleHolder.ImageScale
         ' Inverse of GetScaledDnFont: with scale 2 an 8 point font becomes 16. Rounding comes
         ' before scaling, so 8.4 becomes 16, not 16.8.
-        Dim myFont As New System.Drawing.Font(ScaledFont.Name, _
-                                              CSng(Math.Round(ScaledFont.Size, 0)) * currenScale, _
-                                              ScaledFont.Style, Drawing.GraphicsUnit.Point)
-        Return myFont
+        Return New System.Drawing.Font(ScaledFont.Name, _
+                                       CSng(Math.Round(ScaledFont.Size, 0)) * currentScale, _
+                                       ScaledFont.Style, Drawing.GraphicsUnit.Point)
     End Function
 
     Friend Function GetScaledDnFont(ByVal FullSizeFont As Drawing.Font) As Drawing.Font
         'Used to convert a full size font to a scaled (Dn) font.
         'Returns 'scaled" font.  ie Arial 16 font input will be converted to Arial 8 font.
-        Dim currenScale As Byte = ImageScaleHolder.ImageScale
-        Dim myDownScaledFont As Font = New System.Drawing.Font(FullSizeFont.Name, _
-                                                               CSng(Math.Round(FullSizeFont.Size, 0)) / currenScale, _
-                                                               FullSizeFont.Style, Drawing.GraphicsUnit.Point)
-        Return myDownScaledFont
+        Dim currentScale As Byte = ImageScaleHolder.ImageScale
+        Return New System.Drawing.Font(FullSizeFont.Name, _
+                                       CSng(Math.Round(FullSizeFont.Size, 0)) / currentScale, _
+                                       FullSizeFont.Style, Drawing.GraphicsUnit.Point)
     End Function
 
     Friend Function addQuotes(ByVal strIn As String) As String
@@ -334,8 +331,7 @@ Public Module Mods
             PositionStart += startStr.Length
             Dim PositionEnd As Integer = searchStr.IndexOf(endStr, PositionStart)
             If PositionEnd < 0 Then Return "N\A"
-            Dim rtnStr As String = searchStr.Substring(PositionStart, PositionEnd - PositionStart).Trim
-            Return rtnStr
+            Return searchStr.Substring(PositionStart, PositionEnd - PositionStart).Trim
         Catch ex As ArgumentOutOfRangeException
             Return "N\A"
         Catch ex As NullReferenceException
@@ -355,8 +351,7 @@ Public Module Mods
             PositionStart += startStr.Length
             Dim PositionEnd As Integer = searchStr.IndexOf(endStr, PositionStart)
             If PositionEnd < 0 Then Return ""
-            Dim rtnStr As String = searchStr.Substring(PositionStart, PositionEnd - PositionStart).Trim
-            Return rtnStr
+            Return searchStr.Substring(PositionStart, PositionEnd - PositionStart).Trim
         Catch ex As ArgumentOutOfRangeException
             Return ""
         Catch ex As NullReferenceException
@@ -395,8 +390,7 @@ Public Module Mods
         If Not uri.Contains("/") Then Return String.Empty
         Dim startPos As Integer = uri.LastIndexOf("/") + 1
         Dim endPos As Integer = uri.Length - startPos
-        Dim rtnItem As String = uri.Substring(startPos, endPos)
-        Return rtnItem
+        Return uri.Substring(startPos, endPos)
     End Function
 
 
@@ -406,14 +400,12 @@ Public Module Mods
     ''' </summary>
     Friend Function GetTop(ByVal Rect_N_Cont As Rectangle()) As Integer
         'Description: Gets Top of Form[1] | Control[1] Rectangle
-        Dim ctrlRect As Rectangle = Rect_N_Cont(1)
-        Return ctrlRect.Top + 1
+        Return Rect_N_Cont(1).Top + 1
     End Function
 
     Friend Function GetLeft(ByVal Rect_N_Cont As Rectangle()) As Integer
         'Description: Gets Left of Form[1] Rectangle
-        Dim ctrlRect As Rectangle = Rect_N_Cont(1)
-        Return ctrlRect.Left + 1
+        Return Rect_N_Cont(1).Left + 1
     End Function
 
     Friend Function GetCenter(ByVal Rect_N_Cont As Rectangle()) As Integer
@@ -458,16 +450,13 @@ Public Module Mods
 
 
     Friend Function UpScalePoint(ByVal pt As Point) As Point
-        Dim rtnPt As New Point(pt.X * ImageScaleHolder.ImageScale, pt.Y * ImageScaleHolder.ImageScale)
-        Return rtnPt
+        Return New Point(pt.X * ImageScaleHolder.ImageScale, pt.Y * ImageScaleHolder.ImageScale)
     End Function
 
-    Friend Function GetMyRectange(ByVal vLocation As Point, ByVal rSize As Size) As Rectangle
-        Dim newPt As Point = vLocation
+    Friend Function GetMyRectangle(ByVal vLocation As Point, ByVal rSize As Size) As Rectangle
         ' Width shrinks by 3; height and location are unchanged.
         Dim newSz As New Size(rSize.Width - 3, rSize.Height)
-        Dim rtnItem As New Rectangle(newPt, newSz)
-        Return rtnItem
+        Return New Rectangle(vLocation, newSz)
     End Function
 
     ''' <summary>
@@ -595,8 +584,7 @@ Public Module Mods
             ' comes back after a handled failure and also when Process.Start starts no new
             ' process. Mono opens nothing through the shell itself: there the desktop's xdg-open does.
             If Environment.OSVersion.Platform = PlatformID.Unix Then Return Process.Start("xdg-open", addQuotes(filename))
-            Dim p As Process = System.Diagnostics.Process.Start(filename)
-            Return p
+            Return System.Diagnostics.Process.Start(filename)
         Catch ex As System.ComponentModel.Win32Exception
             MsgBox(ex.Message)
             ErrorLogger(ex)
@@ -612,21 +600,21 @@ Public Module Mods
     ''' Messaged are logged in the default directory of the executing applicaiton.
     ''' </remarks>
     Friend Sub ErrorLogger(ByVal ex As Exception, Optional ByVal ExtraInfo As String = "")
-        Dim instr As String = ""
+        Dim retryPrefix As String = ""
         ' A failed append is tried once more, with "Retry-" in front of the line, and then given
         ' up. ex must have been thrown so that TargetSite is set; without it, building the line
         ' fails on both attempts.
         Do
             Try
-                My.Computer.FileSystem.WriteAllText(Path.Combine(My.Application.Info.DirectoryPath, "ErrorLog.log"), instr & Now.ToShortDateString & " " & _
+                My.Computer.FileSystem.WriteAllText(Path.Combine(My.Application.Info.DirectoryPath, "ErrorLog.log"), retryPrefix & Now.ToShortDateString & " " & _
                                                     Now.ToLongTimeString & " - " & "@" & _
                                                     ex.TargetSite.Name & " - " & ex.GetType.FullName & " - " & _
                                                     ex.Message & " - " & ExtraInfo & _
                                                     Environment.NewLine, True)
                 Exit Do
             Catch exx As Exception
-                If instr <> "" Then Exit Do
-                instr = "Retry-"
+                If retryPrefix <> "" Then Exit Do
+                retryPrefix = "Retry-"
             End Try
         Loop
     End Sub
@@ -738,8 +726,7 @@ Public Module Mods
         ' "12".
         Dim start As Integer = rowData.IndexOf(colName) + colName.Length
         Dim stopat As Integer = rowData.IndexOf(">", start)
-        Dim rtnstr As String = rowData.Substring(start, stopat - start)
-        Return rtnstr
+        Return rowData.Substring(start, stopat - start)
     End Function
 
     Friend Function GetAppTempDir(ByVal DirectoryType As tempDirType) As String
@@ -860,7 +847,7 @@ Public Module Mods
     Friend Function SavedHiddenColsLst(Optional ByVal GetFromMemory As Boolean = False) As List(Of String)
         Dim rtnLst As New List(Of String)
         Dim hColsStr As String
-        Dim tmp As String
+        Dim colName As String
         If GetFromMemory Then
             hColsStr = MyConst.hiddenColsStr
         Else
@@ -869,14 +856,14 @@ Public Module Mods
         For i = 1 To 255
             ' The ":=" after the number keeps "HiddenCol1" from matching inside "HiddenCol10".
             ' Example: "HiddenCol1:=AR±HiddenCol2:=FPS±" gives {AR, FPS}.
-            tmp = getInfo(hColsStr, "HiddenCol" & i & ":=", "±")
+            colName = getInfo(hColsStr, "HiddenCol" & i & ":=", "±")
             ' Reading stops at the first number that is missing or names an unknown column (a miss
             ' returns "N\A"), so entries must run from 1 with no gaps.
-            If Array.IndexOf(MyConst.dgColumns, tmp) >= 0 Then
+            If Array.IndexOf(MyConst.dgColumns, colName) >= 0 Then
             Else
                 Exit For
             End If
-            rtnLst.Add(tmp)
+            rtnLst.Add(colName)
         Next
         Return rtnLst
 
@@ -895,10 +882,10 @@ Public Module Mods
         'load a list of columns that are NOT necessary for diag form from above string array
         Dim VisibleCols As New List(Of String)(exceptions4Diagnostic)
         ' MyConst.claLst must hold at least six entries, because indices 2 to 5 are read.
-        Dim CAllRows As String = MyConst.claLst(2)
-        Dim CPartRows As String = MyConst.claLst(3)
-        Dim COpt As String = MyConst.claLst(4)
-        Dim CJobType As String = MyConst.claLst(5)
+        Dim CAllRows As String = MyConst.claLst(CLAs.claShowAllCols)
+        Dim CPartRows As String = MyConst.claLst(CLAs.claShowCPR)
+        Dim COpt As String = MyConst.claLst(CLAs.claShowExOptions)
+        Dim CJobType As String = MyConst.claLst(CLAs.claShowJobType)
 
         ' The all-rows argument takes precedence over the others and returns at once.
         If claLst.Contains(CAllRows) Then
@@ -933,8 +920,7 @@ Public Module Mods
     End Function
 
     Friend Sub UpdateTitle(ByVal CommandLineArguement As String)
-        Dim frmMain As Form = My.Forms.MainFrm
-        frmMain.Text = My.Application.Info.ProductName & Space(1) & "-" & Space(1) & CommandLineArguement
+        My.Forms.MainFrm.Text = My.Application.Info.ProductName & Space(1) & "-" & Space(1) & CommandLineArguement
     End Sub
 
     Friend Sub HideDiagnosticCols(ByVal dgCols As DataGridViewColumnCollection)
@@ -1002,8 +988,7 @@ Public Module Mods
 
     Friend Sub SetDgvSize(ByVal DGV As DataGridView)
         Dim grpSize As Size = My.Forms.MainFrm.grpOutput.Size
-        Dim cSize As New Size(grpSize.Width - 39, grpSize.Height - 68)
-        DGV.Size = cSize
+        DGV.Size = New Size(grpSize.Width - 39, grpSize.Height - 68)
     End Sub
 
     Friend Sub projectItemClicked(ByVal sender As Object, ByVal e As EventArgs)
@@ -1025,7 +1010,7 @@ Public Module Mods
 
         'If Only one project defined, you can not remove a project.
         '   so disablle the closeprojectbutton
-        Select Case CType(CType(thisItem, ToolStripMenuItem).OwnerItem, ToolStripMenuItem).DropDownItems.Count
+        Select Case CType(thisItem.OwnerItem, ToolStripMenuItem).DropDownItems.Count
             Case Is <= 1
                 openRemovePrjBtn.Enabled = False
             Case Is >= 2
@@ -1069,8 +1054,8 @@ Public Module Mods
         ThisDataGridView("Comments", newRowIndex).Tag = "CancelEvent"
         ' The JobType cell must hold the frameJobType number as text, e.g. "4" for E_MPEG2. A
         ' member name such as "E_MPEG2", or a value above 255, makes this conversion throw.
-        Dim colIndex As Byte = CType(ThisDataGridView("JobType", newRowIndex).Value.ToString, Byte)
-        Select Case CType(colIndex, frameJobType) 'Add by Selecting Combobox
+        Dim jobTypeNum As Byte = CType(ThisDataGridView("JobType", newRowIndex).Value.ToString, Byte)
+        Select Case CType(jobTypeNum, frameJobType) 'Add by Selecting Combobox
             Case frameJobType.A_NTSC_Wide, frameJobType.B_NTSC_Full, _
                  frameJobType.C_PAL_Wide, frameJobType.D_PAL_Full
                 For Each item As String In {"Resolution", "AR", "FPS", "DUR"}
@@ -1190,11 +1175,9 @@ Public Module Mods
     Friend Function IsLocalFile(ByVal linkOrFileName As String) As Boolean
         'tests to see if file is local.  Fails if linkOrFileName is improperly formed. ie "file\image.jpg"
         'should be "file:\\image.jpg"
-        Dim rtnBool As Boolean
         Try
             ' File.Exists returns False for directories and malformed paths rather than throwing.
-            rtnBool = File.Exists(linkOrFileName)
-            Return rtnBool
+            Return File.Exists(linkOrFileName)
         Catch ex As Exception
             Return False
         End Try
@@ -1270,22 +1253,22 @@ Public Module Mods
     ''' <returns>the PresetName passed to it</returns>
     Public Function PresetDeleter(ByVal PresetName As String) As String
         Dim xDoc As New XmlDocument
-        Dim FileToDelelteFrom As String
+        Dim FileToDeleteFrom As String
         Dim delNode As XmlNode
 
-        FileToDelelteFrom = MyConst.GetPresetFileName(MyConst.PresetTypes.xmlUserPresets)
-        Dim fInfo As New FileInfo(FileToDelelteFrom)
-        Dim rtnStr As StreamReader = fInfo.OpenText
-        xDoc.LoadXml(rtnStr.ReadToEnd)
-        rtnStr.Close()
-        rtnStr.Dispose()
+        FileToDeleteFrom = MyConst.GetPresetFileName(MyConst.PresetTypes.xmlUserPresets)
+        Dim fInfo As New FileInfo(FileToDeleteFrom)
+        Dim reader As StreamReader = fInfo.OpenText
+        xDoc.LoadXml(reader.ReadToEnd)
+        reader.Close()
+        reader.Dispose()
 
         Dim parent As XmlNode = xDoc.SelectSingleNode("//Presets")
         ' The name is compared as it is, apostrophes included. A name that is not found leaves
         ' child Nothing, and RemoveChild then throws.
         Dim child As XmlElement = xDoc.SelectNodes("//Preset").Cast(Of XmlElement)().FirstOrDefault(Function(n) n.GetAttribute("name") = PresetName)
         delNode = parent.RemoveChild(child)
-        SavePreset(xDoc, FileToDelelteFrom)
+        SavePreset(xDoc, FileToDeleteFrom)
         Return delNode.Attributes("name").Value
     End Function
 
@@ -1297,7 +1280,7 @@ Public Module Mods
     ''' <remarks>The presets file containing the PresetName will be updated to save on disk</remarks>
     Public Sub ReplacePreset(ByVal PresetName As String, _
                              ByVal newPresetNode As XmlNode)
-        Dim FileToDelelteFrom As String
+        Dim FileToUpdate As String
         Dim xDoc As New XmlDocument
         Dim delNode As XmlNode
 
@@ -1307,17 +1290,17 @@ Public Module Mods
         newPresetNode = xDoc.ImportNode(newPresetNode, True)
         ' The preset must exist in one of the files. For an unknown name this returns "", and
         ' FileInfo("") throws.
-        FileToDelelteFrom = GetPresetFileNameByPreset(PresetName)
-        Dim fInfo As New FileInfo(FileToDelelteFrom)
-        Dim rtnStr As StreamReader = fInfo.OpenText
-        xDoc.LoadXml(rtnStr.ReadToEnd)
-        rtnStr.Close()
-        rtnStr.Dispose()
+        FileToUpdate = GetPresetFileNameByPreset(PresetName)
+        Dim fInfo As New FileInfo(FileToUpdate)
+        Dim reader As StreamReader = fInfo.OpenText
+        xDoc.LoadXml(reader.ReadToEnd)
+        reader.Close()
+        reader.Dispose()
 
         Dim parent As XmlNode = xDoc.SelectSingleNode("//Presets")
         Dim child As XmlNode = xDoc.SelectNodes("//Preset").Cast(Of XmlElement)().FirstOrDefault(Function(n) n.GetAttribute("name") = PresetName)
         parent.ReplaceChild(newPresetNode, child)
-        SavePreset(xDoc, FileToDelelteFrom)
+        SavePreset(xDoc, FileToUpdate)
     End Sub
 
     Private Sub SavePreset(ByVal Xdoc As XmlDocument, ByVal filename As String)
@@ -1357,7 +1340,7 @@ Public Module Mods
         Dim fromUserDefined As Boolean = False
         Dim isNew As Boolean = False
         Dim xDoc As New XmlDocument
-        Dim rtnStr As StreamReader
+        Dim reader As StreamReader
         FileToUpdate = GetPresetFileNameByPreset(PresetName)
         If FileToUpdate <> "" Then
             Select Case FileToUpdate
@@ -1372,10 +1355,10 @@ Public Module Mods
             FileToUpdate = MyConst.GetPresetFileName(MyConst.PresetTypes.xmlUserPresets)
         End If
         Dim fInfo As New FileInfo(FileToUpdate)
-        rtnStr = fInfo.OpenText
-        xDoc.LoadXml(rtnStr.ReadToEnd)
-        rtnStr.Close()
-        rtnStr.Dispose()
+        reader = fInfo.OpenText
+        xDoc.LoadXml(reader.ReadToEnd)
+        reader.Close()
+        reader.Dispose()
 
         Dim ParentNode As XmlElement
         ParentNode = xDoc.SelectSingleNode("//Presets")
@@ -1384,16 +1367,16 @@ Public Module Mods
         Dim PresetNode As XmlElement = ParentNode.AppendChild(xDoc.CreateElement("Preset"))
         PresetNode.SetAttribute("name", PresetName)
         ' Child element order in the saved preset follows this array.
-        Dim CrtlTypes() As String = {"Video", "Audio", "WPD", "Settings"}
+        Dim CtrlTypes() As String = {"Video", "Audio", "WPD", "Settings"}
         ' Mono disables the open forms while a dialog is shown; each control's own state is stored.
         Dim ownerForm As Form = tpAudioCtrls.FindForm(), ownerOn As Boolean = ownerForm.Enabled
         ownerForm.Enabled = True
         Dim cN As XmlElement
-        For Each CrtlType As String In CrtlTypes
-            cN = PresetNode.AppendChild(xDoc.CreateElement(CrtlType))
+        For Each CtrlType As String In CtrlTypes
+            cN = PresetNode.AppendChild(xDoc.CreateElement(CtrlType))
             'does controls
             Dim CtlLst As New ArrayList
-            Select Case CrtlType
+            Select Case CtrlType
                 Case "Audio"
                     ' Controls lists direct children only, so controls inside a GroupBox or Panel
                     ' on the tab page are not saved.
