@@ -31,7 +31,7 @@ Public Class DvdAuthorFw
         FullScreen
         WideScreen
     End Enum
-    Private Enum Alignnment As Byte
+    Private Enum Alignment As Byte
         Left
         Right
         Center
