@@ -167,7 +167,7 @@ Public Class DvdAuthorFw
                                  "Caption=" & Chr(34) & "Color=" & aa.RGB, _
                                  "Caption=" & Chr(34) & "Width=" & aa.Rectangle.Width, _
                                  "Caption=" & Chr(34) & "Height=" & aa.Rectangle.Height, _
-                                 "Caption=" & Chr(34) & "Align=" & CType(2, Byte), _
+                                 "Caption=" & Chr(34) & "Align=" & Alignment.Center, _
                                  "Caption=" & Chr(34) & "Left=" & aa.Location.X, _
                                  "Caption=" & Chr(34) & "Top=" & aa.Location.Y, _
                                  "Caption=" & Chr(34) & "Font=" & aa.Font.Name, _
