@@ -148,9 +148,9 @@ Public Class DvdAuthorFw
             GFDcontents = GFDcontents.Replace(fldNames(cnt), contents(cnt))
         Next
 
-        Dim MyControlBuilderr As New SavedSettings(Me.vMovieTitle)
-        For Each aa As MyLabel In MyControlBuilderr.Items
-            Dim LblName As String = aa.Name
+        Dim captionSettings As New SavedSettings(Me.vMovieTitle)
+        For Each caption As MyLabel In captionSettings.Items
+            Dim LblName As String = caption.Name
 
             ' Placeholders carry the label name, so each label replaces only its own fields.
             Dim tmpfldnames() As String = {"Caption=" & Chr(34) & "Text=" & LblName, _
@@ -163,15 +163,15 @@ Public Class DvdAuthorFw
                                  "Caption=" & Chr(34) & "Font=" & LblName, _
                                  "Caption=" & Chr(34) & "FontSize=" & LblName}
 
-            Dim tmpcontents() As String = {"Caption=" & Chr(34) & "Text=" & aa.Text, _
-                                 "Caption=" & Chr(34) & "Color=" & aa.RGB, _
-                                 "Caption=" & Chr(34) & "Width=" & aa.Rectangle.Width, _
-                                 "Caption=" & Chr(34) & "Height=" & aa.Rectangle.Height, _
+            Dim tmpcontents() As String = {"Caption=" & Chr(34) & "Text=" & caption.Text, _
+                                 "Caption=" & Chr(34) & "Color=" & caption.RGB, _
+                                 "Caption=" & Chr(34) & "Width=" & caption.Rectangle.Width, _
+                                 "Caption=" & Chr(34) & "Height=" & caption.Rectangle.Height, _
                                  "Caption=" & Chr(34) & "Align=" & Alignment.Center, _
-                                 "Caption=" & Chr(34) & "Left=" & aa.Location.X, _
-                                 "Caption=" & Chr(34) & "Top=" & aa.Location.Y, _
-                                 "Caption=" & Chr(34) & "Font=" & aa.Font.Name, _
-                                 "Caption=" & Chr(34) & "FontSize=" & aa.Font.Size}
+                                 "Caption=" & Chr(34) & "Left=" & caption.Location.X, _
+                                 "Caption=" & Chr(34) & "Top=" & caption.Location.Y, _
+                                 "Caption=" & Chr(34) & "Font=" & caption.Font.Name, _
+                                 "Caption=" & Chr(34) & "FontSize=" & caption.Font.Size}
 
             Dim supercnt As Integer
             For supercnt = 0 To tmpfldnames.GetUpperBound(0)
