@@ -94,20 +94,20 @@ Public Class SavedSettings
     ''' renaming or reordering members changes which setting is read.
     ''' </summary>
     Private Sub ArrayBuilder()
-        For Each aa As String In [Enum].GetNames(GetType(lblForeColors))
-            Label_Color.Add(aa)
+        For Each memberName As String In [Enum].GetNames(GetType(lblForeColors))
+            Label_Color.Add(memberName)
         Next
-        For Each aa As String In [Enum].GetNames(GetType(lblLocations))
-            Label_Loc.Add(aa)
+        For Each memberName As String In [Enum].GetNames(GetType(lblLocations))
+            Label_Loc.Add(memberName)
         Next
-        For Each aa As String In [Enum].GetNames(GetType(lblFonts))
-            Label_Font.Add(aa)
+        For Each memberName As String In [Enum].GetNames(GetType(lblFonts))
+            Label_Font.Add(memberName)
         Next
-        For Each aa As String In [Enum].GetNames(GetType(lblText))
-            Label_Text.Add(aa)
+        For Each memberName As String In [Enum].GetNames(GetType(lblText))
+            Label_Text.Add(memberName)
         Next
-        For Each aa As String In [Enum].GetNames(GetType(BackGroundColors))
-            BackGroundColor.Add(aa)
+        For Each memberName As String In [Enum].GetNames(GetType(BackGroundColors))
+            BackGroundColor.Add(memberName)
         Next
     End Sub
 
@@ -149,15 +149,15 @@ Public Class SavedSettings
     ''' the end delimiter.
     ''' </summary>
     Private Function sGet(ByVal Setting As String, Optional ByVal ScreenNo As Byte = 255) As String
-        Dim aaStr As String = Nothing
+        Dim value As String = Nothing
         If ScreenNo = 255 Then
             Dim tmpStr As String = My.Settings("TabSettings" & MyScreen.Type).ToString
-            aaStr = getInfo(tmpStr, Setting & ":=", "±")
+            value = getInfo(tmpStr, Setting & ":=", "±")
         ElseIf ScreenNo < 255 Then
             Dim tmpStr As String = My.Settings("TabSettings" & ScreenNo).ToString
-            aaStr = getInfo(tmpStr, Setting & ":=", "±")
+            value = getInfo(tmpStr, Setting & ":=", "±")
         End If
-        Return aaStr
+        Return value
     End Function
     Private Property MovieTitle() As String
         Get
