@@ -208,8 +208,7 @@ Public Class DvdAuthorFw
         Try
             Dim vFile As String = Path.GetFileNameWithoutExtension(FileName)
             strPath = Path.GetDirectoryName(FileName)
-            Dim retStr As String = Path.GetFullPath(Path.Combine(strPath, vFile & "." & NewExtension))
-            Return retStr
+            Return Path.GetFullPath(Path.Combine(strPath, vFile & "." & NewExtension))
         Catch ex1 As PathTooLongException
             Return "Path Too Long Exception"
         Catch ex2 As ArgumentException

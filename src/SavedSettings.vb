@@ -72,13 +72,11 @@ Public Class SavedSettings
             ' Drops the last four characters of a cut second line before "..." is added. A cut
             ' line shorter than four characters throws here.
             Dim tmpsLine2 As String = If(more = "", OutStr, OutStr.Substring(0, OutStr.Length - 4))
-            Dim outtmp As String = workStr & vbNewLine & tmpsLine2 & more
-            Return outtmp
+            Return workStr & vbNewLine & tmpsLine2 & more
         Catch ex As ArgumentOutOfRangeException
             ' Reached from that short-line case. The two lines are returned as measured, without
             ' "...".
-            Dim outtmp As String = workStr & vbNewLine & OutStr
-            Return outtmp
+            Return workStr & vbNewLine & OutStr
         End Try
     End Function
     Public Property Items() As Collection
@@ -151,11 +149,9 @@ Public Class SavedSettings
     Private Function sGet(ByVal Setting As String, Optional ByVal ScreenNo As Byte = 255) As String
         Dim value As String = Nothing
         If ScreenNo = 255 Then
-            Dim tmpStr As String = My.Settings("TabSettings" & MyScreen.Type).ToString
-            value = getInfo(tmpStr, Setting & ":=", "±")
+            value = getInfo(My.Settings("TabSettings" & MyScreen.Type).ToString, Setting & ":=", "±")
         ElseIf ScreenNo < 255 Then
-            Dim tmpStr As String = My.Settings("TabSettings" & ScreenNo).ToString
-            value = getInfo(tmpStr, Setting & ":=", "±")
+            value = getInfo(My.Settings("TabSettings" & ScreenNo).ToString, Setting & ":=", "±")
         End If
         Return value
     End Function

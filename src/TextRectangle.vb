@@ -210,12 +210,9 @@ Public Class TextRectangle
   ''' flags fits the measured box.
   ''' </summary>
   Private Sub SetRectSize()
-    Dim s As String = vText
-    Dim f As Font = vFont
     Dim sz As Size
-    Dim p As Size = New Size(0, 0)
     ' A proposed size of 0,0 gives no width limit, so text wraps only at its own line breaks.
-    sz = TextRenderer.MeasureText(s, f, p, vFlags)
+    sz = TextRenderer.MeasureText(vText, vFont, New Size(0, 0), vFlags)
 
     vRectangle = Mods.GetMyRectange(vLocation, sz)
   End Sub

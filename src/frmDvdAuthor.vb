@@ -308,8 +308,7 @@ Partial Public Class frmDvdAuthor
         ItemSelected.MouseDown() = True
         SelectedTextRectangle = ItemSelected.Name
         DrawHighLightText(ItemSelected)
-        Dim xx As String = UpScalePoint(ItemSelected.Location()).ToString()
-        lblInfo.Text = xx & " " & FontToString(GetFullSizeFont(ItemSelected.Font))
+        lblInfo.Text = UpScalePoint(ItemSelected.Location()).ToString() & " " & FontToString(GetFullSizeFont(ItemSelected.Font))
         SetForeColorList(ItemSelected)
         ExtraInfoSelector(ItemSelected)
         fgColor.Enabled = True
@@ -531,8 +530,7 @@ Partial Public Class frmDvdAuthor
         If Not IsNothing(Clrs) Then
             ' These are the static named colours declared on Color. Transparent is left out.
             Dim cProperty As PropertyInfo() = Clrs.GetProperties(BindingFlags.Public Or BindingFlags.Static Or BindingFlags.DeclaredOnly)
-            Dim cCount As Integer = cProperty.Length
-            For i As Integer = 0 To cCount - 1
+            For i As Integer = 0 To cProperty.Length - 1
                 If Color.FromName(cProperty(i).Name) = Color.Transparent Then
                 Else
                     fgColor.Items.Add(cProperty(i).Name)
