@@ -49,7 +49,7 @@ Public Class MyDataGridView
             .AllowUserToDeleteRows = False
             .AllowUserToResizeColumns = False
             .AllowUserToResizeRows = False
-            .Anchor = DirectCast((((AnchorStyles.Top Or AnchorStyles.Bottom) Or AnchorStyles.Left) Or AnchorStyles.Right), AnchorStyles)
+            .Anchor = AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right
             .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill
             .ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.DisableResizing
             .EditMode = DataGridViewEditMode.EditProgrammatically
