@@ -21,7 +21,7 @@ Public Class TempFilesWindow
             e.Cancel = False
         End If
     End Sub
-    Private Sub SendFoucusToTbox(ByVal tempPathTxtBox As TextBox)
+    Private Sub SendFocusToTbox(ByVal tempPathTxtBox As TextBox)
         tempPathTxtBox.SelectAll()
         tempPathTxtBox.Focus()
     End Sub
@@ -51,7 +51,7 @@ Public Class TempFilesWindow
                         ' subfolder is appended, so the box is refreshed with the real path.
                         Me.txtTempPath.Text = createTempDir(txtTempPath.Text)
                     Case DialogResult.No
-                        SendFoucusToTbox(Me.txtTempPath)
+                        SendFocusToTbox(Me.txtTempPath)
                         Exit Sub
                 End Select
             End If
@@ -60,7 +60,7 @@ Public Class TempFilesWindow
             ' saved path and keeps the window open.
             txtTempPath.Text = GetAppTempDir(tempDirType.SavedToMySettings)
 
-            SendFoucusToTbox(Me.txtTempPath)
+            SendFocusToTbox(Me.txtTempPath)
             If TypeOf ex Is System.ArgumentException Then
                 MessageBox.Show(ex.Message, "Path error")
             ElseIf TypeOf ex Is System.NotSupportedException Then
@@ -138,13 +138,13 @@ Public Class TempFilesWindow
                                       mytempdir)
                 MessageBox.Show(message, "Error", _
                         MessageBoxButtons.OK, MessageBoxIcon.Error)
-                SendFoucusToTbox(Me.txtTempPath)
+                SendFocusToTbox(Me.txtTempPath)
                 Exit Sub
             End If
             Dim msg As String = String.Format("Directory '{0}' was not found!", mytempdir)
             MessageBox.Show(msg, "Directory Not Found", _
                     MessageBoxButtons.OK, MessageBoxIcon.Error)
-            SendFoucusToTbox(Me.txtTempPath)
+            SendFocusToTbox(Me.txtTempPath)
         End If
     End Sub
 
