@@ -139,7 +139,7 @@ Partial Class TempFilesWindow
         Me.KeyPreview = True
         Me.MaximizeBox = False
         Me.MinimizeBox = False
-        Me.Name = "ScriptWindow"
+        Me.Name = "TempFilesWindow"
         Me.ShowIcon = False
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual

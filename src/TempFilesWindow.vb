@@ -11,7 +11,7 @@ Public Class TempFilesWindow
         'This call is required by the Windows Form Designer. 
         InitializeComponent()
     End Sub
-    Private Sub ScriptWindow_FormClosing(ByVal sender As System.Object, _
+    Private Sub TempFilesWindow_FormClosing(ByVal sender As System.Object, _
         ByVal e As System.Windows.Forms.FormClosingEventArgs) _
         Handles MyBase.FormClosing
         If SaveOnClose Then
@@ -25,7 +25,7 @@ Public Class TempFilesWindow
         tempPathTxtBox.SelectAll()
         tempPathTxtBox.Focus()
     End Sub
-    Private Sub ScriptWindow_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub TempFilesWindow_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' Both radio buttons share grpLocation, so checking one unchecks the other; the designer
         ' checks the system button by default.
@@ -36,7 +36,7 @@ Public Class TempFilesWindow
             txtTempPath.Text = GetAppTempDir(tempDirType.SystemDefault)
         End If
     End Sub
-    Private Sub cmdOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOk.Click
+    Private Sub btnOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOk.Click
         Dim dirToSave As String = Me.txtTempPath.Text
         Try
             If Not Directory.Exists(dirToSave) Then
@@ -148,7 +148,7 @@ Public Class TempFilesWindow
         End If
     End Sub
 
-    Private Sub ScriptWindow_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
+    Private Sub TempFilesWindow_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
         If e.KeyChar = Chr(Keys.Escape) Then
             ' Setting the buttons raises CheckedChanged, which may put the system path in the box,
             ' so the saved path must be assigned after them.
