@@ -49,7 +49,7 @@ Public Class frmAllDone
 
     End Sub
 
-    Private Sub Label1_Click(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lblBtnHolder.MouseClick
+    Private Sub lblBtnHolder_MouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lblBtnHolder.MouseClick
         btnDonationClicked(e)
     End Sub
 
