@@ -390,7 +390,7 @@ Partial Public Class frmDvdAuthor
         End With
     End Sub
 
-    Private Sub RadioButton1_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles rbLeft.CheckedChanged, rbCenter.CheckedChanged, rbRight.CheckedChanged, rbTop.CheckedChanged, rbMiddle.CheckedChanged, rbBottom.CheckedChanged
+    Private Sub rbAlign_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles rbLeft.CheckedChanged, rbCenter.CheckedChanged, rbRight.CheckedChanged, rbTop.CheckedChanged, rbMiddle.CheckedChanged, rbBottom.CheckedChanged
         If IsNothing(SelectedTextRectangle) Then Exit Sub
         Dim RButton As RadioButton = DirectCast(sender, RadioButton)
         Dim tRect As TextRectangle = bgm.getTextRectangle(SelectedTextRectangle)
@@ -422,7 +422,7 @@ Partial Public Class frmDvdAuthor
     End Sub
     ''' <summary>
     ''' Positions are compared exactly, in pixels. If there is no exact match, every button in that
-    ''' group is cleared. Clearing a button re-enters RadioButton1_CheckedChanged, but that handler
+    ''' group is cleared. Clearing a button re-enters rbAlign_CheckedChanged, but that handler
     ''' does nothing for an unchecked button.
     ''' </summary>
     Private Sub checkPosition(ByVal item As TextRectangle)
