@@ -22,7 +22,7 @@ Class BackGroundMaker
     Dim fName As String
     Dim MyFont As Font
     Dim foreColor As Color
-    Dim TextRectangles0 As New Collection
+    Dim TextRectangles As New Collection
     Dim fNTSC43() As Point = {New Point(68, 45), New Point(651, 432)}
     Dim fNTSC169() As Point = {New Point(116, 24), New Point(603, 455)}
     Dim fPAL43() As Point = {New Point(68, 54), New Point(651, 519)}
@@ -115,7 +115,7 @@ Class BackGroundMaker
 
     ReadOnly Property tRectCollection() As Collection
         Get
-            Return TextRectangles0
+            Return TextRectangles
         End Get
     End Property
     Private Sub DrawBackGround()
@@ -157,7 +157,7 @@ Class BackGroundMaker
     Function getTextRectangle(ByVal Name As String) As TextRectangle
         If IsNothing(Name) Then Return Nothing
         ' Collection.Item with a missing string key throws ArgumentException.
-        Return CType(TextRectangles0.Item(Name), TextRectangle)
+        Return CType(TextRectangles.Item(Name), TextRectangle)
     End Function
     Private Function ScaledPt(ByVal PT() As Point) As Point()
         Dim x, y As Integer
