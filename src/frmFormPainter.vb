@@ -54,8 +54,8 @@ Public Class frmFormPainter
             ' The public static properties declared on Color are its named colours. Only
             ' Transparent is left out of the lists.
             Dim aryProps As PropertyInfo() = oTyp.GetProperties(BindingFlags.Public Or BindingFlags.DeclaredOnly Or BindingFlags.Static)
-            Dim n As Integer, Its As Integer = aryProps.Length - 1
-            For n = 0 To Its
+            Dim n As Integer
+            For n = 0 To aryProps.Length - 1
                 Dim pi As PropertyInfo = aryProps(n)
                 If Color.FromName(pi.Name) <> Color.Transparent Then
                     fgColor.Items.Add(pi.Name)
