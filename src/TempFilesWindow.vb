@@ -11,7 +11,7 @@ Public Class TempFilesWindow
         'This call is required by the Windows Form Designer. 
         InitializeComponent()
     End Sub
-    Private Sub ScriptWindow_FormClosing(ByVal sender As System.Object, _
+    Private Sub TempFilesWindow_FormClosing(ByVal sender As System.Object, _
         ByVal e As System.Windows.Forms.FormClosingEventArgs) _
         Handles MyBase.FormClosing
         If SaveOnClose Then
@@ -21,11 +21,11 @@ Public Class TempFilesWindow
             e.Cancel = False
         End If
     End Sub
-    Private Sub SendFoucusToTbox(ByVal tempPathTxtBox As TextBox)
+    Private Sub SendFocusToTbox(ByVal tempPathTxtBox As TextBox)
         tempPathTxtBox.SelectAll()
         tempPathTxtBox.Focus()
     End Sub
-    Private Sub ScriptWindow_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub TempFilesWindow_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' Both radio buttons share grpLocation, so checking one unchecks the other; the designer
         ' checks the system button by default.
@@ -36,7 +36,7 @@ Public Class TempFilesWindow
             txtTempPath.Text = GetAppTempDir(tempDirType.SystemDefault)
         End If
     End Sub
-    Private Sub cmdOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOk.Click
+    Private Sub btnOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOk.Click
         Dim dirToSave As String = Me.txtTempPath.Text
         Try
             If Not Directory.Exists(dirToSave) Then
@@ -51,7 +51,7 @@ Public Class TempFilesWindow
                         ' subfolder is appended, so the box is refreshed with the real path.
                         Me.txtTempPath.Text = createTempDir(txtTempPath.Text)
                     Case DialogResult.No
-                        SendFoucusToTbox(Me.txtTempPath)
+                        SendFocusToTbox(Me.txtTempPath)
                         Exit Sub
                 End Select
             End If
@@ -60,7 +60,7 @@ Public Class TempFilesWindow
             ' saved path and keeps the window open.
             txtTempPath.Text = GetAppTempDir(tempDirType.SavedToMySettings)
 
-            SendFoucusToTbox(Me.txtTempPath)
+            SendFocusToTbox(Me.txtTempPath)
             If TypeOf ex Is System.ArgumentException Then
                 MessageBox.Show(ex.Message, "Path error")
             ElseIf TypeOf ex Is System.NotSupportedException Then
@@ -138,17 +138,17 @@ Public Class TempFilesWindow
                                       mytempdir)
                 MessageBox.Show(message, "Error", _
                         MessageBoxButtons.OK, MessageBoxIcon.Error)
-                SendFoucusToTbox(Me.txtTempPath)
+                SendFocusToTbox(Me.txtTempPath)
                 Exit Sub
             End If
             Dim msg As String = String.Format("Directory '{0}' was not found!", mytempdir)
             MessageBox.Show(msg, "Directory Not Found", _
                     MessageBoxButtons.OK, MessageBoxIcon.Error)
-            SendFoucusToTbox(Me.txtTempPath)
+            SendFocusToTbox(Me.txtTempPath)
         End If
     End Sub
 
-    Private Sub ScriptWindow_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
+    Private Sub TempFilesWindow_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
         If e.KeyChar = Chr(Keys.Escape) Then
             ' Setting the buttons raises CheckedChanged, which may put the system path in the box,
             ' so the saved path must be assigned after them.
