@@ -12,22 +12,22 @@ Namespace Data
 Public Structure ftpServer
     Public Address As String
     Public Filename As String
-    Public Credetials As NetworkCredential
+    Public Credentials As NetworkCredential
 
     ''' <summary>
-    ''' Every constructor goes through here, so Credetials always holds a new NetworkCredential.
+    ''' Every constructor goes through here, so Credentials always holds a new NetworkCredential.
     ''' Empty user name and password are used when none are given.
     ''' </summary>
     Private Sub Builder(ByVal address As String, ByVal fileName As String, Optional ByVal Username As String = "", Optional ByVal Password As String = "")
         Me.Address = address
         Me.Filename = fileName
-        Me.Credetials = New System.Net.NetworkCredential(Username, Password)
+        Me.Credentials = New System.Net.NetworkCredential(Username, Password)
     End Sub
 
-    Public Sub New(ByVal address As String, ByVal fileName As String, ByVal Credetials As System.Net.NetworkCredential)
+    Public Sub New(ByVal address As String, ByVal fileName As String, ByVal Credentials As System.Net.NetworkCredential)
         ' Only UserName and Password are copied into the new credential, so any domain on the
         ' given credential is not carried over.
-        Builder(address, fileName, Credetials.UserName, Credetials.Password)
+        Builder(address, fileName, Credentials.UserName, Credentials.Password)
     End Sub
 
     Public Sub New(ByVal address As String, ByVal fileName As String, ByVal Username As String, ByVal Password As String)
@@ -84,7 +84,7 @@ Public Class DataReader
 
         Dim URI As New Uri(String.Format("{0}/{1}", ftp_Server.Address, ftp_Server.Filename))
         Dim reqFTP As System.Net.FtpWebRequest = WebRequest.Create(URI)
-        reqFTP.Credentials = ftp_Server.Credetials
+        reqFTP.Credentials = ftp_Server.Credentials
         ' Revalidate makes any cached copy be checked against the server before it is used.
         reqFTP.CachePolicy = New System.Net.Cache.RequestCachePolicy(System.Net.Cache.RequestCacheLevel.Revalidate)
 
@@ -200,7 +200,7 @@ Public Class DataWriter
         Dim reqFTP As System.Net.FtpWebRequest = WebRequest.Create(URI)
         reqFTP.Method = WebRequestMethods.Ftp.UploadFile
         reqFTP.CachePolicy = New System.Net.Cache.RequestCachePolicy(System.Net.Cache.RequestCacheLevel.Revalidate)
-        reqFTP.Credentials = ftpserver.Credetials
+        reqFTP.Credentials = ftpserver.Credentials
 
         ' The document is written straight into the FTP upload stream and is not kept locally.
         Using requestStream As Stream = reqFTP.GetRequestStream
