@@ -161,14 +161,14 @@ Public Class DataWriter
     End Sub
 
     Private Function CreateChildNode(ByVal itemName As String, ByVal itemValue As String) As XmlElement
-        Dim xRoot As XmlElement
+        Dim xChild As XmlElement
         'II.b  Create a new Child XmlElement, set its atributes(name, value) and text value, and add it as a child to the RootNode
-        xRoot = CType(rootNode.AppendChild(xmlDoc.CreateElement(ChildNodeName)), XmlElement)
+        xChild = CType(rootNode.AppendChild(xmlDoc.CreateElement(ChildNodeName)), XmlElement)
         'III. Set attributes on XmlNodee.
-        xRoot.SetAttribute("name", itemName)
-        xRoot.InnerText = itemValue
+        xChild.SetAttribute("name", itemName)
+        xChild.InnerText = itemValue
 
-        Return xRoot
+        Return xChild
     End Function
 
     Public Sub Add(ByVal itemName As String, ByVal itemValue As String)
