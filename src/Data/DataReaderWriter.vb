@@ -190,8 +190,8 @@ Public Class DataWriter
     ''' <summary>
     ''' ByRef so the caller's string receives the document text, declaration included.
     ''' </summary>
-    Public Sub SaveTo(ByRef varible As String)
-        varible = xmlDoc.InnerXml
+    Public Sub SaveTo(ByRef xmlText As String)
+        xmlText = xmlDoc.InnerXml
     End Sub
 
     Public Sub SaveTo(ByVal ftpserver As ftpServer)
