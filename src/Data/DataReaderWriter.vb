@@ -156,7 +156,7 @@ Public Class DataWriter
         xmlDoc.AppendChild(xmlDeclaration)
 
         'II.a Create a new Root XmlElement and append it to the XmlDocument
-        rootNode = CType(xmlDoc.CreateElement(RootNodeName), XmlElement)
+        rootNode = xmlDoc.CreateElement(RootNodeName)
         xmlDoc.AppendChild(rootNode)
     End Sub
 
