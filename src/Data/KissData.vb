@@ -100,10 +100,10 @@ Public Class KissData
 #Region "AppSettings"
 
     Public Shared Function AddSetting(ByVal setting As eSetting) As AppSettings.AppSetting
-        Dim cSettings As New AppSettings
+        Dim c As New AppSettings
         ' With Overwrite True, an existing setting is deleted and recreated empty, so its stored
         ' Value is lost.
-        AddSetting = cSettings.Add(setting, True)
+        AddSetting = c.Add(setting, True)
         KissData.SaveToDisk()
     End Function
 
@@ -130,8 +130,8 @@ Public Class KissData
     End Sub
 
     Public Shared Function GetAllSettings() As AppSettings.AppSetting()
-        Dim CMenu As New AppSettings
-        GetAllSettings = CMenu.GetAllSettings()
+        Dim c As New AppSettings
+        GetAllSettings = c.GetAllSettings()
     End Function
     ''' <summary>
     ''' Member names are stored as the "name" attribute, so renaming a member leaves stored settings
