@@ -223,14 +223,14 @@ Public Class KissData
 
         Public ReadOnly Property GetAllSettings() As AppSetting()
             Get
-                Dim usrs As New List(Of AppSetting)
+                Dim settings As New List(Of AppSetting)
                 Dim sts_Node As XmlNode = xDoc.SelectSingleNode(cSettingsNode)
                 For Each n As XmlNode In sts_Node.ChildNodes
                     ' Assumes every child is an element whose first attribute is its name.
-                    usrs.Add(New AppSetting(n.Attributes(AppSettings.attribSettingName).Value))
+                    settings.Add(New AppSetting(n.Attributes(AppSettings.attribSettingName).Value))
                 Next
 
-                Return usrs.ToArray()
+                Return settings.ToArray()
             End Get
         End Property
 
