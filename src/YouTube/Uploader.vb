@@ -11,7 +11,7 @@ Public Class Uploader
     ''' When False, a failed login in IsAuthorized(User) returns False instead of raising a
     ''' descriptive WebException; GetAuthToken relies on this.
     ''' </summary>
-    Protected RunThisCode As Boolean = True
+    Protected RaiseLoginErrors As Boolean = True
 
     Public Event OnProgress(ByVal sender As Object, _
                         ByVal e As YouTubeUploadEventsArgs)
@@ -144,14 +144,14 @@ Public Class Uploader
     Public Shared Function GetAuthToken(ByVal username As String) As String()
         Dim msg As String
         Dim vUploader As New Uploader
-        vUploader.RunThisCode = False
+        vUploader.RaiseLoginErrors = False
         Dim result As Boolean = vUploader.IsAuthorized(username)
         If result Then
             msg = msgOK
         Else
             msg = msgNG
         End If
-        vUploader.RunThisCode = True
+        vUploader.RaiseLoginErrors = True
         Return New String() {msg, vUploader.authStr}
     End Function
 
@@ -206,9 +206,9 @@ Public Class Uploader
             End Using
 
         Catch ex As WebException
-            ' A descriptive exception is only raised when RunThisCode is set and the server sent
+            ' A descriptive exception is only raised when RaiseLoginErrors is set and the server sent
             ' an error body. Otherwise the result is False.
-            If RunThisCode AndAlso ex.Response IsNot Nothing Then
+            If RaiseLoginErrors AndAlso ex.Response IsNot Nothing Then
                 Using dataStreamEx As Stream = ex.Response.GetResponseStream
                     AuthErrHandler(New StreamReader(dataStreamEx).ReadToEnd)
                 End Using
