@@ -30,7 +30,7 @@ Public Class FileDownloader
     Protected Shared iDownloadOk As Boolean
     Protected Shared iDownloadCanceled As Boolean
 
-    Protected Sub ResetSharedVaribles()
+    Protected Sub ResetSharedVariables()
         iTotalBytesToReceive = 0
         iTotalBytesReceived = 0
         iTotalmilliSeconds = 0
@@ -42,7 +42,7 @@ Public Class FileDownloader
     End Sub
 
     Public Sub New(ByVal uri As String, ByVal SaveAs As String, ByVal Credential As NetworkCredential)
-        ResetSharedVaribles()
+        ResetSharedVariables()
         iUri = New Uri(uri)
         ' The last URI segment is the name shown in progress events. A trailing slash stays part
         ' of it.

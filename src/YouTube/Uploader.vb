@@ -339,15 +339,15 @@ Public Class Uploader
         Me.keywords = keywords
         Me.videoFileName = videoFileName
         Me.curUser = users(username)
-        ResetSharedVaribles()
+        ResetSharedVariables()
         SyncFrm = SyncForm
     End Sub
 
     Protected Sub New()
-        ResetSharedVaribles()
+        ResetSharedVariables()
     End Sub
 
-    Private Sub ResetSharedVaribles()
+    Private Sub ResetSharedVariables()
         iTotalBytesToSend = 0
         iTotalBytesSent = 0
         iTotalmilliSeconds = 0
