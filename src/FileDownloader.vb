@@ -84,11 +84,11 @@ Public Class FileDownloader
                                         iTotalBytesReceived = InStream.Length
                                         iTotalmilliSeconds = sWatch.ElapsedMilliseconds
                                         If Me.SyncForm Is Nothing Then
-                                            FireOnProgessEvent()
+                                            FireOnProgressEvent()
                                         Else
                                             ' Invoke blocks the worker until the UI thread has
                                             ' handled the progress event.
-                                            Me.SyncForm.Invoke(New FireOnProgessEvent_Invoker(AddressOf FireOnProgessEvent))
+                                            Me.SyncForm.Invoke(New FireOnProgressEvent_Invoker(AddressOf FireOnProgressEvent))
                                         End If
                                     End If
                                 Loop While iTotalBytesReceived < iTotalBytesToReceive OrElse (iTotalBytesToReceive < 0 AndAlso block.Length = byteSize)
@@ -138,7 +138,7 @@ Public Class FileDownloader
     ''' <summary>
     ''' If the target form is gone, progress falls back to signalling done.
     ''' </summary>
-    Protected Sub FireOnProgessEvent() ' Should be called from main form
+    Protected Sub FireOnProgressEvent() ' Should be called from main form
         Try
             RaiseEvent OnProgress(New DownloadEventsArgs)
         Catch ex As ObjectDisposedException
@@ -254,6 +254,6 @@ Public Class FileDownloader
     End Class
 
     Protected Delegate Sub FireOnDownloadDoneEvent_Invoker()
-    Protected Delegate Sub FireOnProgessEvent_Invoker()
+    Protected Delegate Sub FireOnProgressEvent_Invoker()
     Protected Delegate Sub GetFile_Invoker()
 End Class

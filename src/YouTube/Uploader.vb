@@ -479,7 +479,7 @@ Public Class Uploader
         RaiseEvent OnProgress(Me, New YouTubeUploadEventsArgs)
     End Sub
 
-    Private Delegate Sub Progess_Invoker()
+    Private Delegate Sub Progress_Invoker()
 
     Private Property TotalBytesSent() As Long
         Get
@@ -487,7 +487,7 @@ Public Class Uploader
         End Get
         Set(ByVal value As Long)
             iTotalBytesSent = value
-            SyncFrm.Invoke(New Progess_Invoker(AddressOf Progress))
+            SyncFrm.Invoke(New Progress_Invoker(AddressOf Progress))
         End Set
     End Property
     Private Delegate Sub RaiseUploadDoneEvent_Invoker()
