@@ -163,8 +163,8 @@ Public Class Uploader
     Public Function IsAuthorized() As Boolean
         Dim curTime As DateTime = Now
         Dim ticksSpanned As Long = curTime.Ticks - CLng(curUser.Tick)
-        Dim timapspanned As TimeSpan = TimeSpan.FromTicks(ticksSpanned)
-        Dim totaldays As Double = timapspanned.TotalDays
+        Dim timeSpanned As TimeSpan = TimeSpan.FromTicks(ticksSpanned)
+        Dim totaldays As Double = timeSpanned.TotalDays
 
         If totaldays >= 0 AndAlso totaldays <= 1 Then
             authStr = curUser.AuthString
