@@ -371,7 +371,7 @@ Public Class Uploader
                 Dim readers As BinaryReader() = New BinaryReader() {mime, content, footer}
                 ' The length must be known before GetRequestStream, because ContentLength cannot
                 ' change once writing starts.
-                iTotalBytesToSend = CType(mime.BaseStream.Length + content.BaseStream.Length + footer.BaseStream.Length, Long)
+                iTotalBytesToSend = mime.BaseStream.Length + content.BaseStream.Length + footer.BaseStream.Length
                 ' Initialize the request object and stream to YouTube
                 Dim request As HttpWebRequest = CType(WebRequest.Create(String.Format(My.Settings.sYouTubeUploadUrl, curUser.Username)), HttpWebRequest)
                 request.Method = "POST"
@@ -543,7 +543,7 @@ Public Class Uploader
         Public ReadOnly Property TransRate() As Double
             Get
                 If iTotalmilliSeconds >= 0 Then
-                    Return CType(Math.Round(CType(iTotalBytesSent, Double) / CType(iTotalmilliSeconds, Double), 3), Double)
+                    Return Math.Round(CType(iTotalBytesSent, Double) / CType(iTotalmilliSeconds, Double), 3)
                 Else : Return Nothing
                 End If
             End Get
@@ -552,7 +552,7 @@ Public Class Uploader
             Get
                 ' Estimated total time minus elapsed time. Example: 10,000,000 bytes at 500
                 ' bytes/ms is 20 s; after 10,000 ms this gives 10.
-                Return CType(Math.Round((iTotalBytesToSend / (Me.TransRate * 1000)) - (iTotalmilliSeconds / 1000), 0), Double)
+                Return Math.Round((iTotalBytesToSend / (Me.TransRate * 1000)) - (iTotalmilliSeconds / 1000), 0)
             End Get
         End Property
     End Class
