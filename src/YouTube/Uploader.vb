@@ -145,8 +145,7 @@ Public Class Uploader
         Dim msg As String
         Dim vUploader As New Uploader
         vUploader.RaiseLoginErrors = False
-        Dim result As Boolean = vUploader.IsAuthorized(username)
-        If result Then
+        If vUploader.IsAuthorized(username) Then
             msg = msgOK
         Else
             msg = msgNG
@@ -564,8 +563,7 @@ Public Class Uploader
         ReadOnly Property VideoUrl() As String
             Get
                 Dim matches As Match = Regex.Match(responseString, videoNamePattern, RegexOptions.IgnoreCase)
-                Dim video As String = matches.Value
-                Return "http://www.youtube.com/watch?v=" & video
+                Return "http://www.youtube.com/watch?v=" & matches.Value
             End Get
         End Property
     End Class
