@@ -225,15 +225,15 @@ Public Class Uploader
 
         Dim lines As String() = response.Split(New Char() {ControlChars.Lf})
         Dim keyvalue As String()
-        Dim i As String
-        For Each i In lines
-            keyvalue = i.Split(New Char() {"="c})
+        Dim line As String
+        For Each line In lines
+            keyvalue = line.Split(New Char() {"="c})
 
             If keyvalue.Length = 2 AndAlso keyvalue(0) = "Auth" Then
                 ' returns authentication token
                 Return keyvalue(1)
             End If
-        Next i
+        Next line
 
         'if we got this far we failed
         Return ""
