@@ -7,7 +7,7 @@ Public NotInheritable Class frmYouTubeUploder
     ''' This runs at construction, before Load, and fails if Mods.srcFileTypes is empty, because
     ''' LastIndexOf then returns -1.
     ''' </summary>
-    Private GetFilters As String = FilterBuilder()
+    Private FileFilter As String = FilterBuilder()
     Private ep As ErrorProvider
     Private MainFormPreset As Mods.frameJobType
     Private filesSelected As New List(Of String)
@@ -129,7 +129,7 @@ Public NotInheritable Class frmYouTubeUploder
 
         Dim ofile As New OpenFileDialog
         With ofile
-            .Filter = GetFilters
+            .Filter = FileFilter
             .RestoreDirectory = True
             .Multiselect = False
             .Title = String.Format("Browse for file types: {0}", Mods.strFileTypes(Mods.srcFileTypes))
