@@ -113,10 +113,8 @@ Public NotInheritable Class frmYouTubeUploder
     Private Function FilterBuilder() As String
         Dim gf As String = ""
         Dim sitem2 As String = ""
-        Dim sitem1 As String = ""
         For Each ext As String In Mods.srcFileTypes
-            sitem1 = "*" & ext & ";"
-            gf += sitem1
+            gf += "*" & ext & ";"
         Next
         sitem2 = gf.Replace(";", ", ")
         gf = gf.Remove(gf.LastIndexOf(";"), 1).Trim
