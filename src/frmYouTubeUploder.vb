@@ -112,15 +112,15 @@ Public NotInheritable Class frmYouTubeUploder
     ''' </summary>
     Private Function FilterBuilder() As String
         Dim gf As String = ""
-        Dim sitem2 As String = ""
+        Dim typeList As String = ""
         For Each ext As String In Mods.srcFileTypes
             gf += "*" & ext & ";"
         Next
-        sitem2 = gf.Replace(";", ", ")
+        typeList = gf.Replace(";", ", ")
         gf = gf.Remove(gf.LastIndexOf(";"), 1).Trim
-        sitem2 = sitem2.Remove(sitem2.LastIndexOf(","), 1).Trim
+        typeList = typeList.Remove(typeList.LastIndexOf(","), 1).Trim
 
-        Return String.Format("Media Types({0})|{1}", sitem2, gf)
+        Return String.Format("Media Types({0})|{1}", typeList, gf)
     End Function
 
     Private Sub btnSrcPath_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowse1.Click
