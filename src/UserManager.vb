@@ -29,7 +29,7 @@ Public Class UserManager
     Protected Const NotAuthStr As String = "Not Authorized"
 
     Private users As New KissData.AppUsers
-    Protected DoThis As Boolean = True
+    Protected LockChecks As Boolean = True
 
     Private Delegate Sub DoIt_Invoker()
 
@@ -151,11 +151,11 @@ Public Class UserManager
     End Sub
 
     ''' <summary>
-    ''' While DoThis is True, clicks cannot change a check box; only CheckItems, which clears the
+    ''' While LockChecks is True, clicks cannot change a check box; only CheckItems, which clears the
     ''' flag, sets the check state.
     ''' </summary>
     Private Sub lstUser_ItemCheck(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs) Handles lstUser.ItemCheck
-        If DoThis Then
+        If LockChecks Then
             e.NewValue = e.CurrentValue
         End If
     End Sub
@@ -210,7 +210,7 @@ Public Class UserManager
 
         EndWait()
         ' Must be cleared before setting Checked, or lstUser_ItemCheck would undo the change.
-        DoThis = False
+        LockChecks = False
         ' Exact text match; any other status leaves the check box as it was.
         Select Case _status(0)
             Case "Status: username=ok password=ok"
@@ -220,7 +220,7 @@ Public Class UserManager
         End Select
 
         item.SubItems(3).Text = TickToTimeStr(u.Tick)
-        DoThis = True
+        LockChecks = True
     End Sub
 
     Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
