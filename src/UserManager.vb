@@ -31,7 +31,7 @@ Public Class UserManager
     Private users As New KissData.AppUsers
     Protected LockChecks As Boolean = True
 
-    Private Delegate Sub DoIt_Invoker()
+    Private Delegate Sub ShowTime_Invoker()
 
     Private Sub btnAdd2List_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAdd2List.Click
         ' Rows are not added here; the UserAdded handler adds them.
@@ -160,7 +160,7 @@ Public Class UserManager
         End If
     End Sub
 
-    Private Sub Doit()
+    Private Sub ShowTime()
         Label1.Text = Now.TimeOfDay.ToString()
     End Sub
 
