@@ -36,8 +36,7 @@ Public Class UserManager
     Private Sub btnAdd2List_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAdd2List.Click
         ' Rows are not added here; the UserAdded handler adds them.
         If fieldOk(txtUserName) AndAlso fieldOk(txtPassword) AndAlso Not UserExists() Then
-            Dim k As KissData.AppUsers.User = users.Add(txtUserName.Text)
-            k.Password = txtPassword.Text
+            users.Add(txtUserName.Text).Password = txtPassword.Text
         End If
         ' The fields are cleared whether or not the user was added.
         ClearAll()
