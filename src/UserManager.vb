@@ -212,9 +212,9 @@ Public Class UserManager
         LockChecks = False
         ' Exact text match; any other status leaves the check box as it was.
         Select Case _status(0)
-            Case "Status: username=ok password=ok"
+            Case YouTube.Uploader.msgOK
                 item.Checked = True
-            Case "Status: username or password is not recognized."
+            Case YouTube.Uploader.msgNG
                 item.Checked = False
         End Select
 
