@@ -47,9 +47,9 @@ Public Class UrlList
     End Sub
 
     Private Sub btnClipText_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClipText.Click
-        Dim Homepage As String = My.Computer.Clipboard.GetText
-        If Homepage = "" Then Exit Sub
-        chkLstURLs.Items.Add(Homepage)
+        Dim clipText As String = My.Computer.Clipboard.GetText
+        If clipText = "" Then Exit Sub
+        chkLstURLs.Items.Add(clipText)
     End Sub
 #End Region
 
