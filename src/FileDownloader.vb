@@ -53,12 +53,12 @@ Public Class FileDownloader
 
     Protected Sub GetFile()
         Try
-            Dim getFileResponse As WebRequest = WebRequest.Create(iUri)
-            getFileResponse.CachePolicy = New System.Net.Cache.RequestCachePolicy(iCacheType)
-            If Credential IsNot Nothing Then getFileResponse.Credentials = Credential
+            Dim getFileRequest As WebRequest = WebRequest.Create(iUri)
+            getFileRequest.CachePolicy = New System.Net.Cache.RequestCachePolicy(iCacheType)
+            If Credential IsNot Nothing Then getFileRequest.Credentials = Credential
 
-            Using rqsResponse As WebResponse = getFileResponse.GetResponse
-                Using responseStream As Stream = getFileResponse.GetResponse.GetResponseStream
+            Using rqsResponse As WebResponse = getFileRequest.GetResponse
+                Using responseStream As Stream = getFileRequest.GetResponse.GetResponseStream
                     iTotalBytesToReceive = rqsResponse.ContentLength
                     Using responseReader As New BinaryReader(responseStream)
                         Using InStream As New FileStream(SaveAsFilename, FileMode.Create)
