@@ -65,7 +65,7 @@ Public Class UpdateGui
         lblTimeLeft.Text = String.Format("Time Remaining: {0}", TimeSpan.FromSeconds(e.SecsRemaining).ToString)
 
     End Sub
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
+    Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
 
         If download Is Nothing Then Exit Sub
 
