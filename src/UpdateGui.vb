@@ -162,9 +162,7 @@ Public Class UpdateGui
     Public Function GetOnlineVersion() As Version
 
         Reader = New KissDejaVu.Data.DataReader(New KissDejaVu.Data.ftpServer(ftpAddress, "Update.xml", "USERNAME", "PASSWORD"))
-        Dim Version As New Version(Reader.GetDataItem(DataItem.ItemIDs.ProductVersion).Value)
-
-        Return Version
+        Return New Version(Reader.GetDataItem(DataItem.ItemIDs.ProductVersion).Value)
 
     End Function
 
