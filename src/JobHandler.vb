@@ -27,9 +27,7 @@ Public Class JobHandler
     Try
       Dim outLine As String = ""
       objSr = File.CreateText(filenameOrStringData)
-      Dim bb As String = AppInfo.version.ToString
-      Dim head As String = "<FileVersion=" + bb + ">"
-      objSr.WriteLine(head)
+      objSr.WriteLine("<FileVersion=" + AppInfo.version.ToString + ">")
       For Each row As DataGridViewRow In MyDataGrid.Rows
 
         For Each cell As DataGridViewCell In row.Cells
