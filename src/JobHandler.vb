@@ -27,7 +27,7 @@ Public Class JobHandler
     Try
       Dim outLine As String = ""
       objSr = File.CreateText(filenameOrStringData)
-      objSr.WriteLine("<FileVersion=" + AppInfo.version.ToString + ">")
+      objSr.WriteLine(MyConst.fVersionStr + AppInfo.version.ToString + ">")
       For Each row As DataGridViewRow In MyDataGrid.Rows
 
         For Each cell As DataGridViewCell In row.Cells
