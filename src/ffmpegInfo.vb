@@ -231,15 +231,15 @@ err_:
         Return getInfo(Resolution() & "±", "x", "±")
     End Function
     Function vBitRate() As String
-        Dim VideobitRate As Integer
+        Dim AudioBitRate As Integer
         Dim ProgramBitRate As Integer
 
         Try
             Integer.TryParse(getInfo(Program, "bitrate: ", " kb/s"), ProgramBitRate)
-            ' VideobitRate holds the audio bitrate here. 1500 − 192 = 1308. The result is
+            ' The video bitrate is the program's less the audio's: 1500 − 192 = 1308. The result is
             ' "N\A" unless the audio figure is smaller.
-            Integer.TryParse(aBitRate(), VideobitRate)
-            If VideobitRate < ProgramBitRate Then Return CStr(ProgramBitRate - VideobitRate)
+            Integer.TryParse(aBitRate(), AudioBitRate)
+            If AudioBitRate < ProgramBitRate Then Return CStr(ProgramBitRate - AudioBitRate)
 
         Catch
         End Try
