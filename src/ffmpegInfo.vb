@@ -122,8 +122,7 @@ err_:
         Try
             If LengthInSeconds <= 0 Then
                 Dim t As TimeSpan
-                Dim str As String = getInfo(Program, "Duration: ", ",")
-                TimeSpan.TryParse(str, t)
+                TimeSpan.TryParse(getInfo(Program, "Duration: ", ","), t)
                 Return t.TotalSeconds
             Else : Return LengthInSeconds
             End If
@@ -137,8 +136,7 @@ err_:
         Try
             Dim t As TimeSpan
             ' "00:01:30.50" gives 90500.
-            Dim str As String = getInfo(Program, "Duration: ", ",")
-            TimeSpan.TryParse(str, t)
+            TimeSpan.TryParse(getInfo(Program, "Duration: ", ","), t)
 
             Return t.TotalMilliseconds
         Catch ex As InvalidCastException
