@@ -19,9 +19,9 @@ Public Class ProcessConsole
         End If
     End Sub
 
-    Private Sub UpdateConsole(ByVal OuputData As String)
+    Private Sub UpdateConsole(ByVal OutputData As String)
         ' A Nothing line, as sent when ffmpeg's stream closes, appends only a line break.
-        txtConsoleOutput.AppendText(OuputData + vbNewLine)
+        txtConsoleOutput.AppendText(OutputData + vbNewLine)
     End Sub
 
     Private Sub btnCopyToClpBrd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCopyToClpBrd.Click
@@ -49,7 +49,7 @@ Public Class ProcessConsole
             Return If(IsNothing(txtConsoleOutput) OrElse (txtConsoleOutput.IsHandleCreated = False), False, True)
         End Get
     End Property
-    Private Delegate Sub UpdateConsole_Invoker(ByVal OuputData As String)
+    Private Delegate Sub UpdateConsole_Invoker(ByVal OutputData As String)
 End Class
 
 Public Module ConsoleData
