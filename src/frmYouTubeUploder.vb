@@ -157,17 +157,17 @@ Public NotInheritable Class frmYouTubeUploder
     End Function
 
     Private Function MediaInfoFieldsOK() As Boolean
-        Dim itemTemp() As TextBox = {Me.txtTitle, Me.txtDescription, Me.txtTags}
+        Dim fields() As TextBox = {Me.txtTitle, Me.txtDescription, Me.txtTags}
         Dim OK As Boolean = True
         Dim i As Integer
         ' Every field is checked, so each bad field gets its own error, and focus ends on the last
         ' bad one.
-        For i = 0 To itemTemp.GetUpperBound(0)
+        For i = 0 To fields.GetUpperBound(0)
             ' Any run of three non-space characters passes, so "123" is accepted and "ab cd" is
             ' not.
-            If Not System.Text.RegularExpressions.Regex.IsMatch(itemTemp(i).Text, "\S{3,}") Then
-                ep.SetError(itemTemp(i), "Field must contain at least 1 word with 3 or more letters.")
-                itemTemp(i).Focus()
+            If Not System.Text.RegularExpressions.Regex.IsMatch(fields(i).Text, "\S{3,}") Then
+                ep.SetError(fields(i), "Field must contain at least 1 word with 3 or more letters.")
+                fields(i).Focus()
 
                 OK = False
             End If
