@@ -187,10 +187,10 @@ Public NotInheritable Class frmYouTubeUploder
     End Function
 
     Public Sub ResetFields()
-        Dim sitem As Control
-        For Each sitem In Me.Controls
-            If TypeOf (sitem) Is TextBox Then
-                sitem.Text = ""
+        Dim ctrl As Control
+        For Each ctrl In Me.Controls
+            If TypeOf (ctrl) Is TextBox Then
+                ctrl.Text = ""
             End If
         Next
     End Sub
