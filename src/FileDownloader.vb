@@ -30,7 +30,7 @@ Public Class FileDownloader
     Protected Shared iDownloadOk As Boolean
     Protected Shared iDownloadCanceled As Boolean
 
-    Protected Sub ResetSharedVaribles()
+    Protected Sub ResetSharedVariables()
         iTotalBytesToReceive = 0
         iTotalBytesReceived = 0
         iTotalmilliSeconds = 0
@@ -42,7 +42,7 @@ Public Class FileDownloader
     End Sub
 
     Public Sub New(ByVal uri As String, ByVal SaveAs As String, ByVal Credential As NetworkCredential)
-        ResetSharedVaribles()
+        ResetSharedVariables()
         iUri = New Uri(uri)
         ' The last URI segment is the name shown in progress events. A trailing slash stays part
         ' of it.
@@ -53,12 +53,12 @@ Public Class FileDownloader
 
     Protected Sub GetFile()
         Try
-            Dim getFileResponse As WebRequest = WebRequest.Create(iUri)
-            getFileResponse.CachePolicy = New System.Net.Cache.RequestCachePolicy(iCacheType)
-            If Credential IsNot Nothing Then getFileResponse.Credentials = Credential
+            Dim getFileRequest As WebRequest = WebRequest.Create(iUri)
+            getFileRequest.CachePolicy = New System.Net.Cache.RequestCachePolicy(iCacheType)
+            If Credential IsNot Nothing Then getFileRequest.Credentials = Credential
 
-            Using rqsResponse As WebResponse = getFileResponse.GetResponse
-                Using responseStream As Stream = getFileResponse.GetResponse.GetResponseStream
+            Using rqsResponse As WebResponse = getFileRequest.GetResponse
+                Using responseStream As Stream = getFileRequest.GetResponse.GetResponseStream
                     iTotalBytesToReceive = rqsResponse.ContentLength
                     Using responseReader As New BinaryReader(responseStream)
                         Using InStream As New FileStream(SaveAsFilename, FileMode.Create)
@@ -84,11 +84,11 @@ Public Class FileDownloader
                                         iTotalBytesReceived = InStream.Length
                                         iTotalmilliSeconds = sWatch.ElapsedMilliseconds
                                         If Me.SyncForm Is Nothing Then
-                                            FireOnProgessEvent()
+                                            FireOnProgressEvent()
                                         Else
                                             ' Invoke blocks the worker until the UI thread has
                                             ' handled the progress event.
-                                            Me.SyncForm.Invoke(New FireOnProgessEvent_Invoker(AddressOf FireOnProgessEvent))
+                                            Me.SyncForm.Invoke(New FireOnProgressEvent_Invoker(AddressOf FireOnProgressEvent))
                                         End If
                                     End If
                                 Loop While iTotalBytesReceived < iTotalBytesToReceive OrElse (iTotalBytesToReceive < 0 AndAlso block.Length = byteSize)
@@ -138,7 +138,7 @@ Public Class FileDownloader
     ''' <summary>
     ''' If the target form is gone, progress falls back to signalling done.
     ''' </summary>
-    Protected Sub FireOnProgessEvent() ' Should be called from main form
+    Protected Sub FireOnProgressEvent() ' Should be called from main form
         Try
             RaiseEvent OnProgress(New DownloadEventsArgs)
         Catch ex As ObjectDisposedException
@@ -254,6 +254,6 @@ Public Class FileDownloader
     End Class
 
     Protected Delegate Sub FireOnDownloadDoneEvent_Invoker()
-    Protected Delegate Sub FireOnProgessEvent_Invoker()
+    Protected Delegate Sub FireOnProgressEvent_Invoker()
     Protected Delegate Sub GetFile_Invoker()
 End Class

@@ -65,7 +65,7 @@ Public Class UpdateGui
         lblTimeLeft.Text = String.Format("Time Remaining: {0}", TimeSpan.FromSeconds(e.SecsRemaining).ToString)
 
     End Sub
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
+    Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
 
         If download Is Nothing Then Exit Sub
 
@@ -162,9 +162,7 @@ Public Class UpdateGui
     Public Function GetOnlineVersion() As Version
 
         Reader = New KissDejaVu.Data.DataReader(New KissDejaVu.Data.ftpServer(ftpAddress, "Update.xml", "USERNAME", "PASSWORD"))
-        Dim Version As New Version(Reader.GetDataItem(DataItem.ItemIDs.ProductVersion).Value)
-
-        Return Version
+        Return New Version(Reader.GetDataItem(DataItem.ItemIDs.ProductVersion).Value)
 
     End Function
 

@@ -29,15 +29,14 @@ Public Class UserManager
     Protected Const NotAuthStr As String = "Not Authorized"
 
     Private users As New KissData.AppUsers
-    Protected DoThis As Boolean = True
+    Protected LockChecks As Boolean = True
 
-    Private Delegate Sub DoIt_Invoker()
+    Private Delegate Sub ShowTime_Invoker()
 
     Private Sub btnAdd2List_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAdd2List.Click
         ' Rows are not added here; the UserAdded handler adds them.
         If fieldOk(txtUserName) AndAlso fieldOk(txtPassword) AndAlso Not UserExists() Then
-            Dim k As KissData.AppUsers.User = users.Add(txtUserName.Text)
-            k.Password = txtPassword.Text
+            users.Add(txtUserName.Text).Password = txtPassword.Text
         End If
         ' The fields are cleared whether or not the user was added.
         ClearAll()
@@ -151,16 +150,16 @@ Public Class UserManager
     End Sub
 
     ''' <summary>
-    ''' While DoThis is True, clicks cannot change a check box; only CheckItems, which clears the
+    ''' While LockChecks is True, clicks cannot change a check box; only CheckItems, which clears the
     ''' flag, sets the check state.
     ''' </summary>
     Private Sub lstUser_ItemCheck(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs) Handles lstUser.ItemCheck
-        If DoThis Then
+        If LockChecks Then
             e.NewValue = e.CurrentValue
         End If
     End Sub
 
-    Private Sub Doit()
+    Private Sub ShowTime()
         Label1.Text = Now.TimeOfDay.ToString()
     End Sub
 
@@ -210,17 +209,17 @@ Public Class UserManager
 
         EndWait()
         ' Must be cleared before setting Checked, or lstUser_ItemCheck would undo the change.
-        DoThis = False
+        LockChecks = False
         ' Exact text match; any other status leaves the check box as it was.
         Select Case _status(0)
-            Case "Status: username=ok password=ok"
+            Case YouTube.Uploader.msgOK
                 item.Checked = True
-            Case "Status: username or password is not recognized."
+            Case YouTube.Uploader.msgNG
                 item.Checked = False
         End Select
 
         item.SubItems(3).Text = TickToTimeStr(u.Tick)
-        DoThis = True
+        LockChecks = True
     End Sub
 
     Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click

@@ -122,8 +122,7 @@ err_:
         Try
             If LengthInSeconds <= 0 Then
                 Dim t As TimeSpan
-                Dim str As String = getInfo(Program, "Duration: ", ",")
-                TimeSpan.TryParse(str, t)
+                TimeSpan.TryParse(getInfo(Program, "Duration: ", ","), t)
                 Return t.TotalSeconds
             Else : Return LengthInSeconds
             End If
@@ -137,8 +136,7 @@ err_:
         Try
             Dim t As TimeSpan
             ' "00:01:30.50" gives 90500.
-            Dim str As String = getInfo(Program, "Duration: ", ",")
-            TimeSpan.TryParse(str, t)
+            TimeSpan.TryParse(getInfo(Program, "Duration: ", ","), t)
 
             Return t.TotalMilliseconds
         Catch ex As InvalidCastException
@@ -231,15 +229,15 @@ err_:
         Return getInfo(Resolution() & "±", "x", "±")
     End Function
     Function vBitRate() As String
-        Dim VideobitRate As Integer
+        Dim AudioBitRate As Integer
         Dim ProgramBitRate As Integer
 
         Try
             Integer.TryParse(getInfo(Program, "bitrate: ", " kb/s"), ProgramBitRate)
-            ' VideobitRate holds the audio bitrate here. 1500 − 192 = 1308. The result is
+            ' The video bitrate is the program's less the audio's: 1500 − 192 = 1308. The result is
             ' "N\A" unless the audio figure is smaller.
-            Integer.TryParse(aBitRate(), VideobitRate)
-            If VideobitRate < ProgramBitRate Then Return CStr(ProgramBitRate - VideobitRate)
+            Integer.TryParse(aBitRate(), AudioBitRate)
+            If AudioBitRate < ProgramBitRate Then Return CStr(ProgramBitRate - AudioBitRate)
 
         Catch
         End Try

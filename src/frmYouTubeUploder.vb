@@ -7,7 +7,7 @@ Public NotInheritable Class frmYouTubeUploder
     ''' This runs at construction, before Load, and fails if Mods.srcFileTypes is empty, because
     ''' LastIndexOf then returns -1.
     ''' </summary>
-    Private GetFilters As String = FilterBuilder()
+    Private FileFilter As String = FilterBuilder()
     Private ep As ErrorProvider
     Private MainFormPreset As Mods.frameJobType
     Private filesSelected As New List(Of String)
@@ -112,24 +112,22 @@ Public NotInheritable Class frmYouTubeUploder
     ''' </summary>
     Private Function FilterBuilder() As String
         Dim gf As String = ""
-        Dim sitem2 As String = ""
-        Dim sitem1 As String = ""
+        Dim typeList As String = ""
         For Each ext As String In Mods.srcFileTypes
-            sitem1 = "*" & ext & ";"
-            gf += sitem1
+            gf += "*" & ext & ";"
         Next
-        sitem2 = gf.Replace(";", ", ")
+        typeList = gf.Replace(";", ", ")
         gf = gf.Remove(gf.LastIndexOf(";"), 1).Trim
-        sitem2 = sitem2.Remove(sitem2.LastIndexOf(","), 1).Trim
+        typeList = typeList.Remove(typeList.LastIndexOf(","), 1).Trim
 
-        Return String.Format("Media Types({0})|{1}", sitem2, gf)
+        Return String.Format("Media Types({0})|{1}", typeList, gf)
     End Function
 
     Private Sub btnSrcPath_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowse1.Click
 
         Dim ofile As New OpenFileDialog
         With ofile
-            .Filter = GetFilters
+            .Filter = FileFilter
             .RestoreDirectory = True
             .Multiselect = False
             .Title = String.Format("Browse for file types: {0}", Mods.strFileTypes(Mods.srcFileTypes))
@@ -159,17 +157,17 @@ Public NotInheritable Class frmYouTubeUploder
     End Function
 
     Private Function MediaInfoFieldsOK() As Boolean
-        Dim itemTemp() As TextBox = {Me.txtTitle, Me.txtDescription, Me.txtTags}
+        Dim fields() As TextBox = {Me.txtTitle, Me.txtDescription, Me.txtTags}
         Dim OK As Boolean = True
         Dim i As Integer
         ' Every field is checked, so each bad field gets its own error, and focus ends on the last
         ' bad one.
-        For i = 0 To itemTemp.GetUpperBound(0)
+        For i = 0 To fields.GetUpperBound(0)
             ' Any run of three non-space characters passes, so "123" is accepted and "ab cd" is
             ' not.
-            If Not System.Text.RegularExpressions.Regex.IsMatch(itemTemp(i).Text, "\S{3,}") Then
-                ep.SetError(itemTemp(i), "Field must contain at least 1 word with 3 or more letters.")
-                itemTemp(i).Focus()
+            If Not System.Text.RegularExpressions.Regex.IsMatch(fields(i).Text, "\S{3,}") Then
+                ep.SetError(fields(i), "Field must contain at least 1 word with 3 or more letters.")
+                fields(i).Focus()
 
                 OK = False
             End If
@@ -189,10 +187,10 @@ Public NotInheritable Class frmYouTubeUploder
     End Function
 
     Public Sub ResetFields()
-        Dim sitem As Control
-        For Each sitem In Me.Controls
-            If TypeOf (sitem) Is TextBox Then
-                sitem.Text = ""
+        Dim ctrl As Control
+        For Each ctrl In Me.Controls
+            If TypeOf (ctrl) Is TextBox Then
+                ctrl.Text = ""
             End If
         Next
     End Sub

@@ -12,22 +12,22 @@ Namespace Data
 Public Structure ftpServer
     Public Address As String
     Public Filename As String
-    Public Credetials As NetworkCredential
+    Public Credentials As NetworkCredential
 
     ''' <summary>
-    ''' Every constructor goes through here, so Credetials always holds a new NetworkCredential.
+    ''' Every constructor goes through here, so Credentials always holds a new NetworkCredential.
     ''' Empty user name and password are used when none are given.
     ''' </summary>
     Private Sub Builder(ByVal address As String, ByVal fileName As String, Optional ByVal Username As String = "", Optional ByVal Password As String = "")
         Me.Address = address
         Me.Filename = fileName
-        Me.Credetials = New System.Net.NetworkCredential(Username, Password)
+        Me.Credentials = New System.Net.NetworkCredential(Username, Password)
     End Sub
 
-    Public Sub New(ByVal address As String, ByVal fileName As String, ByVal Credetials As System.Net.NetworkCredential)
+    Public Sub New(ByVal address As String, ByVal fileName As String, ByVal Credentials As System.Net.NetworkCredential)
         ' Only UserName and Password are copied into the new credential, so any domain on the
         ' given credential is not carried over.
-        Builder(address, fileName, Credetials.UserName, Credetials.Password)
+        Builder(address, fileName, Credentials.UserName, Credentials.Password)
     End Sub
 
     Public Sub New(ByVal address As String, ByVal fileName As String, ByVal Username As String, ByVal Password As String)
@@ -84,7 +84,7 @@ Public Class DataReader
 
         Dim URI As New Uri(String.Format("{0}/{1}", ftp_Server.Address, ftp_Server.Filename))
         Dim reqFTP As System.Net.FtpWebRequest = WebRequest.Create(URI)
-        reqFTP.Credentials = ftp_Server.Credetials
+        reqFTP.Credentials = ftp_Server.Credentials
         ' Revalidate makes any cached copy be checked against the server before it is used.
         reqFTP.CachePolicy = New System.Net.Cache.RequestCachePolicy(System.Net.Cache.RequestCacheLevel.Revalidate)
 
@@ -156,19 +156,19 @@ Public Class DataWriter
         xmlDoc.AppendChild(xmlDeclaration)
 
         'II.a Create a new Root XmlElement and append it to the XmlDocument
-        rootNode = CType(xmlDoc.CreateElement(RootNodeName), XmlElement)
+        rootNode = xmlDoc.CreateElement(RootNodeName)
         xmlDoc.AppendChild(rootNode)
     End Sub
 
     Private Function CreateChildNode(ByVal itemName As String, ByVal itemValue As String) As XmlElement
-        Dim xRoot As XmlElement
+        Dim xChild As XmlElement
         'II.b  Create a new Child XmlElement, set its atributes(name, value) and text value, and add it as a child to the RootNode
-        xRoot = CType(rootNode.AppendChild(xmlDoc.CreateElement(ChildNodeName)), XmlElement)
+        xChild = CType(rootNode.AppendChild(xmlDoc.CreateElement(ChildNodeName)), XmlElement)
         'III. Set attributes on XmlNodee.
-        xRoot.SetAttribute("name", itemName)
-        xRoot.InnerText = itemValue
+        xChild.SetAttribute("name", itemName)
+        xChild.InnerText = itemValue
 
-        Return xRoot
+        Return xChild
     End Function
 
     Public Sub Add(ByVal itemName As String, ByVal itemValue As String)
@@ -190,8 +190,8 @@ Public Class DataWriter
     ''' <summary>
     ''' ByRef so the caller's string receives the document text, declaration included.
     ''' </summary>
-    Public Sub SaveTo(ByRef varible As String)
-        varible = xmlDoc.InnerXml
+    Public Sub SaveTo(ByRef xmlText As String)
+        xmlText = xmlDoc.InnerXml
     End Sub
 
     Public Sub SaveTo(ByVal ftpserver As ftpServer)
@@ -200,7 +200,7 @@ Public Class DataWriter
         Dim reqFTP As System.Net.FtpWebRequest = WebRequest.Create(URI)
         reqFTP.Method = WebRequestMethods.Ftp.UploadFile
         reqFTP.CachePolicy = New System.Net.Cache.RequestCachePolicy(System.Net.Cache.RequestCacheLevel.Revalidate)
-        reqFTP.Credentials = ftpserver.Credetials
+        reqFTP.Credentials = ftpserver.Credentials
 
         ' The document is written straight into the FTP upload stream and is not kept locally.
         Using requestStream As Stream = reqFTP.GetRequestStream

@@ -100,10 +100,10 @@ Public Class KissData
 #Region "AppSettings"
 
     Public Shared Function AddSetting(ByVal setting As eSetting) As AppSettings.AppSetting
-        Dim cSettings As New AppSettings
+        Dim c As New AppSettings
         ' With Overwrite True, an existing setting is deleted and recreated empty, so its stored
         ' Value is lost.
-        AddSetting = cSettings.Add(setting, True)
+        AddSetting = c.Add(setting, True)
         KissData.SaveToDisk()
     End Function
 
@@ -130,8 +130,8 @@ Public Class KissData
     End Sub
 
     Public Shared Function GetAllSettings() As AppSettings.AppSetting()
-        Dim CMenu As New AppSettings
-        GetAllSettings = CMenu.GetAllSettings()
+        Dim c As New AppSettings
+        GetAllSettings = c.GetAllSettings()
     End Function
     ''' <summary>
     ''' Member names are stored as the "name" attribute, so renaming a member leaves stored settings
@@ -223,14 +223,14 @@ Public Class KissData
 
         Public ReadOnly Property GetAllSettings() As AppSetting()
             Get
-                Dim usrs As New List(Of AppSetting)
+                Dim settings As New List(Of AppSetting)
                 Dim sts_Node As XmlNode = xDoc.SelectSingleNode(cSettingsNode)
                 For Each n As XmlNode In sts_Node.ChildNodes
                     ' Assumes every child is an element whose first attribute is its name.
-                    usrs.Add(New AppSetting(n.Attributes(AppSettings.attribSettingName).Value))
+                    settings.Add(New AppSetting(n.Attributes(AppSettings.attribSettingName).Value))
                 Next
 
-                Return usrs.ToArray()
+                Return settings.ToArray()
             End Get
         End Property
 
@@ -277,8 +277,6 @@ Public Class KissData
                 Return ""
             End Function
             Protected Sub SetValue(ByVal SettingName As String, ByVal SettingValue As String)
-                Dim u As XmlNode = xDoc.SelectSingleNode(cUserNode)
-
                 Dim us As XmlNode = xDoc.SelectSingleNode(String.Format("{0}[@name='{1}']", cSettingNode, iSettingName))
                 Dim use As XmlNode = xDoc.CreateElement(SettingName)
                 use.InnerText = SettingValue
@@ -480,8 +478,6 @@ Public Class KissData
             End Function
 
             Private Sub SetValue(ByVal SettingName As String, ByVal SettingValue As String)
-                Dim u As XmlNode = xDoc.SelectSingleNode(cUserNode)
-
                 Dim us As XmlNode = FindUser(iusername)
                 Dim use As XmlNode = xDoc.CreateElement(SettingName)
                 use.InnerText = SettingValue

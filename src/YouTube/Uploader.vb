@@ -11,7 +11,7 @@ Public Class Uploader
     ''' When False, a failed login in IsAuthorized(User) returns False instead of raising a
     ''' descriptive WebException; GetAuthToken relies on this.
     ''' </summary>
-    Protected RunThisCode As Boolean = True
+    Protected RaiseLoginErrors As Boolean = True
 
     Public Event OnProgress(ByVal sender As Object, _
                         ByVal e As YouTubeUploadEventsArgs)
@@ -144,14 +144,13 @@ Public Class Uploader
     Public Shared Function GetAuthToken(ByVal username As String) As String()
         Dim msg As String
         Dim vUploader As New Uploader
-        vUploader.RunThisCode = False
-        Dim result As Boolean = vUploader.IsAuthorized(username)
-        If result Then
+        vUploader.RaiseLoginErrors = False
+        If vUploader.IsAuthorized(username) Then
             msg = msgOK
         Else
             msg = msgNG
         End If
-        vUploader.RunThisCode = True
+        vUploader.RaiseLoginErrors = True
         Return New String() {msg, vUploader.authStr}
     End Function
 
@@ -163,8 +162,8 @@ Public Class Uploader
     Public Function IsAuthorized() As Boolean
         Dim curTime As DateTime = Now
         Dim ticksSpanned As Long = curTime.Ticks - CLng(curUser.Tick)
-        Dim timapspanned As TimeSpan = TimeSpan.FromTicks(ticksSpanned)
-        Dim totaldays As Double = timapspanned.TotalDays
+        Dim timeSpanned As TimeSpan = TimeSpan.FromTicks(ticksSpanned)
+        Dim totaldays As Double = timeSpanned.TotalDays
 
         If totaldays >= 0 AndAlso totaldays <= 1 Then
             authStr = curUser.AuthString
@@ -206,9 +205,9 @@ Public Class Uploader
             End Using
 
         Catch ex As WebException
-            ' A descriptive exception is only raised when RunThisCode is set and the server sent
+            ' A descriptive exception is only raised when RaiseLoginErrors is set and the server sent
             ' an error body. Otherwise the result is False.
-            If RunThisCode AndAlso ex.Response IsNot Nothing Then
+            If RaiseLoginErrors AndAlso ex.Response IsNot Nothing Then
                 Using dataStreamEx As Stream = ex.Response.GetResponseStream
                     AuthErrHandler(New StreamReader(dataStreamEx).ReadToEnd)
                 End Using
@@ -226,15 +225,15 @@ Public Class Uploader
 
         Dim lines As String() = response.Split(New Char() {ControlChars.Lf})
         Dim keyvalue As String()
-        Dim i As String
-        For Each i In lines
-            keyvalue = i.Split(New Char() {"="c})
+        Dim line As String
+        For Each line In lines
+            keyvalue = line.Split(New Char() {"="c})
 
             If keyvalue.Length = 2 AndAlso keyvalue(0) = "Auth" Then
                 ' returns authentication token
                 Return keyvalue(1)
             End If
-        Next i
+        Next line
 
         'if we got this far we failed
         Return ""
@@ -339,15 +338,15 @@ Public Class Uploader
         Me.keywords = keywords
         Me.videoFileName = videoFileName
         Me.curUser = users(username)
-        ResetSharedVaribles()
+        ResetSharedVariables()
         SyncFrm = SyncForm
     End Sub
 
     Protected Sub New()
-        ResetSharedVaribles()
+        ResetSharedVariables()
     End Sub
 
-    Private Sub ResetSharedVaribles()
+    Private Sub ResetSharedVariables()
         iTotalBytesToSend = 0
         iTotalBytesSent = 0
         iTotalmilliSeconds = 0
@@ -371,7 +370,7 @@ Public Class Uploader
                 Dim readers As BinaryReader() = New BinaryReader() {mime, content, footer}
                 ' The length must be known before GetRequestStream, because ContentLength cannot
                 ' change once writing starts.
-                iTotalBytesToSend = CType(mime.BaseStream.Length + content.BaseStream.Length + footer.BaseStream.Length, Long)
+                iTotalBytesToSend = mime.BaseStream.Length + content.BaseStream.Length + footer.BaseStream.Length
                 ' Initialize the request object and stream to YouTube
                 Dim request As HttpWebRequest = CType(WebRequest.Create(String.Format(My.Settings.sYouTubeUploadUrl, curUser.Username)), HttpWebRequest)
                 request.Method = "POST"
@@ -479,7 +478,7 @@ Public Class Uploader
         RaiseEvent OnProgress(Me, New YouTubeUploadEventsArgs)
     End Sub
 
-    Private Delegate Sub Progess_Invoker()
+    Private Delegate Sub Progress_Invoker()
 
     Private Property TotalBytesSent() As Long
         Get
@@ -487,7 +486,7 @@ Public Class Uploader
         End Get
         Set(ByVal value As Long)
             iTotalBytesSent = value
-            SyncFrm.Invoke(New Progess_Invoker(AddressOf Progress))
+            SyncFrm.Invoke(New Progress_Invoker(AddressOf Progress))
         End Set
     End Property
     Private Delegate Sub RaiseUploadDoneEvent_Invoker()
@@ -543,7 +542,7 @@ Public Class Uploader
         Public ReadOnly Property TransRate() As Double
             Get
                 If iTotalmilliSeconds >= 0 Then
-                    Return CType(Math.Round(CType(iTotalBytesSent, Double) / CType(iTotalmilliSeconds, Double), 3), Double)
+                    Return Math.Round(CType(iTotalBytesSent, Double) / CType(iTotalmilliSeconds, Double), 3)
                 Else : Return Nothing
                 End If
             End Get
@@ -552,7 +551,7 @@ Public Class Uploader
             Get
                 ' Estimated total time minus elapsed time. Example: 10,000,000 bytes at 500
                 ' bytes/ms is 20 s; after 10,000 ms this gives 10.
-                Return CType(Math.Round((iTotalBytesToSend / (Me.TransRate * 1000)) - (iTotalmilliSeconds / 1000), 0), Double)
+                Return Math.Round((iTotalBytesToSend / (Me.TransRate * 1000)) - (iTotalmilliSeconds / 1000), 0)
             End Get
         End Property
     End Class
@@ -564,8 +563,7 @@ Public Class Uploader
         ReadOnly Property VideoUrl() As String
             Get
                 Dim matches As Match = Regex.Match(responseString, videoNamePattern, RegexOptions.IgnoreCase)
-                Dim video As String = matches.Value
-                Return "http://www.youtube.com/watch?v=" & video
+                Return "http://www.youtube.com/watch?v=" & matches.Value
             End Get
         End Property
     End Class
