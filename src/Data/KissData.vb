@@ -277,6 +277,8 @@ Public Class KissData
                 Return ""
             End Function
             Protected Sub SetValue(ByVal SettingName As String, ByVal SettingValue As String)
+                Dim u As XmlNode = xDoc.SelectSingleNode(cUserNode)
+
                 Dim us As XmlNode = xDoc.SelectSingleNode(String.Format("{0}[@name='{1}']", cSettingNode, iSettingName))
                 Dim use As XmlNode = xDoc.CreateElement(SettingName)
                 use.InnerText = SettingValue
@@ -478,6 +480,8 @@ Public Class KissData
             End Function
 
             Private Sub SetValue(ByVal SettingName As String, ByVal SettingValue As String)
+                Dim u As XmlNode = xDoc.SelectSingleNode(cUserNode)
+
                 Dim us As XmlNode = FindUser(iusername)
                 Dim use As XmlNode = xDoc.CreateElement(SettingName)
                 use.InnerText = SettingValue
