@@ -1,7 +1,7 @@
 Imports System.Reflection
 Partial Public Class frmDvdAuthor
 
-    Private savedSettings As New SavedSettings
+    Private screenSettings As New SavedSettings
     ''' <summary>
     ''' Indexed by tab Tag: 0 is NTSC 4:3, 1 is NTSC 16:9, 2 is PAL 4:3 and 3 is PAL 16:9.
     ''' </summary>
@@ -43,20 +43,20 @@ Partial Public Class frmDvdAuthor
         Dim ext_Sett As New Theme
         Dim ScreenTypeHolder As Integer
         For ScreenTypeHolder = 0 To CustomTextHolder.GetUpperBound(0)
-            CustomTextHolder(ScreenTypeHolder) = savedSettings(ScreenTypeHolder)
+            CustomTextHolder(ScreenTypeHolder) = screenSettings(ScreenTypeHolder)
             RectSettings(ScreenTypeHolder) = My.Settings.Item("TabSettings" & ScreenTypeHolder).ToString
-            BackGroundColorHolder(ScreenTypeHolder) = savedSettings.MyBackGroundColor(CByte(ScreenTypeHolder))
+            BackGroundColorHolder(ScreenTypeHolder) = screenSettings.MyBackGroundColor(CByte(ScreenTypeHolder))
         Next
         BuildThemeList()
       
-        bgm = New BackGroundMaker(FullSizeBackGround, savedSettings.MyBackGroundColor(255), ImageScaleHolder.ImageScale)
+        bgm = New BackGroundMaker(FullSizeBackGround, screenSettings.MyBackGroundColor(255), ImageScaleHolder.ImageScale)
         MyScreen.Type = CByte(tcBgSetup.SelectedTab.Tag)
         Dim txtMovieRect, txtPlayRect, txtExtraInfoRect As TextRectangle
         ' The location and font given here are placeholders. UpdateAll replaces them with the
         ' selected tab's stored values.
-        txtMovieRect = New TextRectangle(txtMovie, savedSettings.MovieText, Color.Empty, New Point(0, 0), Font, TextFormatFlags.NoClipping)
-        txtPlayRect = New TextRectangle(txtPlay, savedSettings.PlayText, Color.Empty, New Point(0, 0), Font, TextFormatFlags.NoClipping)
-        txtExtraInfoRect = New TextRectangle(txtExtraInfo, savedSettings(255), Color.Empty, New Point(0, 0), Font, TextFormatFlags.NoClipping)
+        txtMovieRect = New TextRectangle(txtMovie, screenSettings.MovieText, Color.Empty, New Point(0, 0), Font, TextFormatFlags.NoClipping)
+        txtPlayRect = New TextRectangle(txtPlay, screenSettings.PlayText, Color.Empty, New Point(0, 0), Font, TextFormatFlags.NoClipping)
+        txtExtraInfoRect = New TextRectangle(txtExtraInfo, screenSettings(255), Color.Empty, New Point(0, 0), Font, TextFormatFlags.NoClipping)
      
         bgm.tRectCollection.Add(txtMovieRect, txtMovie)
         bgm.tRectCollection.Add(txtPlayRect, txtPlay)
@@ -598,6 +598,6 @@ Partial Public Class frmDvdAuthor
         End If
     End Sub
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        MsgBox(savedSettings(tcBgSetup.SelectedTab.Tag) & " Memory " & CustomTextHolder(tcBgSetup.SelectedTab.Tag) & " - " & My.Settings.TabSettings0)
+        MsgBox(screenSettings(tcBgSetup.SelectedTab.Tag) & " Memory " & CustomTextHolder(tcBgSetup.SelectedTab.Tag) & " - " & My.Settings.TabSettings0)
     End Sub
 End Class
