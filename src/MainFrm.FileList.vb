@@ -356,8 +356,8 @@ Partial Friend Class MainFrm
     End Sub
 #Region "cmdAdd"
     ''' <summary>
-    ''' "cmdAdd_GetFocus" and "cmdAdd_LoseFocus"
-    ''' make ListBoxControl more Multi-Platform friendly.
+    ''' Added "cmdAdd_GetFocus" and "cmdAdd_LoseFocus"
+    ''' so ListBoxControl is more Multi-Platform friendly.
     ''' Enables "ClearAllSelections" when focus to "cmdAdd"
     ''' is enabled, "Enter" key is pressed and ListBoxControl
     ''' has focus.
