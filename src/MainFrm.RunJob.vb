@@ -323,14 +323,14 @@ case5:
                         strAudio = " -acodec copy -y "
                     End If
 
-                    Dim fultimate_VideoCode As String = ""
+                    Dim strAVOptions As String = ""
                     ' When the source has neither stream, the argument string stays empty.
                     If rr.HasAudioAndVideo Then
-                        fultimate_VideoCode = strVideo & strAudio
+                        strAVOptions = strVideo & strAudio
                     ElseIf rr.HasVideo Then
-                        fultimate_VideoCode = strVideo & " -an "
+                        strAVOptions = strVideo & " -an "
                     ElseIf rr.HasAudio Then
-                        fultimate_VideoCode = " -vn " & strAudio
+                        strAVOptions = " -vn " & strAudio
                     End If
 
                     ' The row status shows "P1", "P2" or nothing.
@@ -390,7 +390,7 @@ case5:
 
                             Else
                                 ' Dest is the encoded file that is moved or uploaded afterwards.
-                                Dest = ffmpegEncode(fultimate_VideoCode, fullpath, Filename, RunAnyExtension, jobVformat)
+                                Dest = ffmpegEncode(strAVOptions, fullpath, Filename, RunAnyExtension, jobVformat)
                                 ' The first pass is detected by matching the exact text built
                                 ' where the pass-1 flag is set, so both places must build it the
                                 ' same way or the second pass never runs. After switching to pass
@@ -432,7 +432,7 @@ case5:
                                 DG1.Invoke(New DG_CommentsNG_Invoker(AddressOf DG_CommentsNG), New Object() {"Re-encode/Demux", Job})
                                 Continue For
                             Else
-                                ffmpegEncode(fultimate_VideoCode, fullpath, Filename, False, "")
+                                ffmpegEncode(strAVOptions, fullpath, Filename, False, "")
 
                                 If strDoublePass = " -pass 1 -passlogfile " & strOut & Space(1) Then
                                     strDoublePass = " -pass 2 -passlogfile " & strOut & Space(1)
@@ -460,7 +460,7 @@ case5:
                                 DG1.Invoke(New DG_CommentsNG_Invoker(AddressOf DG_CommentsNG), New Object() {"Re-encode/Comskip", Job})
                                 Continue For
                             Else
-                                ffmpegEncode(fultimate_VideoCode, fullpath, Filename, False, "")
+                                ffmpegEncode(strAVOptions, fullpath, Filename, False, "")
 
                                 If strDoublePass = " -pass 1 -passlogfile " & strOut & Space(1) Then
                                     strDoublePass = " -pass 2 -passlogfile " & strOut & Space(1)
