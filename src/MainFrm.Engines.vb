@@ -386,7 +386,7 @@ Partial Class MainFrm
 
             ' This has to run after the move, because it searches MovieOutputDir for the .cpf
             ' file.
-            FixCutterManFiles(SrcFullPath, strFormat)
+            FixCuttermaranFiles(SrcFullPath, strFormat)
         Catch ex As Exception
             If TypeOf ex Is ProcessStoppedByUserException Then
                 Throw New ProcessStoppedByUserException("Process was cancelled by user.")
@@ -484,7 +484,7 @@ Partial Class MainFrm
 
     End Sub
 
-    Private Sub FixCutterManFiles(ByVal fileName As String, ByVal strFormat As String)
+    Private Sub FixCuttermaranFiles(ByVal fileName As String, ByVal strFormat As String)
         Try
             fileName = Path.GetFileNameWithoutExtension(fileName)
             ' The first file matching the name and .cpf is used. If there is none, txtCutlist(0)
