@@ -297,9 +297,9 @@ Partial Friend Class MainFrm
                 Case "- Ad(s)", "Encode", "Demux"
                     dgCellClicked.Value = (Not CBool(cValue)).ToString
                     Dim cEncode As DataGridViewCell = DG1.Item("Encode", rowIndex)
-                    Dim cAudio As DataGridViewCell = DG1.Item("- Ad(s)", rowIndex)
+                    Dim cAds As DataGridViewCell = DG1.Item("- Ad(s)", rowIndex)
                     Dim cDemux As DataGridViewCell = DG1.Item("Demux", rowIndex)
-                    Dim cellsValue As Byte = BinaryToByte(CBool(cDemux.Value), CBool(cAudio.Value), CBool(cEncode.Value))
+                    Dim cellsValue As Byte = BinaryToByte(CBool(cDemux.Value), CBool(cAds.Value), CBool(cEncode.Value))
 
                     ' If all three steps are now off, BinaryToByte gives zero and the clicked step
                     ' is switched back on.
