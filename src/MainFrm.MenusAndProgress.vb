@@ -207,8 +207,7 @@ Partial Friend Class MainFrm
                     ' width of 70, x = 100 - 35 = 65.
                     cmbItem1.Location = New Point(CInt(.Width / 2 - cmbItem1.Width / 2), 10)
                     cmbItem1.Items.Clear()
-                    Dim arrString() As String = {"On", "Off"}
-                    cmbItem1.Items.AddRange(arrString)
+                    cmbItem1.Items.AddRange(New String() {"On", "Off"})
 
                     If CBool(dgCell.Value) Then
                         cmbItem1.Text = "On"
