@@ -357,7 +357,7 @@ Partial Friend Class MainFrm
             ErrorLogger(ex, "")
         End Try
     End Sub
-    Private Sub cmbBitrate_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbVideoBitrate.SelectedValueChanged
+    Private Sub cmbVideoBitrate_SelectedValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbVideoBitrate.SelectedValueChanged
         Dim bitrate As Integer
         If Not IsNumeric(cmbVideoBitrate.Text) Then
             If cmbVideoBitrate.Text.ToUpper = "Same(VBR)".ToUpper Then
