@@ -10,7 +10,7 @@ Partial Friend Class MainFrm
 
 #Region "Button Add UserPreset, Delete UserPreset"
 
-    Private Sub addToScript_DropDownOpening(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuAddToScript.MouseHover
+    Private Sub mnuAddToScript_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuAddToScript.MouseHover
         ' The relative folder resolves against the current directory. The list is rebuilt on every
         ' hover so newly added scripts show up.
         Dim avs_Files As String() = Directory.GetFiles("Scripts", "*.avs", SearchOption.TopDirectoryOnly)
