@@ -167,7 +167,7 @@ Partial Friend Class MainFrm
         End Select
     End Function
 
-    Private Sub cmbPresets_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmbPresets.MouseDown
+    Private Sub cmbPresets_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmbPresets.MouseDown
         cmbPresets.Focus()
     End Sub
 
