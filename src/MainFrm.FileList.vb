@@ -47,7 +47,7 @@ Partial Friend Class MainFrm
         cmbPresets_SelectedIndexChanged(cmbPresets, e)
     End Sub
 
-    Private Sub txtSrcPath_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles _
+    Private Sub cmbSrcPath_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles _
                         cmbSrcPath.MouseHover, cmbOutputPath.MouseHover
         Dim cBox As ComboBox = CType(sender, ComboBox)
         MainToolTip.SetToolTip(cBox, cBox.Text)
