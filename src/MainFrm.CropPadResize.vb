@@ -583,7 +583,7 @@ Partial Friend Class MainFrm
                 difference = niFrmHeight - NearestHeight
                 differenceDivide2 = difference / 2
             Loop
-            Dim rtrdString As String = String.Format("-s {0}x{1}", niFrmWidth, NearestHeight)
+            Dim sizeString As String = String.Format("-s {0}x{1}", niFrmWidth, NearestHeight)
 
             Dim croptop As String = ""
             Dim cropbtm As String = ""
@@ -599,12 +599,12 @@ Partial Friend Class MainFrm
                     croptop = "-padtop"
                     cropbtm = "-padbottom"
                 Case 0
-                    Return rtrdString
+                    Return sizeString
             End Select
             ' {1} appears twice so top and bottom always get the same amount. Math.Abs turns a
             ' crop's negative half into a positive argument.
             strConcat = "{0} {2} {1} {3} {1}"
-            strConcat = String.Format(strConcat, rtrdString, Math.Abs(CInt(differenceDivide2)), croptop, cropbtm)
+            strConcat = String.Format(strConcat, sizeString, Math.Abs(CInt(differenceDivide2)), croptop, cropbtm)
             Return strConcat
         Catch ex As Exception
             ErrorLogger(ex, "")
