@@ -633,10 +633,10 @@ Partial Friend Class MainFrm
         ' Fills nextBox with every item of currBox except the selected one. nextBox is only ever
         ' enabled here, never disabled.
         nextBox.Items.Clear()
-        Dim strIndex
-        For Each strIndex In currBox.Items
-            If currBox.SelectedItem.Equals(strIndex) Then Continue For
-            nextBox.Items.Add(strIndex)
+        Dim listItem
+        For Each listItem In currBox.Items
+            If currBox.SelectedItem.Equals(listItem) Then Continue For
+            nextBox.Items.Add(listItem)
         Next
         If currBox.Items.Count >= 2 Then
             nextBox.Enabled = True
