@@ -569,22 +569,22 @@ Partial Friend Class MainFrm
             ' runs.
             If Not TotalTimeSw.IsRunning Then Exit Sub
 
-            Dim strToSecondsInt As Integer = CInt(demuxSw.Elapsed.TotalSeconds)
+            Dim demuxSeconds As Integer = CInt(demuxSw.Elapsed.TotalSeconds)
             ' At least one whole second is required, so the rate never divides by zero. The rate
             ' is bytes / seconds / 1000: 5,000,000 bytes in 10 seconds gives 500 kb/s.
-            If IsNumeric(strToSecondsInt) AndAlso strToSecondsInt >= 1 Then
+            If IsNumeric(demuxSeconds) AndAlso demuxSeconds >= 1 Then
 
                 'Show the user the number of readbytes from 0 to videoCnt
                 lblVideoData.Text = _
                         String.Format("Video Data:  {0} @ {1} kb/s", _
                                       fmtByteToKiloBytes(videoDataLen), _
-                                      Math.Round(CDbl(videoDataLen) / CDbl(strToSecondsInt) / 1000, 3).ToString("#.##0"))
+                                      Math.Round(CDbl(videoDataLen) / CDbl(demuxSeconds) / 1000, 3).ToString("#.##0"))
 
 
                 lblAudioData.Text = _
                         String.Format("Audio Data:  {0} @ {1} kb/s", _
                                       fmtByteToKiloBytes(audioDataLen), _
-                                      Math.Round(CDbl(audioDataLen) / CDbl(strToSecondsInt) / 1000, 3).ToString("#.##0"))
+                                      Math.Round(CDbl(audioDataLen) / CDbl(demuxSeconds) / 1000, 3).ToString("#.##0"))
                 'Show time remaining
 
                 ShowProgress(demuxSw.Elapsed.TotalSeconds)
