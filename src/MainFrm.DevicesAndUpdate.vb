@@ -154,11 +154,11 @@ Partial Friend Class MainFrm
     ''' returns.
     ''' </summary>
     Private Function SaveSettings(ByVal PresetName As String) As Boolean
-        Const ErrTitle As String = "Save Preset '{0}'"
+        Const Title As String = "Save Preset '{0}'"
         Const Msg As String = "Are you sure you want to save settings to '{0}'?"
 
         Dim dr As DialogResult = MessageBox.Show( _
-        String.Format(Msg, PresetName), String.Format(ErrTitle, PresetName), MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+        String.Format(Msg, PresetName), String.Format(Title, PresetName), MessageBoxButtons.YesNo, MessageBoxIcon.Question)
         Select Case dr
             Case Windows.Forms.DialogResult.Yes
                 Return True
