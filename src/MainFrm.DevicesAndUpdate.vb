@@ -154,11 +154,11 @@ Partial Friend Class MainFrm
     ''' returns.
     ''' </summary>
     Private Function SaveSettings(ByVal PresetName As String) As Boolean
-        Const ErrTitle As String = "Save Preset '{0}'"
+        Const Title As String = "Save Preset '{0}'"
         Const Msg As String = "Are you sure you want to save settings to '{0}'?"
 
         Dim dr As DialogResult = MessageBox.Show( _
-        String.Format(Msg, PresetName), String.Format(ErrTitle, PresetName), MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+        String.Format(Msg, PresetName), String.Format(Title, PresetName), MessageBoxButtons.YesNo, MessageBoxIcon.Question)
         Select Case dr
             Case Windows.Forms.DialogResult.Yes
                 Return True
@@ -167,7 +167,7 @@ Partial Friend Class MainFrm
         End Select
     End Function
 
-    Private Sub cmbPresets_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmbPresets.MouseDown
+    Private Sub cmbPresets_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmbPresets.MouseDown
         cmbPresets.Focus()
     End Sub
 
