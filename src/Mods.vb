@@ -536,8 +536,7 @@ Public Module Mods
 
     Private Function getMask(ByVal fname As String) As String
         Dim fMaskNumber As String = getInfo(fname, startMask, endMask)
-        Dim fMask As String = startMask & fMaskNumber & endMask
-        Return fMask
+        Return startMask & fMaskNumber & endMask
     End Function
 
     ''' <summary>
@@ -655,11 +654,9 @@ Public Module Mods
     End Sub
 
     Friend Function ReadFile(ByVal filename As String) As String
-        Dim rtnString As String
         Try
-            rtnString = File.ReadAllText(filename)
             ' The result is trimmed; a failed read and an empty file both give "".
-            Return rtnString.Trim
+            Return File.ReadAllText(filename).Trim
         Catch ex As Exception
             ErrorLogger(ex)
             Return ""
