@@ -19,7 +19,6 @@ Public Module ShowFiles
         Dim fi As IO.FileInfo
         Dim fiEntry As String
         Dim arFi As String
-        Dim errMsg As String
 
         Dim strMatch As String = ""
         Try
@@ -38,8 +37,7 @@ Public Module ShowFiles
             Next
             Return strMatch
         Catch dnf As DirectoryNotFoundException
-            errMsg = String.Format("One or more of the required files were not found in the '{0}' folder current working directory.{2}Current='{1}'", di, CurDir, vbCrLf)
-            Return errMsg
+            Return String.Format("One or more of the required files were not found in the '{0}' folder current working directory.{2}Current='{1}'", di, CurDir, vbCrLf)
         End Try
     End Function
     Public Function FeatureStatus() As String
