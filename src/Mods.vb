@@ -916,8 +916,8 @@ Public Module Mods
         Return VisibleCols
     End Function
 
-    Friend Sub UpdateTitle(ByVal CommandLineArguement As String)
-        My.Forms.MainFrm.Text = My.Application.Info.ProductName & Space(1) & "-" & Space(1) & CommandLineArguement
+    Friend Sub UpdateTitle(ByVal CommandLineArgument As String)
+        My.Forms.MainFrm.Text = My.Application.Info.ProductName & Space(1) & "-" & Space(1) & CommandLineArgument
     End Sub
 
     Friend Sub HideDiagnosticCols(ByVal dgCols As DataGridViewColumnCollection)
