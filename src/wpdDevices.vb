@@ -10,22 +10,22 @@ Public Module wpdDevices
     ''' Each item is followed by a newline, including the last one.
     ''' </summary>
     Private Function ListToString(ByVal strList As List(Of String)) As String
-        Dim temp As String = ""
+        Dim text As String = ""
         For Each strItem As String In strList
-            temp += strItem + vbNewLine
+            text += strItem + vbNewLine
         Next
-        Return temp
+        Return text
     End Function
 
     Private Function EditList() As String()
-        Dim temp(wpdDataList.Count - 1) As String
+        Dim lines(wpdDataList.Count - 1) As String
         For i As Integer = 0 To wpdDataList.Count - 1
             ' Every line must be at least 39 characters long, or Remove throws. The count applies
             ' after DataOut has widened each colon to ": ".
-            temp(i) = wpdDataList(i).Remove(0, 39)
+            lines(i) = wpdDataList(i).Remove(0, 39)
 
         Next
-        Return temp
+        Return lines
     End Function
 
     Public Sub wpdRequest(ByVal arguments As String)
