@@ -90,7 +90,7 @@ Public NotInheritable Class frmYouTubeUploder
         End If
     End Sub
 
-    Private Sub lnkYoutube_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lnkYoutube.MouseClick
+    Private Sub lnkYoutube_MouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lnkYoutube.MouseClick
         If e.Button = Windows.Forms.MouseButtons.Left Then
             Mods.ProcessStarter(lnkYoutube.Tag.ToString)
         End If
