@@ -123,7 +123,7 @@ Public NotInheritable Class frmYouTubeUploder
         Return String.Format("Media Types({0})|{1}", typeList, gf)
     End Function
 
-    Private Sub btnSrcPath_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowse1.Click
+    Private Sub btnBrowse1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowse1.Click
 
         Dim ofile As New OpenFileDialog
         With ofile
