@@ -224,26 +224,26 @@ Public Class SavedSettings
     Public ReadOnly Property MyBackGroundColor(Optional ByVal ScreenNo As Byte = 255) As System.Drawing.Color
         Get
             ' The colour is stored as a signed ARGB integer.
-            Dim aStr As Integer = sGet(BackGroundColor(BackGroundColors.BackGroundColor), ScreenNo)
-            Return System.Drawing.Color.FromArgb(aStr)
+            Dim argb As Integer = sGet(BackGroundColor(BackGroundColors.BackGroundColor), ScreenNo)
+            Return System.Drawing.Color.FromArgb(argb)
         End Get
     End Property
     Public ReadOnly Property PlayForeColor() As System.Drawing.Color
         Get
-            Dim aStr As Integer = sGet(Label_Color(lblForeColors.txtPlayColor))
-            Return System.Drawing.Color.FromArgb(aStr)
+            Dim argb As Integer = sGet(Label_Color(lblForeColors.txtPlayColor))
+            Return System.Drawing.Color.FromArgb(argb)
         End Get
     End Property
     Public ReadOnly Property MovieForeColor() As System.Drawing.Color
         Get
-            Dim aStr As Integer = sGet(Label_Color(lblForeColors.txtMovieColor))
-            Return System.Drawing.Color.FromArgb(aStr)
+            Dim argb As Integer = sGet(Label_Color(lblForeColors.txtMovieColor))
+            Return System.Drawing.Color.FromArgb(argb)
         End Get
     End Property
     Public ReadOnly Property ExtraInfoForeColor() As System.Drawing.Color
         Get
-            Dim aStr As Integer = sGet(Label_Color(lblForeColors.txtExtraInfoColor))
-            Return System.Drawing.Color.FromArgb(aStr)
+            Dim argb As Integer = sGet(Label_Color(lblForeColors.txtExtraInfoColor))
+            Return System.Drawing.Color.FromArgb(argb)
         End Get
     End Property
     ''' <summary>
@@ -251,8 +251,8 @@ Public Class SavedSettings
     ''' </summary>
     Private ReadOnly Property PlayRGB() As String
         Get
-            Dim aStr As Integer = sGet(Label_Color(lblForeColors.txtPlayColor))
-            Dim clr As Color = System.Drawing.Color.FromArgb(aStr)
+            Dim argb As Integer = sGet(Label_Color(lblForeColors.txtPlayColor))
+            Dim clr As Color = System.Drawing.Color.FromArgb(argb)
             Dim R As String = clr.R
             Dim G As String = clr.G
             Dim B As String = clr.B
@@ -261,8 +261,8 @@ Public Class SavedSettings
     End Property
     Private ReadOnly Property MovieRGB() As String
         Get
-            Dim aStr As Integer = sGet(Label_Color(lblForeColors.txtMovieColor))
-            Dim clr As Color = System.Drawing.Color.FromArgb(aStr)
+            Dim argb As Integer = sGet(Label_Color(lblForeColors.txtMovieColor))
+            Dim clr As Color = System.Drawing.Color.FromArgb(argb)
             Dim R As String = clr.R
             Dim G As String = clr.G
             Dim B As String = clr.B
@@ -271,8 +271,8 @@ Public Class SavedSettings
     End Property
     Private ReadOnly Property ExtraInfoRGB() As String
         Get
-            Dim aStr As Integer = sGet(Label_Color(lblForeColors.txtExtraInfoColor))
-            Dim clr As Color = System.Drawing.Color.FromArgb(aStr)
+            Dim argb As Integer = sGet(Label_Color(lblForeColors.txtExtraInfoColor))
+            Dim clr As Color = System.Drawing.Color.FromArgb(argb)
             Dim R As String = clr.R
             Dim G As String = clr.G
             Dim B As String = clr.B
