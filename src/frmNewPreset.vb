@@ -234,12 +234,12 @@ Public Class frmNewPreset
         grpWpdSetup.Enabled = chk.Checked
     End Sub
     Private Sub rb_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rbMsc.CheckedChanged, rbMtp.CheckedChanged
-        Const CHECKED_MTP As Boolean = True
-        ' CHECKED_MTP is True, and it is compared against rbMsc. The first case is therefore MTP
+        Const CHECKED_MSC As Boolean = True
+        ' CHECKED_MSC is True, and it is compared against rbMsc. The first case is therefore MTP
         ' mode and the second is MSC mode. Both radio buttons raise this event on every switch,
         ' but the result depends only on rbMsc, so running twice does no harm.
         Select Case rbMsc.Checked
-            Case Not CHECKED_MTP
+            Case Not CHECKED_MSC
                 'Disable setup path
                 txtMscPath.Enabled = False
                 btnMscPath.Enabled = False
@@ -250,7 +250,7 @@ Public Class frmNewPreset
                 ' DeviceSelected and shows a message instead.
                 btnNewMtpFolder.Enabled = True
                 cmbDeviceList.Focus()
-            Case CHECKED_MTP
+            Case CHECKED_MSC
                 'Disable Windows Portable Devices Controls
                 txtMscPath.Enabled = True
                 btnMscPath.Enabled = True
@@ -279,7 +279,7 @@ Public Class frmNewPreset
     End Sub
 
     Private Sub CreatePreset(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSavePreset.Click
-        Const CHECKED_MTP As Boolean = True
+        Const CHECKED_MSC As Boolean = True
         Dim NewPresetName As String = txtPresetName.Text
         Select Case NewPresetName.Length
             Case Is <= 0  '##################    NO NAME ENTEREd   **************
@@ -306,7 +306,7 @@ Public Class frmNewPreset
                     Select Case rbMsc.Checked
                         ' In MSC mode only the path is checked. In MTP mode the device is checked
                         ' before the folder, so at most one message appears.
-                        Case CHECKED_MTP
+                        Case CHECKED_MSC
                             If Not CtrlValueOk(txtMscPath) Then Exit Sub
                         Case Else
                             'is MTP
