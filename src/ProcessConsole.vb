@@ -2,18 +2,18 @@ Imports System.IO
 
 Public Class ProcessConsole
     Private Sub frmProcessViewer_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
-        RemoveHandler ConsoleData.DataReceived, AddressOf CallUpdate
+        RemoveHandler ConsoleData.DataRecieved, AddressOf CallUpdate
     End Sub
 
     Private Sub frmProcessViewer_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        AddHandler ConsoleData.DataReceived, AddressOf CallUpdate
+        AddHandler ConsoleData.DataRecieved, AddressOf CallUpdate
     End Sub
 
     Private Sub CallUpdate(ByVal OutputData As String)
         ' Invoke needs a created window handle, so lines raised before the form is shown are
         ' dropped, not queued.
         If TextBoxReady = True Then  'It's not defined until Show method run.
-            ' DataReceived is raised on process and watcher threads, so the append is marshalled
+            ' DataRecieved is raised on process and watcher threads, so the append is marshalled
             ' to the UI thread. Invoke blocks the caller until the text is added.
             txtConsoleOutput.Invoke(New UpdateConsole_Invoker(AddressOf UpdateConsole), OutputData)
         End If
@@ -53,7 +53,7 @@ Public Class ProcessConsole
 End Class
 
 Public Module ConsoleData
-    Friend Event DataReceived As DataReceivedEventHandler
+    Friend Event DataRecieved As DataRecievedEventHandler
     Private iConsoleStr As String
     Private logOriginalPath As String
     Private logDestPath As String
@@ -90,11 +90,11 @@ Public Module ConsoleData
     Private WriteOnly Property SetConsoleStr() As String
         Set(ByVal value As String)
             iConsoleStr = value
-            RaiseEvent DataReceived(value)
+            RaiseEvent DataRecieved(value)
         End Set
     End Property
 
-    Friend Delegate Sub DataReceivedEventHandler(ByVal OutputData As String)
+    Friend Delegate Sub DataRecievedEventHandler(ByVal OutputData As String)
 
     Private Class GetProcessData
         Private logFSW As New FileSystemWatcher

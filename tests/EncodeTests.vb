@@ -111,13 +111,13 @@ Public Class EncodeTests
                  Dim outDir As String = Path.Combine(Folder, "out", "2pass")
                  ' The progress readers parse each stderr line as it arrives, as the encode timer does.
                  Dim seconds As Double, frames As Integer
-                 Dim reader As KissDejaVu.ConsoleData.DataReceivedEventHandler = Sub(line)
+                 Dim reader As KissDejaVu.ConsoleData.DataRecievedEventHandler = Sub(line)
                                                                                      seconds = Math.Max(seconds, KissDejaVu.strToSeconds())
                                                                                      frames = Math.Max(frames, KissDejaVu.strToFrameCount())
                                                                                  End Sub
-                 AddHandler KissDejaVu.ConsoleData.DataReceived, reader
+                 AddHandler KissDejaVu.ConsoleData.DataRecieved, reader
                  Assert.Contains("Done!", Encode(frm, Clips(0), outDir).Cells("Comments").Value.ToString)
-                 RemoveHandler KissDejaVu.ConsoleData.DataReceived, reader
+                 RemoveHandler KissDejaVu.ConsoleData.DataRecieved, reader
                  Dim console As String = Application.OpenForms.OfType(Of KissDejaVu.ProcessConsole).Single.ConsoleText
                  Assert.Contains("-pass 2 -passlogfile", console)
                  Assert.Contains("-b 300k", console)
